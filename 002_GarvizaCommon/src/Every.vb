@@ -1,0 +1,24 @@
+Public Class Every
+    Private Mode As Modes = Modes.Interval
+    Private Interval As Double
+    Private Last As Double
+    Private First As Boolean
+    Public Enum Modes
+        Interval
+        IntervalWithFirst
+        Once
+    End Enum
+    Public Sub New(ByVal Interval As Double, ByVal Mode As Modes)
+        Me.Interval = Interval
+        Me.Mode = Mode
+        If Mode <> Modes.IntervalWithFirst Then Last = Timer
+    End Sub
+    Public Function [True]() As Boolean
+        If Timer - Last >= Interval Then
+            Last = Timer
+            If First AndAlso Mode = Modes.Once Then Return False
+            First = True
+            Return True
+        End If
+    End Function
+End Class

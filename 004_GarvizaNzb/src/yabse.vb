@@ -1,0 +1,31 @@
+Option Compare Text
+Option Strict On
+Option Explicit On
+
+Partial Public Class Yabse
+  Inherits Provider
+
+  Public Overrides ReadOnly Property Name() As String
+    Get
+      Return "Yabse"
+    End Get
+  End Property
+
+  Public Overrides ReadOnly Property Capability() As Capabilities
+    Get
+      ' No features are reported, so callers should not rely on searching or listing this site.
+      Return Capabilities.None
+    End Get
+  End Property
+
+  Friend Overrides Function List() As List(Of Newsgroup)
+    ' Returns Nothing, not an empty list, so callers must check for it.
+    Return Nothing
+  End Function
+
+  Friend Overrides Function Download(ByVal Id As String) As String
+    Dim Link As String = "http://www.yabsearch.nl/nzb/" & Id
+    Return Common.GetHtml(Link, System.Text.Encoding.UTF8)
+  End Function
+
+End Class
