@@ -11,6 +11,7 @@ Public Class Chart
     HorizontalGradient
     PillarInsideLight
     PillarOutsideLight
+    DarkGradient = VerticalGradient
   End Enum
 
   ''' <summary>
@@ -204,6 +205,7 @@ Public Class Chart
     _BackColor = SystemColors.Window
     _Columns.Clear()
     _Rows.Clear()
+    _Values.Clear()
   End Sub
 
   ''' <summary>

@@ -7,15 +7,17 @@ Public Class Every
         Interval
         IntervalWithFirst
         Once
+        Second = Interval
+        Seconds = Interval
     End Enum
     Public Sub New(ByVal Interval As Double, ByVal Mode As Modes)
         Me.Interval = Interval
         Me.Mode = Mode
-        If Mode <> Modes.IntervalWithFirst Then Last = Timer
+        If Mode <> Modes.IntervalWithFirst Then Last = DateAndTime.Timer
     End Sub
     Public Function [True]() As Boolean
-        If Timer - Last >= Interval Then
-            Last = Timer
+        If DateAndTime.Timer - Last >= Interval OrElse DateAndTime.Timer < Last Then
+            Last = DateAndTime.Timer
             If First AndAlso Mode = Modes.Once Then Return False
             First = True
             Return True

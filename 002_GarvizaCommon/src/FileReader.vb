@@ -70,7 +70,7 @@ Public Class FileReader
         Return Br.ReadSingle()
     End Function
 
-    Function ReadDouble() As Single
+    Function ReadDouble() As Double
         Return Br.ReadDouble()
     End Function
 
@@ -83,9 +83,10 @@ Public Class FileReader
     End Function
 
     Function ReadColor() As Color
-        Dim c As Color
-        ' The colour is rebuilt from its stored name only.
-        c = Color.FromName(Br.ReadString())
+        Dim c As Color, n As String = Br.ReadString(), argb As Integer
+        ' A colour without a name is stored as its ARGB value in hexadecimal, e.g. "ff336699".
+        If n.Length = 8 AndAlso Integer.TryParse(n, Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return Color.FromArgb(argb)
+        c = Color.FromName(n)
         Return c
     End Function
 

@@ -27,7 +27,7 @@ Public Class FolderBrowser
     End Sub
 
     Private Sub FolderBrowser_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Font = Owner.Font
+        If Owner IsNot Nothing Then Font = Owner.Font
     End Sub
 
 #End Region

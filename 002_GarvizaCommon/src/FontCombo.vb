@@ -35,7 +35,7 @@ Public Class FontCombo
         End If
     End Sub
 
-    Private Sub FontCombo_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FontCombo_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DropDown
         ' Fills the list only once; later calls leave existing entries alone.
         If Items.Count = 0 Then
             For Each ff As FontFamily In FontFamily.Families

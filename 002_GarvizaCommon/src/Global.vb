@@ -14,7 +14,7 @@ Public Module [Global]
         Dim BasePosition As Byte
         Dim Result As String = ""
         Do
-            BasePosition = CByte(Value And BaseCount - 1)
+            BasePosition = CByte(Value Mod BaseCount)
             Result = Base.Chars(BasePosition) & Result
             Value \= BaseCount
         Loop Until Value = 0

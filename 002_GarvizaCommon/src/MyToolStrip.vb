@@ -19,7 +19,7 @@ Public Class MyToolStrip
     End Sub
     ''' <summary>
     ''' Restores every registered item to full size, measures, then shrinks items while the
-    ''' full-size total does not fit.
+    ''' total does not fit.
     ''' </summary>
     Private Sub MyToolStrip_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Dim allowance As Integer
@@ -44,11 +44,14 @@ Public Class MyToolStrip
             If total < allowance Then
                 Exit Sub
             Else
+                Dim w As Integer = Item.Item.Width
                 Select Case Item.Mode
                     Case Modes.HideText
                         Item.Item.DisplayStyle = ToolStripItemDisplayStyle.Image
+                        total -= w - Item.Item.GetPreferredSize(Size.Empty).Width
                     Case Modes.VaryWidth
                         Item.Item.Width = Item.Minimum
+                        total -= w - Item.Minimum
                 End Select
             End If
         Next

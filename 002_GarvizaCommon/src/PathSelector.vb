@@ -16,6 +16,11 @@ Public Class PathSelector
     Public Event PathChanged(sender As PathSelector, SelectedPath As String)
 #End Region
 
+    Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
 #Region "Private eventhandlers (root)"
     Private Sub tsbRoot_ButtonClick(sender As Object, e As System.EventArgs) Handles tsbRoot.ButtonClick
         Path = String.Empty

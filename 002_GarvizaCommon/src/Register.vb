@@ -24,7 +24,7 @@ Public Class Register
                     If TypeKey IsNot Nothing Then
                         Dim Type As String = TypeKey.GetValue("")
                         If Type IsNot Nothing Then
-                            Dim KeyOpen As RegistryKey = TypeKey.OpenSubKey("shell\open\command", True)
+                            Dim KeyOpen As RegistryKey = TypeKey.OpenSubKey("shell\open\command")
                             If KeyOpen IsNot Nothing Then
                                 Dim Command As String = KeyOpen.GetValue("")
                                 If Command IsNot Nothing Then

@@ -8,31 +8,31 @@ Public Class Shutdown
     ''' Logs off the current user.
     ''' </summary>
     Public Shared Sub Logoff()
-        StartShutdown("")
+        StartShutdown("/l")
     End Sub
     ''' <summary>
     ''' Hibernates the computer.
     ''' </summary>
     Public Shared Sub Hibernate()
-        StartShutdown("")
+        StartShutdown("/h")
     End Sub
     ''' <summary>
     ''' Shuts down the computer.
     ''' </summary>
     Public Shared Sub Shutdown()
-        StartShutdown("")
+        StartShutdown("/s /t 0")
     End Sub
     ''' <summary>
     ''' Shuts off the computer.
     ''' </summary>
     Public Shared Sub Poweroff()
-        StartShutdown("")
+        StartShutdown("/p")
     End Sub
     ''' <summary>
     ''' Restarts the computer.
     ''' </summary>
     Public Shared Sub Restart()
-        StartShutdown("")
+        StartShutdown("/r /t 0")
     End Sub
     Private Shared Sub StartShutdown(ByVal Args As String)
         Dim Proc = New Process()

@@ -77,7 +77,7 @@ Public Class SpeedBar
             Dim Pg(w * 2 - 1) As Point, xt As Int32 = w * 2 - 1
             i = 0
             For x = Rc.Right To Rc.Left Step -1
-                y = Rc.Height - h * _Items(i).Value \ MaxSpeed
+                y = Rc.Height - h * If(i < MaxValues, _Items(i).Value, 0) \ MaxSpeed
                 Pg(i).X = x
                 Pg(i).Y = y
                 Pg(xt - i).X = x
@@ -102,7 +102,7 @@ Public Class SpeedBar
                     x = w * i \ (_XGrid + 1)
                     ' Slots never filled by Add still hold Date.MinValue and get no label. The
                     ' label uses the same x as its grid line.
-                    If _Items(x).Time > Date.MinValue Then
+                    If x < MaxValues AndAlso _Items(x).Time > Date.MinValue Then
                         Dim e1 As Int32 = Rc.Width - x
                         Dim s As String = _Items(x).Time.ToShortTimeString
                         PaintLabel(s, g, e1, Rc.Height - 1, ContentAlignment.BottomCenter)
@@ -256,7 +256,8 @@ Public Class SpeedBar
     <System.ComponentModel.DefaultValue(GetType(Font), "Arial, 7pt")> _
     Public Overrides Property Font() As Font
         Get
-            Return _Font
+            ' _Font is still Nothing while the base constructor scales the control.
+            Return If(_Font, MyBase.Font)
         End Get
         Set(ByVal Value As Font)
             _Font = Value
@@ -317,7 +318,7 @@ Public Class SpeedBar
             Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
                 x -= sz.Width \ 2
             Case Else
-                y -= CInt(sz.Width)
+                x -= CInt(sz.Width)
         End Select
         Select Case Align
             ' Top alignments keep y, middle ones move up half the height, and bottom ones move up

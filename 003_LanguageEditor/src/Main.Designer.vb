@@ -121,6 +121,7 @@ Partial Class Main
     '
     'txtFilter
     '
+    Me.txtFilter.TextBox.MinimumSize = New System.Drawing.Size(116, 0)
     Me.txtFilter.Name = "txtFilter"
     Me.txtFilter.Size = New System.Drawing.Size(116, 27)
     '

@@ -8,6 +8,8 @@ Public Module Common
 	Public Enum SizeModes As Byte
 		Minimum
 		Maximum
+		Larger = Minimum
+		Smaller = Maximum
 	End Enum
 
 	' Search

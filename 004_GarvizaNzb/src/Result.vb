@@ -101,19 +101,20 @@ Public Class Result
 	End Sub
 
 	''' <summary>
-	''' The fraction is rounded off before scaling. "700 MB" gives 734003200 bytes and "1.4 GB"
-	''' gives 1 GB. K is tested first, so any K in the text wins.
+	''' The fraction is kept while scaling. "700 MB" gives 734003200 bytes and "1.4 GB"
+	''' gives 1503238554. K is tested first, so any K in the text wins.
 	''' </summary>
 	Friend Sub SetSize(ByVal Text As String)
-		_Bytes = CLng(Val(Text))
+		Dim Size As Double = Val(Text)
 
 		If Text.IndexOf("K", StringComparison.OrdinalIgnoreCase) >= 0 Then
-			_Bytes *= 1024
+			Size *= 1024
 		ElseIf Text.IndexOf("M", StringComparison.OrdinalIgnoreCase) >= 0 Then
-			_Bytes *= 1024 * 1024
+			Size *= 1024 * 1024
 		ElseIf Text.IndexOf("G", StringComparison.OrdinalIgnoreCase) >= 0 Then
-			_Bytes *= 1024 * 1024 * 1024
+			Size *= 1024 * 1024 * 1024
 		End If
+		_Bytes = CLng(Size)
 	End Sub
 
 	''' <summary>

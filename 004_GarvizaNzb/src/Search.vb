@@ -6,7 +6,7 @@ Public Class Search
 	''' The first provider is the default; each is a single shared instance, so its cached group
 	''' list lasts as long as this Search.
 	''' </summary>
-	Private Providers() As Provider = New Provider() {New Binsearch, New MegaNzb, New Newzleech, New NzbClub, New UsenetSearch, New Yabse}
+	Private Providers() As Provider = New Provider() {New Binsearch, New MegaNzb, New Newzleech, New NzbClub, New UsenetSearch, New Yabse, New NntpSearch, New Binaries, New Magnatic, New NzbIndex, New NzbPortal}
 	Private _Current As Provider
 	Private _Provider As String
 
@@ -66,7 +66,7 @@ Public Class Search
 			Return Common.Maximum
 		End Get
 		Set(ByVal value As Integer)
-			If Maximum < 1 Then
+			If value < 1 Then
 				Throw New Exception("Maximum search results must be 1 or larger")
 			Else
 				Common.Maximum = value

@@ -19,8 +19,9 @@ Partial Public Class Yabse
   End Property
 
   Friend Overrides Function List() As List(Of Newsgroup)
-    ' Returns Nothing, not an empty list, so callers must check for it.
-    Return Nothing
+    ' This list is always empty. Capability leaves out ListNewsgroup.
+    Static l As New List(Of Newsgroup)
+    Return l
   End Function
 
   Friend Overrides Function Download(ByVal Id As String) As String

@@ -76,9 +76,8 @@ Partial Public Class MainForm
         File.OptionChecked = Setting.Main.Other.DeleteNzb
         File.Filename = Setting.Main.Other.OpenNzbPath
         If File.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-          NzbOpen(File.Filename)
-          ' The NZB file is deleted only after NzbOpen has returned.
-          If File.OptionChecked Then Files.Delete(File.Filename, fgr)
+          ' The NZB file is deleted only after NzbOpen has added it.
+          If NzbOpen(File.Filename) AndAlso File.OptionChecked Then Files.Delete(File.Filename, fgr)
         End If
         ' Path and option are stored even when the dialog is cancelled.
         Setting.Main.Other.OpenNzbPath = File.Filename
@@ -216,7 +215,7 @@ Partial Public Class MainForm
 
     ' The current index is taken before any row is removed. The later steps adjust it so the
     ' cursor stays near its old place.
-    Index = Fgr.CurrentRow.Index
+    If Fgr.CurrentRow IsNot Nothing Then Index = Fgr.CurrentRow.Index
 
     Select Case List
 

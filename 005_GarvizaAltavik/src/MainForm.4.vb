@@ -16,9 +16,9 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Public Sub NzbOpen(ByVal Filename As String)
+    Public Function NzbOpen(ByVal Filename As String) As Boolean
         ' Any failure while reading, parsing or adding the file ends the call silently, with no
-        ' view change or balloon.
+        ' view change or balloon, and returns False.
         Try
             Dim text = System.IO.File.ReadAllText(Filename)
             Dim file = New Nzb.File(text)
@@ -41,10 +41,11 @@ Partial Public Class MainForm
                 NzbSelect(Nzb)
                 ShowBalloon(ToolTipIcon.Info, Nzb.Title)
                 Files.WarnDiscFull(Nzb.Size, Setting.Options.Behavior.DownloadFolder)
+                Return True
             End If
         Catch
         End Try
-    End Sub
+    End Function
 
     Private Sub NzbGet()
         ' Voorbereiding
@@ -85,11 +86,10 @@ Partial Public Class MainForm
 
     Private Function NzbOpenQuery(ByVal Filename As String) As Boolean
         ' Option Compare Text makes the extension and answer checks ignore case, so ".NZB" is
-        ' accepted. When the extension differs or the user says No, the function returns the
-        ' default False.
+        ' accepted. When the extension differs, the user says No or adding fails, the function
+        ' returns False.
         If IO.Path.GetExtension(Filename) = ".nzb" AndAlso (MessageForm.Open("Do you want to add this NZB file|to the list of NZB downloads?", "Yes|No", MessageForm.Images.Question, Me) = "Yes") Then
-            NzbOpen(Filename)
-            Return True
+            Return NzbOpen(Filename)
         End If
     End Function
 
@@ -137,7 +137,7 @@ Partial Public Class MainForm
                 End If
 
                 ' Retry
-                For Each item In nzb.Files
+                For Each item As NzbItem.File In nzb.Files
                     If item.Failed Then
                         ' Both questions are asked at most once per call. The first answer is
                         ' reused for every later file and NZB in the selection.
@@ -151,7 +151,7 @@ Partial Public Class MainForm
                     If Answer = String.Empty Then Answer = MessageForm.Open("Would you like to download completed items again?", "Yes|No", MessageForm.Images.Question, Me)
                     ' A No here skips starting this NZB entirely, not just its completed files.
                     If Answer = "No" Then Continue For
-                    For Each item In nzb.Files : item.Reset() : Next
+                    For Each item As NzbItem.File In nzb.Files : item.Reset() : Next
                     ListNzbDownloadItem(row, nzb)
                 End If
 
@@ -180,7 +180,7 @@ Partial Public Class MainForm
         ' Or, not AndAlso: with the browser pane collapsed, Save stays enabled even for an empty
         ' list.
         tsmFileSave.Enabled = (currentList = Lists.Article OrElse currentList = Lists.Search) AndAlso (hasRows Or Not browserVisible)
-        tsmFileSaveAs.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = Search.Sources.Keyword) OrElse currentList = Lists.Queue)
+        tsmFileSaveAs.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = 0) OrElse currentList = Lists.Queue)
         tsmFileCopy.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
         tsmFileMove.Enabled = tsmFileCopy.Enabled
         tsmFileBackup.Enabled = hasCurrentRow AndAlso (currentList = Lists.File OrElse currentList = Lists.Drive)
@@ -198,7 +198,7 @@ Partial Public Class MainForm
         tsmEditCut.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
         tsmEditCopy.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.File OrElse currentList = Lists.Library)
         tsmEditPaste.Enabled = browserVisible AndAlso currentList = Lists.File AndAlso Clip.Count > 0
-        tsmEditToggle.Enabled = browserVisible AndAlso hasRows AndAlso (currentList <> Lists.Search OrElse Setting.Main.Search.Source <> Search.Sources.Keyword) AndAlso currentList <> Lists.NzbDownload AndAlso currentList <> Lists.Library AndAlso currentList <> Lists.Drive
+        tsmEditToggle.Enabled = browserVisible AndAlso hasRows AndAlso (currentList <> Lists.Search OrElse Setting.Main.Search.Source <> 0) AndAlso currentList <> Lists.NzbDownload AndAlso currentList <> Lists.Library AndAlso currentList <> Lists.Drive
         tsmEditSelectAll.Enabled = browserVisible AndAlso hasRows
         tsmEditInvertSelection.Enabled = browserVisible AndAlso hasRows
         tsmEditSelectSeries.Enabled = browserVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.File OrElse currentList = Lists.Library OrElse currentList = Lists.Search OrElse currentList = Lists.Queue)
@@ -208,7 +208,7 @@ Partial Public Class MainForm
 
         tsmViewPathBar.Enabled = (View = Views.Manager)
         tsmViewHidden.Enabled = CanHide
-        tsmViewGroupBy.Enabled = (Setting.Main.Layout.View = Views.Newsgroup)
+        tsmViewGroupBy.Enabled = (View = Views.Newsgroup)
         tsmViewGroupByNone.Checked = (Setting.Main.List.GroupBy = GroupBys.None)
         tsmViewGroupByNone.Enabled = tsmViewGroupBy.Enabled
         tsmViewGroupByDate.Checked = (Setting.Main.List.GroupBy = GroupBys.Date)
@@ -261,6 +261,7 @@ Partial Public Class MainForm
         tsmWindowAccount.Checked = (View = Views.Account)
         tsmWindowNewsgroup.Checked = (View = Views.Newsgroup)
         tsmWindowSearch.Checked = (View = Views.Search)
+        tsmWindowNzb.Checked = (View = Views.Nzb)
         tsmWindowQueue.Checked = (View = Views.Queue)
         tsmWindowLibrary.Checked = (View = Views.Library)
         tsmWindowManager.Checked = (View = Views.Manager)
@@ -281,7 +282,7 @@ Partial Public Class MainForm
         tsmNewsBlockAuthor.Enabled = hasCurrentRow AndAlso currentList = Lists.Article
 
         tsmToolsLookup.Enabled = hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.Search OrElse currentList = Lists.File)
-        tsmToolsCompleteness.Enabled = hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = Search.Sources.Keyword) OrElse currentList = Lists.File)
+        tsmToolsCompleteness.Enabled = hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = 0) OrElse currentList = Lists.File)
 
         tsmHelpUpdate.Enabled = Not Updater.Busy
 
@@ -391,10 +392,10 @@ Partial Public Class MainForm
     Private Sub CheckDBFolder()
         For Each arg As String In My.Application.CommandLineArgs
             ' Option Compare Text makes Like ignore case, so "DB=" matches too, and only the first
-            ' matching argument counts. Substring(3) drops the "db=" prefix and Trim removes
-            ' backslashes at both ends, so db=\Data\Kappa\ gives Data\Kappa.
+            ' matching argument counts. Substring(3) drops the "db=" prefix and TrimEnd removes
+            ' trailing backslashes, so db=\Data\Kappa\ gives \Data\Kappa.
             If arg Like "db=*" Then
-                Folders.Application = arg.Substring(3).Trim("\"c)
+                Folders.Application = arg.Substring(3).TrimEnd("\"c)
                 Exit Sub
             End If
         Next

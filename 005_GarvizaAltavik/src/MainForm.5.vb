@@ -223,7 +223,7 @@ SearchDone:
                 Dim r As FastGrid.Row
                 ' The current row index is kept so the cursor returns to the same position after
                 ' moved rows leave the grid.
-                Dim index As Integer = Fgr.CurrentRow.Index
+                Dim index As Integer = If(Fgr.CurrentRow Is Nothing, 0, Fgr.CurrentRow.Index)
                 For Each r In Fgr.SelectedRows.Items
                     Dim src As String = r.Tag
                     Dim filename As String = System.IO.Path.GetFileName(src)

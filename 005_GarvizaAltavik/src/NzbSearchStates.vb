@@ -7,7 +7,7 @@ Private Modified As Boolean
 #End Region
 
 #Region " Properties "
-Public Property Read(ByVal Subject As String, ByVal Issue As Date) As Boolean
+Default Public Property Item(ByVal Subject As String, ByVal Issue As Date) As Boolean
 Get
 ' Only the CRC of the subject is the key. Issue is stored for expiry and is not matched.
 Dim key As Integer = Crc.FromString(Subject)

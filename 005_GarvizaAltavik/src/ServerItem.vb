@@ -28,6 +28,23 @@ Public Class ServergroupItem
         Parent.Modified = True
     End Sub
 
+    ''' <summary>
+    ''' Reads the fields in the order Write stores them. The fields are set directly, so loading
+    ''' neither flags the list nor moves Pointer.
+    ''' </summary>
+    Public Sub New(ByVal Parent As ServergroupList, ByVal fr As Common.FileReader)
+        Me.Parent = Parent
+        _Id = fr.ReadInteger()
+        _Newsgroup = fr.ReadString()
+        _Path = fr.ReadString()
+        _Priority = fr.ReadByte()
+        _Server = fr.ReadString()
+        _Updated = fr.ReadDate()
+        _First = fr.ReadInteger()
+        _Last = fr.ReadInteger()
+        _Pointer = fr.ReadInteger()
+    End Sub
+
     Public Sub Trash()
         Parent.Trash(_Id)
     End Sub
@@ -137,6 +154,18 @@ Public Class ServergroupItem
         'ensure that Pointer is between First (when there are no local posts yet) and (Last+1) (when there are no remote posts left to download)
         If _Pointer < _First Or _Pointer > _Last + 1 Then _Pointer = _First
     End Sub
+
+    Public Sub Write(ByVal fw As Common.FileWriter)
+        fw.Write(_Id)
+        fw.Write(_Newsgroup)
+        fw.Write(_Path)
+        fw.Write(CByte(_Priority))
+        fw.Write(_Server)
+        fw.Write(_Updated)
+        fw.Write(_First)
+        fw.Write(_Last)
+        fw.Write(_Pointer)
+    End Sub
 End Class
 
 Public Class ServerItem
@@ -162,7 +191,7 @@ Public Class ServerItem
     ''' Retry defaults to 60 seconds, and a new server marks the list as modified.
     ''' </summary>
     Public Sub New(ByVal Parent As ServerList, ByVal Host As String)
-        Me.Parent = Parent : _Host = Host : _Retry = 60 : _Priority = Common.Priorities.Normal : Parent.Modified = True
+        Me.Parent = Parent : _Host = Host : _Accounts = New String() {} : _Retry = 60 : _Priority = Common.Priorities.Normal : Parent.Modified = True
     End Sub
 
     ''' <summary>

@@ -3,33 +3,15 @@ Option Compare Text
 Public Class Strings
 
 	Public Shared Function DateTime(ByVal Value As Date) As String
-
-		If Value = Nothing Then
-			Return String.Empty
-		Else
-			Return Value.ToShortDateString & " " & Value.ToShortTimeString
-		End If
-
+		Return Common.Text.DateTime(Value)
 	End Function
 
 	Public Shared Function Duration(ByVal Value As Date) As String
-
-		' The Date's ticks are treated as elapsed time. Hours are not wrapped, so 1 day 2:03:04
-		' shows "26:03:04".
-		Dim s As Long = Value.Ticks \ 10000000
-
-		Dim h As Integer = s \ 3600
-		s -= (h * 3600)
-
-		Dim m As Integer = s \ 60
-		s -= (m * 60)
-
-		Return h.ToString("00") & m.ToString("\:00") & s.ToString("\:00")
-
+		Return Common.Text.Duration(Value)
 	End Function
 
 	Public Shared Function Count(ByVal Value As Long) As String
-		Return Value.ToString("#,#0")
+		Return Common.Text.Count(Value)
 	End Function
 
 	Public Shared Function Size(ByVal Value As Long) As String

@@ -1,0 +1,296 @@
+Imports System.IO
+Imports System.Threading
+Imports Garviza.Altavik
+Imports Xunit
+
+''' <summary>
+''' Starts the stand-in news server (stubs/newsserver.py) on 127.0.0.1 with its own spool folder
+''' and stops it again.
+''' </summary>
+Public Class NewsServer
+    Implements IDisposable
+
+    Public Port As Integer
+    Public Spool As String = Path.Combine(Path.GetTempPath(), "altavik-news-" & Guid.NewGuid.ToString("N"))
+    Private Process As Process
+
+    Public Shared ReadOnly Stubs As String = FindStubs()
+
+    Public Sub New(ByVal Arguments As String)
+        Process = Start("newsserver.py", "--port 0 --spool """ & Spool & """ --groups alt.test,alt.binaries.test " & Arguments)
+        Dim line As String = Process.StandardOutput.ReadLine()
+        Port = CInt(line.Split(" "c)(1))
+    End Sub
+
+    ''' <summary>
+    ''' Posts the file yEnc-encoded in parts with the seeding script beside the server.
+    ''' </summary>
+    Public Sub PostFile(ByVal File As String, ByVal PartSize As Integer, ByVal Arguments As String)
+        Using p As Process = Start("yencpost.py", "--port " & Port & " --group alt.binaries.test --part-size " & PartSize & " " & Arguments & " """ & File & """")
+            p.WaitForExit()
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
+    Private Shared Function Start(ByVal Script As String, ByVal Arguments As String) As Process
+        Dim info As New ProcessStartInfo("python3", """" & Path.Combine(Stubs, Script) & """ " & Arguments)
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Return Process.Start(info)
+    End Function
+
+    Private Shared Function FindStubs() As String
+        Dim folder As String = AppDomain.CurrentDomain.BaseDirectory
+        Do While folder IsNot Nothing AndAlso Not File.Exists(Path.Combine(folder, "stubs", "newsserver.py"))
+            folder = Path.GetDirectoryName(folder.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Return Path.Combine(folder, "stubs")
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Process.Kill()
+            Process.WaitForExit()
+        Catch
+        End Try
+        Try
+            Directory.Delete(Spool, True)
+        Catch
+        End Try
+    End Sub
+End Class
+
+''' <summary>
+''' A stand-in for the window thread: what is posted to it runs when the test pumps.
+''' </summary>
+Public Class Pump
+    Inherits SynchronizationContext
+
+    Private Queue As New System.Collections.Concurrent.BlockingCollection(Of Action)
+
+    Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
+        Queue.Add(Sub() d(state))
+    End Sub
+
+    Public Overrides Sub Send(ByVal d As SendOrPostCallback, ByVal state As Object)
+        Dim done As New ManualResetEventSlim
+        Queue.Add(Sub()
+                      d(state)
+                      done.Set()
+                  End Sub)
+        done.Wait()
+    End Sub
+
+    ''' <summary>
+    ''' Runs what is posted until Done is true; fails after the time-out.
+    ''' </summary>
+    Public Sub Run(ByVal Done As Func(Of Boolean), Optional ByVal Seconds As Integer = 30)
+        Dim ends As Date = Now.AddSeconds(Seconds)
+        Do Until Done()
+            Dim work As Action = Nothing
+            If Queue.TryTake(work, 100) Then work()
+            If Now > ends Then Throw New TimeoutException()
+        Loop
+    End Sub
+
+    Public Shared Function Install() As Pump
+        Dim p As New Pump
+        SynchronizationContext.SetSynchronizationContext(p)
+        Return p
+    End Function
+End Class
+
+Public Class NntpTests
+
+    Private Class Recorder
+        Public Results As New List(Of Nntp.Results)
+        Public Threads As New List(Of Integer)
+        Public States As New List(Of Nntp.States)
+        Public Sub Add(ByVal sender As Nntp, ByVal Result As Nntp.Results, ByVal Message As String)
+            Results.Add(Result)
+            Threads.Add(Thread.CurrentThread.ManagedThreadId)
+            States.Add(sender.State)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The test window's round: connect, GROUP, HEAD of the first article, LIST, DATE, QUIT, each
+    ''' command given from the handler of the one before, on the thread that made the client.
+    ''' </summary>
+    <Fact>
+    Public Sub CommandsChainFromTheCompletedHandler()
+        Dim pump As Pump = Pump.Install()
+        Using server As New NewsServer("--user joe --password secret")
+            server.PostFile(Path.Combine(NewsServer.Stubs, "newsserver.py"), 4000, "--user joe --password secret")
+            Dim nntp As New Nntp
+            Dim log As New Recorder
+            Dim headDate As Date, groupCount, listCount As Integer
+            AddHandler nntp.Completed,
+                Sub(sender As Nntp, Result As Nntp.Results, Message As String)
+                    log.Add(sender, Result, Message)
+                    Select Case Result
+                        Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
+                        Case Nntp.Results.GroupSelected
+                            groupCount = sender.GroupData.Count
+                            sender.Article(sender.GroupData.First, Nntp.Segments.Head)
+                        Case Nntp.Results.Head
+                            headDate = New Message(sender.ArticleData.Items).Headers.Date
+                            sender.List()
+                        Case Nntp.Results.List
+                            listCount = sender.ListData.Count
+                            sender.Date()
+                        Case Nntp.Results.Date : sender.Disconnect()
+                    End Select
+                End Sub
+            nntp.Connect("127.0.0.1", server.Port, "joe", "secret")
+            pump.Run(Function() nntp.State = Nntp.States.Disconnected AndAlso log.Results.Count = 6)
+
+            Assert.Equal(New Nntp.Results() {Nntp.Results.Posting, Nntp.Results.GroupSelected, Nntp.Results.Head, Nntp.Results.List, Nntp.Results.Date, Nntp.Results.Closing}, log.Results.ToArray)
+            Assert.All(log.Threads, Sub(id) Assert.Equal(Thread.CurrentThread.ManagedThreadId, id))
+            Assert.Equal(Nntp.States.Disconnected, log.States(5))
+            Assert.True(groupCount >= 2)
+            Assert.Equal(2, listCount)
+            Assert.InRange((Now - headDate).TotalMinutes, -1, 5)
+            Assert.InRange((Date.UtcNow - nntp.DateData).TotalMinutes, -1, 1)
+            Assert.True(nntp.ConnectData.Received > 0)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Without a login the server asks for one at the first GROUP; a wrong password is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub LoginIsAskedForAndAWrongPasswordRefused()
+        Dim pump As Pump = Pump.Install()
+        Using server As New NewsServer("--user joe --password secret")
+            Dim anonymous As New Nntp, wrong As New Nntp
+            Dim log1 As New Recorder, log2 As New Recorder
+            AddHandler anonymous.Completed,
+                Sub(sender As Nntp, Result As Nntp.Results, Message As String)
+                    log1.Add(sender, Result, Message)
+                    If Result = Nntp.Results.Posting Then sender.Group("alt.test")
+                End Sub
+            AddHandler wrong.Completed, AddressOf log2.Add
+            anonymous.Connect("127.0.0.1", server.Port)
+            wrong.Connect("127.0.0.1", server.Port, "joe", "guess")
+            pump.Run(Function() log1.Results.Count = 2 AndAlso log2.Results.Count = 1)
+            Assert.Equal(Nntp.Results.AuthOriginal, log1.Results(1))
+            Assert.Equal(Nntp.Results.AuthOriginalRejected, log2.Results(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AClosedPortIsAConnectionFailure()
+        Dim pump As Pump = Pump.Install()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
+        Dim nntp As New Nntp, log As New Recorder
+        AddHandler nntp.Completed, AddressOf log.Add
+        nntp.Connect("127.0.0.1", port)
+        pump.Run(Function() log.Results.Count = 1)
+        Assert.Equal(Nntp.Results.ConnectionFailure1, log.Results(0))
+        Assert.Equal(Nntp.States.Disconnected, nntp.State)
+    End Sub
+
+    <Fact>
+    Public Sub ConnectTestCountsTheConnectionsTheServerAccepts()
+        Dim pump As Pump = Pump.Install()
+        Using server As New NewsServer("--max-connections 3 --user joe --password secret")
+            Dim count As Integer = -1
+            Dim test As New ConnectTest("127.0.0.1", server.Port, "joe", "secret", 8)
+            AddHandler test.Completed, Sub(sender As ConnectTest, e As ConnectTest.EventArgs) count = e.Count
+            pump.Run(Function() count >= 0)
+            Assert.Equal(3, count)
+        End Using
+    End Sub
+
+End Class
+
+Public Class MessageTests
+
+    ''' <summary>
+    ''' A file posted in three yEnc parts comes back whole when the parts are fetched and decoded
+    ''' in order; each part knows its number and the total.
+    ''' </summary>
+    <Fact>
+    Public Sub MultipartYencDecodesIntoTheOriginalFile()
+        Dim pump As Pump = Pump.Install()
+        Dim original(49999) As Byte
+        Call New Random(8).NextBytes(original)
+        Dim source As String = Path.GetTempFileName(), target As String = Path.GetTempFileName()
+        File.WriteAllBytes(source, original)
+        Using server As New NewsServer("")
+            server.PostFile(source, 20000, "")
+            Dim nntp As New Nntp, messages As New List(Of Message)
+            AddHandler nntp.Completed,
+                Sub(sender As Nntp, Result As Nntp.Results, Text As String)
+                    Select Case Result
+                        Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
+                        Case Nntp.Results.GroupSelected : sender.Article(sender.GroupData.First, Nntp.Segments.Article)
+                        Case Nntp.Results.Article
+                            messages.Add(New Message(sender.ArticleData.Items))
+                            If messages.Count < 3 Then sender.Article(sender.ArticleData.Number + 1, Nntp.Segments.Article)
+                    End Select
+                End Sub
+            nntp.Connect("127.0.0.1", server.Port)
+            pump.Run(Function() messages.Count = 3)
+            File.Delete(target)
+            For i As Integer = 0 To 2
+                Dim m As Message = messages(i)
+                Assert.Equal(i + 1, m.Part)
+                Assert.Equal(3, m.Parts)
+                Assert.Equal(Message.Formats.yEnc, m.Format)
+                Assert.Equal(50000L, m.Size)
+                Assert.Equal(Path.GetFileName(source), m.Bodies(0).Name)
+                Assert.Equal(Message.BodyItem.Errors.None, m.Bodies(0).Error)
+                m.Bodies(0).ToFile(target, Message.BodyItem.FileModes.Append)
+            Next
+            Assert.Equal(original, File.ReadAllBytes(target))
+        End Using
+        File.Delete(source)
+        File.Delete(target)
+    End Sub
+
+    Private Shared Function Lines(ByVal Text As String) As List(Of String)
+        Return New List(Of String)(Text.Split(New String() {vbLf}, StringSplitOptions.None))
+    End Function
+
+    ''' <summary>
+    ''' A damaged yEnc part fails its pcrc32, and a part without =yend is flagged Last.
+    ''' </summary>
+    <Fact>
+    Public Sub YencChecksCrcSizeAndEnd()
+        ' "Cat" is 0x43 0x61 0x74; yEnc adds 42 to each byte.
+        Dim encoded As String = "m" & ChrW(&H8B) & ChrW(&H9E)
+        Dim good As New Message(Lines("Subject: cat" & vbLf & vbLf & "=ybegin part=1 total=1 line=128 size=3 name=cat.txt" & vbLf & "=ypart begin=1 end=3" & vbLf & encoded & vbLf & "=yend size=3 part=1 pcrc32=" & Hex(Garviza.Common.Crc.FromBytes(New Byte() {&H43, &H61, &H74}))))
+        Assert.Equal("cat.txt", good.Bodies(0).Name)
+        Assert.Equal(3L, good.Bodies(0).Size)
+        Assert.Equal(Message.BodyItem.Errors.None, good.Bodies(0).Error)
+
+        Dim damaged As New Message(Lines("=ybegin part=1 total=1 line=128 size=3 name=cat.txt" & vbLf & "n" & ChrW(&H8B) & ChrW(&H9E) & vbLf & "=yend size=3 part=1 pcrc32=" & Hex(Garviza.Common.Crc.FromBytes(New Byte() {&H43, &H61, &H74}))))
+        Assert.Equal(Message.BodyItem.Errors.Crc, damaged.Bodies(0).Error)
+
+        Dim cut As New Message(Lines("=ybegin line=128 size=3 name=cat.txt" & vbLf & encoded))
+        Assert.Equal(Message.BodyItem.Errors.Last, cut.Bodies(0).Error)
+    End Sub
+
+    ''' <summary>
+    ''' UUencode between text: the text stays a text body, the attachment is decoded.
+    ''' </summary>
+    <Fact>
+    Public Sub UuencodeAndTextBodies()
+        Dim m As New Message(Lines("From: Joe <joe@example.invalid>" & vbLf & "Subject: a cat" & vbLf & "Date: Tue, 15 Dec 2026 19:22:47 -0500 (EST)" & vbLf & vbLf & "Here it is." & vbLf & "begin 644 cat.txt" & vbLf & "#0V%T" & vbLf & "`" & vbLf & "end" & vbLf & "Bye"))
+        Assert.Equal(Message.Formats.UUencode, m.Format)
+        Assert.Equal(3, m.Bodies.Count)
+        Assert.Equal("Here it is.", m.Bodies(0).ToString)
+        Assert.Equal("cat.txt", m.Bodies(1).Name)
+        Assert.Equal(3L, m.Bodies(1).Size)
+        Assert.Equal(Message.BodyItem.Errors.None, m.Bodies(1).Error)
+        Assert.Equal("Bye", m.Bodies(2).ToString)
+        Assert.Equal("Joe", m.Headers.Author.Name)
+        Assert.Equal(New DateTimeOffset(2026, 12, 16, 0, 22, 47, TimeSpan.Zero).LocalDateTime, m.Headers.Date)
+    End Sub
+
+End Class
