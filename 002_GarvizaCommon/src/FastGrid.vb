@@ -391,8 +391,23 @@ Public Class FastGrid
     Private _Sizing As Column
     Private _SizingStart As Integer
     Private _ShowV, _ShowH As Boolean
-    Private WithEvents vsbRows As New VScrollBar
-    Private WithEvents hsbColumns As New HScrollBar
+    Private WithEvents vsbRows As New VBar
+    Private WithEvents hsbColumns As New HBar
+
+    ' Scroll bars that a click does not focus (under Mono it would), so the keys stay with the grid.
+    Private Class VBar
+        Inherits VScrollBar
+        Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
+        End Sub
+    End Class
+
+    Private Class HBar
+        Inherits HScrollBar
+        Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
+        End Sub
+    End Class
 
     Public Sub New()
         MyBase.New()

@@ -47,7 +47,9 @@ Public Class TypeBox
             If value = _Type Then Exit Property
             Dim v As Object = Me.Value
             _Type = value
-            Me.Value = If(value = Types.String, Text, v)
+            ' A date stays a date between Date and DateTime; else the shown text is read anew.
+            If value = Types.Integer OrElse value = Types.String OrElse Not TypeOf v Is Date Then v = Parse(Text)
+            Me.Value = v
         End Set
     End Property
 

@@ -15,9 +15,9 @@ Public Class SearchTests
         End Get
     End Property
 
-    Private Shared Function NewSearch(Provider As String) As Search
+    Private Shared Function NewSearch(Site As String) As Search
         Dim s As New Search
-        s.Provider = Provider
+        s.Provider = Site
         s.Age = 30
         s.Maximum = 100
         s.SizeMB = 0
@@ -57,10 +57,10 @@ Public Class SearchTests
     End Sub
 
     <Theory, MemberData(NameOf(Providers))>
-    Public Sub List_GivesTheGroupsOfTheSite(Provider As String)
-        Dim Groups() As String = NewSearch(Provider).List()
+    Public Sub List_GivesTheGroupsOfTheSite(Site As String)
+        Dim Groups() As String = NewSearch(Site).List()
 
-        If Provider = "Yabse" OrElse Provider = "NzbPortal" Then
+        If Site = "Yabse" OrElse Site = "NzbPortal" Then
             Assert.Empty(Groups)
         Else
             Assert.Equal({"alt.binaries.e-books", "alt.binaries.linux", "alt.binaries.multimedia.documentaries", "alt.binaries.sounds.mp3"}, Groups)
@@ -68,8 +68,8 @@ Public Class SearchTests
     End Sub
 
     <Theory, MemberData(NameOf(Providers))>
-    Public Sub Find_ReturnsTheMatchingPostsOfAllPages_AndDownloadsTheirNzb(Provider As String)
-        Dim s As Search = NewSearch(Provider)
+    Public Sub Find_ReturnsTheMatchingPostsOfAllPages_AndDownloadsTheirNzb(Site As String)
+        Dim s As Search = NewSearch(Site)
         Dim Found As List(Of Result) = Results(s.Find("Linux"))
 
         ' Six within 30 days: more than one page of four
@@ -85,7 +85,7 @@ Public Class SearchTests
         If (s.Current.Capability And Provider.Capabilities.ListPoster) <> 0 Then
             Assert.Equal("Penguin Poster <pp@ice.example>", Ubuntu.Poster)
         End If
-        If Provider <> "Yabse" Then
+        If Site <> "Yabse" Then
             Assert.Equal("alt.binaries.linux", Ubuntu.Newsgroup)
         End If
 
@@ -105,8 +105,8 @@ Public Class SearchTests
     End Sub
 
     <Theory, MemberData(NameOf(Providers))>
-    Public Sub Find_HonoursAgeMaximum_AndTheFiltersOfTheCapability(Provider As String)
-        Dim s As Search = NewSearch(Provider)
+    Public Sub Find_HonoursAgeMaximum_AndTheFiltersOfTheCapability(Site As String)
+        Dim s As Search = NewSearch(Site)
         Dim Can As Provider.Capabilities = s.Current.Capability
 
         s.Age = 7

@@ -122,6 +122,7 @@ Partial Public Class MainForm
         End With
         tsmNewsThreadsPause.Checked = Setting.Main.Other.Pause
         tsmViewThumbnails.Checked = Setting.Main.List.ThumbsVisible
+        tsmViewPathBar.Checked = True
 
         ViewList = New Lists() {Lists.Server, Lists.Account, Lists.Newsgroup, Lists.Search, Lists.NzbDownload, Lists.Queue, Lists.Library, Lists.File}
         Psl.Path = Setting.Main.Other.ManagerPath
@@ -662,7 +663,7 @@ Partial Public Class MainForm
         Row.Value("I") = If(File.Failed, Icons.Error, TypeList.Item(New Subject(File.Subject).Filename).Image)
         Row.Value("Subject") = File.Subject
         Row.Value("Poster") = File.Poster
-        Row.Value("Newsgroups") = File.Newsgroups
+        Row.Value("Newsgroups") = String.Join(", ", File.Newsgroups.ToArray)
     End Sub
 
     ''' <summary>
@@ -856,6 +857,46 @@ Partial Public Class MainForm
         End Select
         Return False
     End Function
+
+    Private Sub Manager_ArticleReceived(ByVal sender As Manager, ByVal Job As Manager.JobItem) Handles Manager.ArticleReceived
+        MessageSave(Job)
+    End Sub
+
+    ''' <summary>
+    ''' Keeps a failed article in the saved queue with its result and repaints what the job changed.
+    ''' </summary>
+    Private Sub Manager_JobCompleted(ByVal sender As Manager, ByVal Job As Manager.JobItem) Handles Manager.JobCompleted
+        If Job.Command = Manager.JobItem.Commands.Article AndAlso Job.Result <> Nntp.Results.Article Then
+            QueueResult(Job.Tag.Id, Job.Result)
+            If Job Is Browsing.Job Then tslBrowser.Text = Strings.Result(Job.Result)
+        End If
+        If View = Views.Queue Then
+            Dim Row As FastGrid.Row = Fgr.FindFirst(Job.Index + 1, "Id")
+            If Row IsNot Nothing Then QueueProgress(Job, Row, False)
+        ElseIf Job.Command <> Manager.JobItem.Commands.Article AndAlso (List = Lists.Newsgroup OrElse List = Lists.Server OrElse List = Lists.Account) Then
+            tsmViewRefresh.PerformClick()
+        End If
+    End Sub
+
+    Private Sub FileProcessor_ItemDone(ByVal sender As FileProcessor, ByVal Item As FileProcessor.Item) Handles FileProcessor.ItemDone
+        tslFileProcessor.Text = Strings.Count(FileProcessor.Count)
+        If List <> Lists.File Then Exit Sub
+        For Each Row As FastGrid.Row In Fgr.Rows
+            If CStr(Row.Tag) = Item.File1 Then
+                If Item.Command = FileProcessor.Commands.Copy Then
+                    Row.ForeColor = Setting.Options.Appearance.Colors.NormalItems
+                Else
+                    Row.Remove()
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub FileProcessor_Completed(ByVal sender As FileProcessor, ByVal Cancelled As Boolean) Handles FileProcessor.Completed
+        tslFileProcessor.Text = Strings.Count(FileProcessor.Count)
+        If View = Views.Manager Then tsmViewRefresh.PerformClick()
+    End Sub
 
 #End Region
 

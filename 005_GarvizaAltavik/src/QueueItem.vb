@@ -85,7 +85,6 @@ Return _Subject
 End Get
 Set(ByVal Value As String)
 _Subject = Value
-Parent.Modified = True
 End Set
 End Property
 

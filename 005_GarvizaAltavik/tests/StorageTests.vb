@@ -259,6 +259,7 @@ Public Class StorageTests
 
             DB.Server.Add("127.0.0.1").Port = Port
             Setting.Options.Behavior.DownloadFolder = Folder & "-down"
+            Directory.CreateDirectory(Setting.Options.Behavior.DownloadFolder)
             Dim Nzb = DB.Nzb.Add("Data", New Garviza.Nzb.File(NzbXml("data.bin", Ids) & NzbXml("lost.bin", "missing@x")))
             Nzb.Start("127.0.0.1")
             Dim Until = Now.AddSeconds(30)
