@@ -390,6 +390,8 @@ Public Class FastGrid
     Private _Pressed As Column
     Private _Sizing As Column
     Private _SizingStart As Integer
+    ' Whether the last press was on a row; only then is a double click passed on.
+    Private _OnRow As Boolean
     Private _ShowV, _ShowH As Boolean
     Private WithEvents vsbRows As New VBar
     Private WithEvents hsbColumns As New HBar
@@ -811,6 +813,7 @@ Public Class FastGrid
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseDown(e)
         Focus()
+        _OnRow = False
         If e.Y < ViewRectangle.Top + _RowHeight Then
             _Sizing = ColumnAt(e.X, True)
             If _Sizing IsNot Nothing Then _SizingStart = _Sizing.Width - e.X Else _Pressed = ColumnAt(e.X, False)
@@ -818,6 +821,7 @@ Public Class FastGrid
         End If
         Dim Index As Integer = RowAt(e.Y)
         If Index < 0 Then Return
+        _OnRow = True
         Dim R As Row = _Rows(Index)
         If _Multiselect AndAlso ModifierKeys = Keys.Control Then
             R.Selected = Not R.Selected
@@ -826,6 +830,11 @@ Public Class FastGrid
         Else
             MoveTo(Index, (ModifierKeys And Keys.Shift) = Keys.Shift, e.Button = MouseButtons.Right AndAlso R.Selected)
         End If
+    End Sub
+
+    ''' <summary>A double click on a header or below the rows does not reach the form.</summary>
+    Protected Overrides Sub OnDoubleClick(ByVal e As System.EventArgs)
+        If _OnRow Then MyBase.OnDoubleClick(e)
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)

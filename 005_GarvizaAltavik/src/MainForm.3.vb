@@ -29,7 +29,7 @@ Partial Public Class MainForm
 
 #Region "     Edit Menu Strip"
 
-  Private Sub tsmEditAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub tsmEditAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditAdd.Click, tsbAdd.Click
     Dim Server As ServerForm
     Dim Account As AccountForm
     Dim File As FileselectForm
@@ -127,7 +127,7 @@ Partial Public Class MainForm
 
   End Sub
 
-  Private Sub tsmEditSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub tsmEditSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditSet.Click, tsbSet.Click
     ' With no selection, nothing happens.
     If fgr.SelectedRows.Count = 0 Then
     Else
@@ -206,7 +206,7 @@ Partial Public Class MainForm
 
   End Sub
 
-  Private Sub tsmEditDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub tsmEditDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditDelete.Click, tsbDelete.Click
     Dim Index As Integer
     Dim Str As String
     Dim Cnt As Integer
@@ -434,17 +434,17 @@ Partial Public Class MainForm
 
   End Sub
 
-  Private Sub tsmEditCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub tsmEditCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditCut.Click
     Help.Browse("editcut")
     Garviza.Altavik.Clip.Cut()
   End Sub
 
-  Private Sub tsmEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub tsmEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditCopy.Click
     Help.Browse("editcopy")
     Garviza.Altavik.Clip.Copy()
   End Sub
 
-  Private Sub tsmEditPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub tsmEditPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditPaste.Click
     Help.Browse("editpaste")
     Garviza.Altavik.Clip.Paste()
     ' The list is refreshed so that pasted items show up.

@@ -61,12 +61,15 @@ Public Class NewsServer
 End Class
 
 ''' <summary>
-''' A stand-in for the window thread: what is posted to it runs when the test pumps.
+''' A stand-in for the window thread: what is posted to it runs when the test pumps. Dispose puts
+''' the thread's own context back.
 ''' </summary>
 Public Class Pump
     Inherits SynchronizationContext
+    Implements IDisposable
 
     Private Queue As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private Previous As SynchronizationContext = SynchronizationContext.Current
 
     Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
         Queue.Add(Sub() d(state))
@@ -98,6 +101,10 @@ Public Class Pump
         SynchronizationContext.SetSynchronizationContext(p)
         Return p
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SynchronizationContext.SetSynchronizationContext(Previous)
+    End Sub
 End Class
 
 Public Class NntpTests
@@ -119,40 +126,41 @@ Public Class NntpTests
     ''' </summary>
     <Fact>
     Public Sub CommandsChainFromTheCompletedHandler()
-        Dim pump As Pump = Pump.Install()
-        Using server As New NewsServer("--user joe --password secret")
-            server.PostFile(Path.Combine(NewsServer.Stubs, "newsserver.py"), 4000, "--user joe --password secret")
-            Dim nntp As New Nntp
-            Dim log As New Recorder
-            Dim headDate As Date, groupCount, listCount As Integer
-            AddHandler nntp.Completed,
-                Sub(sender As Nntp, Result As Nntp.Results, Message As String)
-                    log.Add(sender, Result, Message)
-                    Select Case Result
-                        Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
-                        Case Nntp.Results.GroupSelected
-                            groupCount = sender.GroupData.Count
-                            sender.Article(sender.GroupData.First, Nntp.Segments.Head)
-                        Case Nntp.Results.Head
-                            headDate = New Message(sender.ArticleData.Items).Headers.Date
-                            sender.List()
-                        Case Nntp.Results.List
-                            listCount = sender.ListData.Count
-                            sender.Date()
-                        Case Nntp.Results.Date : sender.Disconnect()
-                    End Select
-                End Sub
-            nntp.Connect("127.0.0.1", server.Port, "joe", "secret")
-            pump.Run(Function() nntp.State = Nntp.States.Disconnected AndAlso log.Results.Count = 6)
+        Using pump As Pump = Pump.Install()
+            Using server As New NewsServer("--user joe --password secret")
+                server.PostFile(Path.Combine(NewsServer.Stubs, "newsserver.py"), 4000, "--user joe --password secret")
+                Dim nntp As New Nntp
+                Dim log As New Recorder
+                Dim headDate As Date, groupCount, listCount As Integer
+                AddHandler nntp.Completed,
+                    Sub(sender As Nntp, Result As Nntp.Results, Message As String)
+                        log.Add(sender, Result, Message)
+                        Select Case Result
+                            Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
+                            Case Nntp.Results.GroupSelected
+                                groupCount = sender.GroupData.Count
+                                sender.Article(sender.GroupData.First, Nntp.Segments.Head)
+                            Case Nntp.Results.Head
+                                headDate = New Message(sender.ArticleData.Items).Headers.Date
+                                sender.List()
+                            Case Nntp.Results.List
+                                listCount = sender.ListData.Count
+                                sender.Date()
+                            Case Nntp.Results.Date : sender.Disconnect()
+                        End Select
+                    End Sub
+                nntp.Connect("127.0.0.1", server.Port, "joe", "secret")
+                pump.Run(Function() nntp.State = Nntp.States.Disconnected AndAlso log.Results.Count = 6)
 
-            Assert.Equal(New Nntp.Results() {Nntp.Results.Posting, Nntp.Results.GroupSelected, Nntp.Results.Head, Nntp.Results.List, Nntp.Results.Date, Nntp.Results.Closing}, log.Results.ToArray)
-            Assert.All(log.Threads, Sub(id) Assert.Equal(Thread.CurrentThread.ManagedThreadId, id))
-            Assert.Equal(Nntp.States.Disconnected, log.States(5))
-            Assert.True(groupCount >= 2)
-            Assert.Equal(2, listCount)
-            Assert.InRange((Now - headDate).TotalMinutes, -1, 5)
-            Assert.InRange((Date.UtcNow - nntp.DateData).TotalMinutes, -1, 1)
-            Assert.True(nntp.ConnectData.Received > 0)
+                Assert.Equal(New Nntp.Results() {Nntp.Results.Posting, Nntp.Results.GroupSelected, Nntp.Results.Head, Nntp.Results.List, Nntp.Results.Date, Nntp.Results.Closing}, log.Results.ToArray)
+                Assert.All(log.Threads, Sub(id) Assert.Equal(Thread.CurrentThread.ManagedThreadId, id))
+                Assert.Equal(Nntp.States.Disconnected, log.States(5))
+                Assert.True(groupCount >= 2)
+                Assert.Equal(2, listCount)
+                Assert.InRange((Now - headDate).TotalMinutes, -1, 5)
+                Assert.InRange((Date.UtcNow - nntp.DateData).TotalMinutes, -1, 1)
+                Assert.True(nntp.ConnectData.Received > 0)
+            End Using
         End Using
     End Sub
 
@@ -161,48 +169,51 @@ Public Class NntpTests
     ''' </summary>
     <Fact>
     Public Sub LoginIsAskedForAndAWrongPasswordRefused()
-        Dim pump As Pump = Pump.Install()
-        Using server As New NewsServer("--user joe --password secret")
-            Dim anonymous As New Nntp, wrong As New Nntp
-            Dim log1 As New Recorder, log2 As New Recorder
-            AddHandler anonymous.Completed,
-                Sub(sender As Nntp, Result As Nntp.Results, Message As String)
-                    log1.Add(sender, Result, Message)
-                    If Result = Nntp.Results.Posting Then sender.Group("alt.test")
-                End Sub
-            AddHandler wrong.Completed, AddressOf log2.Add
-            anonymous.Connect("127.0.0.1", server.Port)
-            wrong.Connect("127.0.0.1", server.Port, "joe", "guess")
-            pump.Run(Function() log1.Results.Count = 2 AndAlso log2.Results.Count = 1)
-            Assert.Equal(Nntp.Results.AuthOriginal, log1.Results(1))
-            Assert.Equal(Nntp.Results.AuthOriginalRejected, log2.Results(0))
+        Using pump As Pump = Pump.Install()
+            Using server As New NewsServer("--user joe --password secret")
+                Dim anonymous As New Nntp, wrong As New Nntp
+                Dim log1 As New Recorder, log2 As New Recorder
+                AddHandler anonymous.Completed,
+                    Sub(sender As Nntp, Result As Nntp.Results, Message As String)
+                        log1.Add(sender, Result, Message)
+                        If Result = Nntp.Results.Posting Then sender.Group("alt.test")
+                    End Sub
+                AddHandler wrong.Completed, AddressOf log2.Add
+                anonymous.Connect("127.0.0.1", server.Port)
+                wrong.Connect("127.0.0.1", server.Port, "joe", "guess")
+                pump.Run(Function() log1.Results.Count = 2 AndAlso log2.Results.Count = 1)
+                Assert.Equal(Nntp.Results.AuthOriginal, log1.Results(1))
+                Assert.Equal(Nntp.Results.AuthOriginalRejected, log2.Results(0))
+            End Using
         End Using
     End Sub
 
     <Fact>
     Public Sub AClosedPortIsAConnectionFailure()
-        Dim pump As Pump = Pump.Install()
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
-        Dim nntp As New Nntp, log As New Recorder
-        AddHandler nntp.Completed, AddressOf log.Add
-        nntp.Connect("127.0.0.1", port)
-        pump.Run(Function() log.Results.Count = 1)
-        Assert.Equal(Nntp.Results.ConnectionFailure1, log.Results(0))
-        Assert.Equal(Nntp.States.Disconnected, nntp.State)
+        Using pump As Pump = Pump.Install()
+            Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            listener.Start()
+            Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+            listener.Stop()
+            Dim nntp As New Nntp, log As New Recorder
+            AddHandler nntp.Completed, AddressOf log.Add
+            nntp.Connect("127.0.0.1", port)
+            pump.Run(Function() log.Results.Count = 1)
+            Assert.Equal(Nntp.Results.ConnectionFailure1, log.Results(0))
+            Assert.Equal(Nntp.States.Disconnected, nntp.State)
+        End Using
     End Sub
 
     <Fact>
     Public Sub ConnectTestCountsTheConnectionsTheServerAccepts()
-        Dim pump As Pump = Pump.Install()
-        Using server As New NewsServer("--max-connections 3 --user joe --password secret")
-            Dim count As Integer = -1
-            Dim test As New ConnectTest("127.0.0.1", server.Port, "joe", "secret", 8)
-            AddHandler test.Completed, Sub(sender As ConnectTest, e As ConnectTest.EventArgs) count = e.Count
-            pump.Run(Function() count >= 0)
-            Assert.Equal(3, count)
+        Using pump As Pump = Pump.Install()
+            Using server As New NewsServer("--max-connections 3 --user joe --password secret")
+                Dim count As Integer = -1
+                Dim test As New ConnectTest("127.0.0.1", server.Port, "joe", "secret", 8)
+                AddHandler test.Completed, Sub(sender As ConnectTest, e As ConnectTest.EventArgs) count = e.Count
+                pump.Run(Function() count >= 0)
+                Assert.Equal(3, count)
+            End Using
         End Using
     End Sub
 
@@ -216,41 +227,42 @@ Public Class MessageTests
     ''' </summary>
     <Fact>
     Public Sub MultipartYencDecodesIntoTheOriginalFile()
-        Dim pump As Pump = Pump.Install()
-        Dim original(49999) As Byte
-        Call New Random(8).NextBytes(original)
-        Dim source As String = Path.GetTempFileName(), target As String = Path.GetTempFileName()
-        File.WriteAllBytes(source, original)
-        Using server As New NewsServer("")
-            server.PostFile(source, 20000, "")
-            Dim nntp As New Nntp, messages As New List(Of Message)
-            AddHandler nntp.Completed,
-                Sub(sender As Nntp, Result As Nntp.Results, Text As String)
-                    Select Case Result
-                        Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
-                        Case Nntp.Results.GroupSelected : sender.Article(sender.GroupData.First, Nntp.Segments.Article)
-                        Case Nntp.Results.Article
-                            messages.Add(New Message(sender.ArticleData.Items))
-                            If messages.Count < 3 Then sender.Article(sender.ArticleData.Number + 1, Nntp.Segments.Article)
-                    End Select
-                End Sub
-            nntp.Connect("127.0.0.1", server.Port)
-            pump.Run(Function() messages.Count = 3)
+        Using pump As Pump = Pump.Install()
+            Dim original(49999) As Byte
+            Call New Random(8).NextBytes(original)
+            Dim source As String = Path.GetTempFileName(), target As String = Path.GetTempFileName()
+            File.WriteAllBytes(source, original)
+            Using server As New NewsServer("")
+                server.PostFile(source, 20000, "")
+                Dim nntp As New Nntp, messages As New List(Of Message)
+                AddHandler nntp.Completed,
+                    Sub(sender As Nntp, Result As Nntp.Results, Text As String)
+                        Select Case Result
+                            Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
+                            Case Nntp.Results.GroupSelected : sender.Article(sender.GroupData.First, Nntp.Segments.Article)
+                            Case Nntp.Results.Article
+                                messages.Add(New Message(sender.ArticleData.Items))
+                                If messages.Count < 3 Then sender.Article(sender.ArticleData.Number + 1, Nntp.Segments.Article)
+                        End Select
+                    End Sub
+                nntp.Connect("127.0.0.1", server.Port)
+                pump.Run(Function() messages.Count = 3)
+                File.Delete(target)
+                For i As Integer = 0 To 2
+                    Dim m As Message = messages(i)
+                    Assert.Equal(i + 1, m.Part)
+                    Assert.Equal(3, m.Parts)
+                    Assert.Equal(Message.Formats.yEnc, m.Format)
+                    Assert.Equal(50000L, m.Size)
+                    Assert.Equal(Path.GetFileName(source), m.Bodies(0).Name)
+                    Assert.Equal(Message.BodyItem.Errors.None, m.Bodies(0).Error)
+                    m.Bodies(0).ToFile(target, Message.BodyItem.FileModes.Append)
+                Next
+                Assert.Equal(original, File.ReadAllBytes(target))
+            End Using
+            File.Delete(source)
             File.Delete(target)
-            For i As Integer = 0 To 2
-                Dim m As Message = messages(i)
-                Assert.Equal(i + 1, m.Part)
-                Assert.Equal(3, m.Parts)
-                Assert.Equal(Message.Formats.yEnc, m.Format)
-                Assert.Equal(50000L, m.Size)
-                Assert.Equal(Path.GetFileName(source), m.Bodies(0).Name)
-                Assert.Equal(Message.BodyItem.Errors.None, m.Bodies(0).Error)
-                m.Bodies(0).ToFile(target, Message.BodyItem.FileModes.Append)
-            Next
-            Assert.Equal(original, File.ReadAllBytes(target))
         End Using
-        File.Delete(source)
-        File.Delete(target)
     End Sub
 
     Private Shared Function Lines(ByVal Text As String) As List(Of String)
@@ -291,6 +303,121 @@ Public Class MessageTests
         Assert.Equal("Bye", m.Bodies(2).ToString)
         Assert.Equal("Joe", m.Headers.Author.Name)
         Assert.Equal(New DateTimeOffset(2026, 12, 16, 0, 22, 47, TimeSpan.Zero).LocalDateTime, m.Headers.Date)
+    End Sub
+
+End Class
+
+<Collection("Database")>
+Public Class ManagerTests
+
+    Private Shared Function Queue(ByVal Manager As Manager, ByVal Pump As Pump, ByVal Command As Manager.JobItem.Commands, ByVal Tag As JobTag) As Manager.JobItem
+        Dim job As Manager.JobItem = Manager.Jobs.Add(Command, Garviza.Common.Priorities.Normal, Tag)
+        Pump.Run(Function() job.State = Manager.JobItem.States.Done)
+        Return job
+    End Function
+
+    ''' <summary>
+    ''' The news jobs against the stand-in, with a login: LIST fills the newsgroups, GROUP counts,
+    ''' XOVER files a three-part post as one article, an Article job fetches its parts in order and
+    ''' they decode into the original file, and a POST comes back with the next XOVER.
+    ''' </summary>
+    <Fact>
+    Public Sub JobsFillTheDatabaseDownloadAndPost()
+        Using pump As Pump = Pump.Install()
+            Folders.Application = Path.Combine(Path.GetTempPath(), "altavik-manager-" & Guid.NewGuid.ToString("N"))
+            DB.Load()
+            Dim original(59999) As Byte
+            Call New Random(5).NextBytes(original)
+            Dim source As String = Path.Combine(Folders.Application, "holiday.bin"), target As String = Path.Combine(Folders.Application, "decoded.bin")
+            File.WriteAllBytes(source, original)
+            Using server As New NewsServer("--user joe --password secret")
+                server.PostFile(source, 25000, "--user joe --password secret")
+                Dim item As ServerItem = DB.Server.Add("127.0.0.1")
+                item.Port = server.Port
+                item.Accounts = New String() {"joe"}
+                With DB.Account.Add("joe")
+                    .Username = "joe"
+                    .Password = "secret"
+                End With
+                Dim manager As New Manager
+                manager.Servers.Add(item)
+                manager.Threads.Maximum = 2
+                manager.Threads.Start()
+
+                Dim job As Manager.JobItem = Queue(manager, pump, Manager.JobItem.Commands.List, New JobTag)
+                Assert.Equal(Nntp.Results.None, job.Result)
+                Assert.Equal(3, DB.Newsgroup("alt.binaries.test").Count)
+                Assert.NotNull(DB.Newsgroup("alt.test"))
+
+                Dim group As ServergroupItem = DB.Servergroup.Add("127.0.0.1", "alt.binaries.test")
+                Queue(manager, pump, Manager.JobItem.Commands.Group, New JobTag With {.Servergroup = group.Id})
+                Assert.Equal(3, group.Last)
+                Assert.Equal(3, group.Remote)
+
+                Queue(manager, pump, Manager.JobItem.Commands.Xover, New JobTag With {.Servergroup = group.Id})
+                Assert.Equal(0, group.Remote)
+                Dim articles As ArticleList = DB.Articles.Open("alt.binaries.test")
+                Assert.Equal(1, articles.Count)
+                Dim article As ArticleItem = Nothing
+                For Each article In articles
+                Next
+                Assert.Equal(3, article.Parts)
+                Assert.Equal("Poster", article.Name)
+                Assert.Equal("holiday.bin", article.Subject.Filename)
+                Assert.InRange(article.Size, 60000L, 70000L)
+                Assert.InRange((Now - article.Issue).TotalMinutes, -1, 5)
+                Assert.Equal(12, article.Source.ToArray.Length)
+
+                ' What MainForm.MessageSave does with each part, in short.
+                AddHandler manager.ArticleReceived,
+                    Sub(sender As Manager, received As Manager.JobItem)
+                        Dim m As New Message(received.Connection.Nntp.ArticleData.Items)
+                        Assert.Equal(received.Tag.Part, m.Part)
+                        m.Bodies(0).ToFile(target, Message.BodyItem.FileModes.Append)
+                    End Sub
+                job = Queue(manager, pump, Manager.JobItem.Commands.Article, New JobTag With {.Id = article.Id, .Source = article.Source, .Size = article.Size})
+                Assert.Equal(Nntp.Results.Article, job.Result)
+                Assert.Equal(original, File.ReadAllBytes(target))
+                Assert.True(job.Received >= 60000)
+                Assert.Equal(0, CInt(item.Tries))
+
+                Dim post As New List(Of String)(New String() {"From: Joe <joe@example.invalid>", "Newsgroups: alt.binaries.test", "Subject: hello there", "", ".a line with a dot", "bye"})
+                job = Queue(manager, pump, Manager.JobItem.Commands.Post, New JobTag With {.Lines = post})
+                Assert.Equal(Nntp.Results.None, job.Result)
+                Queue(manager, pump, Manager.JobItem.Commands.Xover, New JobTag With {.Servergroup = group.Id})
+                Assert.Equal(2, articles.Count)
+                DB.Articles.Close("alt.binaries.test")
+                Assert.Equal(0, manager.Jobs.Pending)
+            End Using
+            Directory.Delete(Folders.Application, True)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A wrong password fails the job and marks the account failed, so the next job does not
+    ''' try it again within its retry time.
+    ''' </summary>
+    <Fact>
+    Public Sub AWrongPasswordFailsTheAccount()
+        Using pump As Pump = Pump.Install()
+            Folders.Application = Path.Combine(Path.GetTempPath(), "altavik-manager-" & Guid.NewGuid.ToString("N"))
+            DB.Load()
+            Using server As New NewsServer("--user joe --password secret")
+                Dim item As ServerItem = DB.Server.Add("127.0.0.1")
+                item.Port = server.Port
+                item.Accounts = New String() {"bad"}
+                Dim account As AccountItem = DB.Account.Add("bad")
+                account.Username = "joe"
+                account.Password = "guess"
+                Dim manager As New Manager
+                manager.Servers.Add(item)
+                manager.Threads.Start()
+                Assert.Equal(Nntp.Results.AuthOriginalRejected, Queue(manager, pump, Manager.JobItem.Commands.List, New JobTag).Result)
+                Assert.True(account.IsFailed)
+                Assert.Equal(Nntp.Results.NotConnected, Queue(manager, pump, Manager.JobItem.Commands.List, New JobTag).Result)
+            End Using
+            Directory.Delete(Folders.Application, True)
+        End Using
     End Sub
 
 End Class
