@@ -24,9 +24,10 @@ Public Class TypeBox
     ''' The text Value was last shown as. While Text still equals it, Value returns the stored
     ''' value unchanged (numbers keep their decimals).
     ''' </summary>
-    Private _Shown As String = String.Empty
+    Private _ShownText As String = String.Empty
     Private _Edited As Boolean
     Private Setting As Boolean
+    Private WasShown As Boolean
 
     <DefaultValue(False)>
     Public Property AutoSelect As Boolean
@@ -54,7 +55,8 @@ Public Class TypeBox
     End Property
 
     ''' <summary>
-    ''' True once the user has changed the text since Value was last set by code.
+    ''' True once the text has changed after the box was first shown, by typing or by code (a
+    ''' value picked in a dialog). What the designer and the form's Load put in does not count.
     ''' </summary>
     <Browsable(False)>
     Public ReadOnly Property Edited As Boolean
@@ -69,16 +71,16 @@ Public Class TypeBox
     ''' </summary>
     Public Property Value As Object
         Get
-            If Text = _Shown AndAlso _Value IsNot Nothing Then Return _Value
+            If Text = _ShownText AndAlso _Value IsNot Nothing Then Return _Value
             Return Parse(Text)
         End Get
         Set(ByVal value As Object)
             _Value = value
-            _Shown = Format(value)
+            _ShownText = Format(value)
+            If WasShown AndAlso _ShownText <> Text Then _Edited = True
             Setting = True
-            Text = _Shown
+            Text = _ShownText
             Setting = False
-            _Edited = False
         End Set
     End Property
 
@@ -125,8 +127,13 @@ Public Class TypeBox
     End Function
 
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-        If Not Setting AndAlso Focused Then _Edited = True
+        If Not Setting AndAlso WasShown Then _Edited = True
         MyBase.OnTextChanged(e)
+    End Sub
+
+    Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+        If Visible Then WasShown = True
+        MyBase.OnVisibleChanged(e)
     End Sub
 
     Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
@@ -146,13 +153,7 @@ Public Class TypeBox
 
     Protected Overrides Sub OnLeave(ByVal e As EventArgs)
         ' The user's text is shown in the box's own format once it is left.
-        If _Edited Then
-            Dim v As Object = Parse(Text)
-            If _Type = Types.String Then v = If(AutoTrim, Text.Trim, Text)
-            Dim edited As Boolean = _Edited
-            Value = v
-            _Edited = edited
-        End If
+        If _Edited Then Value = Parse(Text)
         MyBase.OnLeave(e)
     End Sub
 

@@ -62,8 +62,15 @@ Public Class ControlsTests
             For i As Integer = 1 To 100
                 sb.Add(i)
             Next
+            tb.Value = "filled on load"
             f.Show()
             Application.DoEvents()
+            ' What was put in before the window showed is no edit; a later change is.
+            Assert.False(tb.Edited)
+            tb.Value = "filled on load"
+            Assert.False(tb.Edited)
+            tb.Value = "picked in a dialog"
+            Assert.True(tb.Edited)
             eb.Text = "words"
             For Each c As Control In {sc, ps, eb, tb, sb}
                 Using bmp As New Bitmap(c.Width, c.Height)

@@ -224,7 +224,7 @@ Partial Class AccountForm
         '
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(440, 274)
+        Me.ClientSize = New System.Drawing.Size(440, 294)
         Me.Controls.Add(Me.tlpAccount)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)

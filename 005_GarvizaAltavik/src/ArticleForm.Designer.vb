@@ -186,7 +186,7 @@ Partial Class ArticleForm
         '
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(440, 244)
+        Me.ClientSize = New System.Drawing.Size(440, 264)
         Me.Controls.Add(Me.tlpArticle)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)

@@ -55,7 +55,8 @@ Public Class Clip
             If Flags = Files.CopyMoveFlags.Cancel Then Exit For
         Next
         fp.CloseAndDispose()
-        ' Items is not cleared, so the same selection can be pasted again.
+        ' A copied selection can be pasted again; moved paths are gone, so the clip is emptied.
+        If Mode = Modes.Move Then Items.Clear()
         Files.ShowError(ErrorCount)
     End Sub
 

@@ -230,7 +230,7 @@ Public Class CompletenessForm : Inherits MyForm
 
         ' Shows the name of the lowest part in the range.
         enbSeries.Text = Series.Filename(Minimum)
-        enbSeries.Image = TypeList(R).Image
+        enbSeries.Image = TypeList.Item(R).Image
         labAvailableCount.Text = AvailableCount.ToString
         labMissingCount.Text = MissingCount.ToString
         labRepairCount.Text = RepairCount.ToString
@@ -256,7 +256,7 @@ Public Class CompletenessForm : Inherits MyForm
                     ElseIf A.Size > Available(Index).Size Then
                         Available(Index) = A
                     End If
-                ElseIf TypeList(A.Subject.Filename).Type = TypeList.Types.Repair AndAlso A.Subject.Filename.StartsWith(Basename, StringComparison.OrdinalIgnoreCase) Then
+                ElseIf TypeList.Item(A.Subject.Filename).Type = TypeList.Types.Repair AndAlso A.Subject.Filename.StartsWith(Basename, StringComparison.OrdinalIgnoreCase) Then
                     If Not Repair.ContainsKey(A.Subject.Filename) Then
                         Repair.Add(A.Subject.Filename, A)
                     ElseIf A.Size > Repair(A.Subject.Filename).Size Then
@@ -318,7 +318,7 @@ Public Class CompletenessForm : Inherits MyForm
                 Dim Index As Integer = Series(File.Name)
                 If Index > -1 Then
                     Available.Add(Index, File)
-                ElseIf TypeList(File.Extension).Type = TypeList.Types.Repair AndAlso File.Name.StartsWith(Basename, StringComparison.OrdinalIgnoreCase) Then
+                ElseIf TypeList.Item(File.Extension).Type = TypeList.Types.Repair AndAlso File.Name.StartsWith(Basename, StringComparison.OrdinalIgnoreCase) Then
                     Repair.Add(File.Name, File)
                 End If
             End If
@@ -429,8 +429,7 @@ Public Class CompletenessForm : Inherits MyForm
     ''' Finds the smallest part and the largest and stores both in Minimum and Maximum.
     ''' </summary>
     Private Sub SetMinimum()
-        ' Only widens the range. With no parts found, Minimum and Maximum keep their start values
-        ' and the range is empty.
+        ' Only widens the range. With no parts found, the range is empty from 0.
         Dim i As Integer
         For Each i In Available.Keys
             If i < Minimum Then
@@ -440,6 +439,7 @@ Public Class CompletenessForm : Inherits MyForm
                 Maximum = i
             End If
         Next i
+        If Available.Count = 0 Then Minimum = 0 : Maximum = -1
     End Sub
 
     ''' <summary>

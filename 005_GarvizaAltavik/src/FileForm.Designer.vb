@@ -157,7 +157,7 @@ Partial Class FileForm
         '
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(440, 244)
+        Me.ClientSize = New System.Drawing.Size(440, 264)
         Me.Controls.Add(Me.tlpFile)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)

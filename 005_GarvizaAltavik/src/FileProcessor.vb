@@ -41,7 +41,7 @@ Public Class FileProcessor
         item.Command = Commands.Copy
         item.File1 = Source
         item.File2 = Destination
-        Items.Add(item)
+        SyncLock Items : Items.Add(item) : End SyncLock
         If Not Bw.IsBusy Then Bw.RunWorkerAsync()
     End Sub
 
@@ -50,7 +50,7 @@ Public Class FileProcessor
         item.Command = Commands.Move
         item.File1 = Source
         item.File2 = Destination
-        Items.Add(item)
+        SyncLock Items : Items.Add(item) : End SyncLock
         If Not Bw.IsBusy Then Bw.RunWorkerAsync()
     End Sub
 
@@ -58,7 +58,7 @@ Public Class FileProcessor
         Dim item As Item
         item.Command = Commands.Delete
         item.File1 = Filename
-        Items.Add(item)
+        SyncLock Items : Items.Add(item) : End SyncLock
         If Not Bw.IsBusy Then Bw.RunWorkerAsync()
     End Sub
 
@@ -68,10 +68,10 @@ Public Class FileProcessor
 
     Private Sub Bw_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles Bw.DoWork
         Dim item As Item
-        While Items.Count > 0
+        While Count() > 0
             ' The job stays in Items until it is done, so Involved still reports the running
             ' job.
-            item = Items.Item(0)
+            SyncLock Items : item = Items.Item(0) : End SyncLock
             Select Case item.Command
                 Case Commands.Move
                     Files.CopyMove(item.File1, item.File2, True, , , , True)
@@ -83,12 +83,12 @@ Public Class FileProcessor
             ' The item is removed before it is reported. BackgroundWorker raises
             ' ProgressChanged on the starting thread's synchronization context, such as the
             ' Windows Forms UI thread.
-            Items.RemoveAt(0)
+            SyncLock Items : Items.RemoveAt(0) : End SyncLock
             Bw.ReportProgress(0, item)
             ' Cancellation is checked only between jobs, so the current job always finishes.
             ' Result is set only when waiting jobs are dropped.
-            If Bw.CancellationPending AndAlso Items.Count > 0 Then
-                Items.Clear()
+            If Bw.CancellationPending AndAlso Count() > 0 Then
+                SyncLock Items : Items.Clear() : End SyncLock
                 e.Result = True
             End If
         End While
@@ -99,21 +99,25 @@ Public Class FileProcessor
     End Sub
 
     Private Sub Bw_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles Bw.RunWorkerCompleted
+        ' A job added after the worker's last look at the list starts it again.
+        If Count() > 0 Then Bw.RunWorkerAsync() : Exit Sub
         ' A Result that was never set converts to False.
         RaiseEvent Completed(Me, e.Result)
     End Sub
 
     Public Function Count() As Integer
-        Return Items.Count
+        SyncLock Items : Return Items.Count : End SyncLock
     End Function
 
     ''' <summary>
     ''' Only source paths are compared, by prefix. Destinations are not checked.
     ''' </summary>
     Public Function Involved(ByVal Filename As String) As Boolean
-        For Each i As Item In Items
-            If Filename.StartsWith(i.File1) Then Return True
-        Next
+        SyncLock Items
+            For Each i As Item In Items
+                If Filename.StartsWith(i.File1) Then Return True
+            Next
+        End SyncLock
         Return False
     End Function
 

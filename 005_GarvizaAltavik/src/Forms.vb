@@ -35,7 +35,7 @@ Public Class RulesShowForm
       For Each Article In Articles
         If Rules.Check(Article, NewsgroupName, Action) Then
           With Fgr.Rows.Add
-            .Value("T") = TypeList(Article.Subject.Filename).Image
+            .Value("T") = TypeList.Item(Article.Subject.Filename).Image
             .Value("Subject") = Article.Subject.Text
             .Value("Size") = KB(Article.Size)
             .Value("Date") = Article.Issue

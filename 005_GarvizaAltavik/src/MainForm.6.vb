@@ -367,6 +367,9 @@ Partial Public Class MainForm
         End If
 
         Cursor = Cursors.WaitCursor
+        Static RowHeight As Integer = Fgr.RowHeight
+        Dim Thumbnails As Boolean = tsmViewThumbnails.Checked AndAlso (List = Lists.File OrElse List = Lists.Library)
+        Fgr.RowHeight = If(Thumbnails, Thumbs.Size.Height + 4, RowHeight)
         Fgr.Rows.Clear()
         Fgr.Columns.Clear()
         tsmViewOrderBy.DropDownItems.Clear()
@@ -434,12 +437,12 @@ Partial Public Class MainForm
                 AddColumn("Started", FastGrid.Types.Date).Format = Formats.DateTime
                 AddColumn("Ended", FastGrid.Types.Date).Format = Formats.DateTime
             Case Lists.Library
-                AddColumn("I", FastGrid.Types.Image, 24)
+                AddColumn("I", FastGrid.Types.Image, If(Thumbnails, Thumbs.Size.Width + 4, 24))
                 AddColumn("File", FastGrid.Types.Text, 300)
                 AddColumn("Folder", FastGrid.Types.Text, 200)
                 AddColumn("Volume", FastGrid.Types.Text)
             Case Lists.File
-                AddColumn("I", FastGrid.Types.Image, 24)
+                AddColumn("I", FastGrid.Types.Image, If(Thumbnails, Thumbs.Size.Width + 4, 24))
                 AddColumn("File", FastGrid.Types.Text, 300)
                 AddColumn("Size", FastGrid.Types.Number).Format = Formats.Size
                 AddColumn("Date", FastGrid.Types.Date).Format = Formats.DateTime
@@ -462,13 +465,23 @@ Partial Public Class MainForm
                     ListAccountItem(Fgr.Rows.Add, Account)
                 Next
             Case Lists.Newsgroup
-                For Each Name As String In DB.Newsgroup.Subscribed
+                ' With All, also the newsgroups of the servers' lists not subscribed yet.
+                Dim Subscribed As New List(Of String)(DB.Newsgroup.Subscribed)
+                For Each Name As String In Subscribed
                     If Crt.Exists AndAlso Not Crt.Match(Name) Then Continue For
-                    ListNewsgroupItem(Fgr.Rows.Add, Name)
+                    ListNewsgroupItem(Fgr.Rows.Add, Name, True)
                 Next
+                If All Then
+                    For Each Item As NewsgroupItem In DB.Newsgroup
+                        If Subscribed.Contains(Item.Name) OrElse (Crt.Exists AndAlso Not Crt.Match(Item.Name)) Then Continue For
+                        ListNewsgroupItem(Fgr.Rows.Add, Item.Name, False)
+                    Next
+                End If
             Case Lists.Group
                 ListGroups(All)
             Case Lists.Article
+                ' Within a group, the group list's All counts too, so its articles are all shown.
+                If CurrentGroup IsNot Nothing Then All = All OrElse Setting.Main.List.All(Lists.Group)
                 If Article IsNot Nothing Then
                     For Each Item As ArticleItem In Article
                         If Item.Size = 0 OrElse (Item.Read AndAlso Not All) Then Continue For
@@ -511,7 +524,7 @@ Partial Public Class MainForm
                                 If Crt.Exists AndAlso Not Crt.Match(Name) Then Continue For
                                 With Fgr.Rows.Add
                                     .Tag = IO.Path.Combine(PathItem.Name, Name)
-                                    .Value("I") = TypeList.Item(Name).Image
+                                    .Value("I") = ThumbOrIcon(CStr(.Tag), TypeList.Item(Name).Image)
                                     .Value("File") = Name
                                     .Value("Folder") = PathItem.Name
                                     .Value("Volume") = PathItem.Volume
@@ -587,7 +600,11 @@ Partial Public Class MainForm
         Row.ForeColor = If(Account.Priority = Common.Priorities.Disabled, Setting.Options.Appearance.Colors.DisabledItems, Setting.Options.Appearance.Colors.NormalItems)
     End Sub
 
-    Private Sub ListNewsgroupItem(ByVal Row As FastGrid.Row, ByVal Name As String)
+    ''' <summary>
+    ''' A newsgroup with the articles kept and still to fetch on all its servers; one not
+    ''' subscribed with the count of the servers' list, greyed.
+    ''' </summary>
+    Private Sub ListNewsgroupItem(ByVal Row As FastGrid.Row, ByVal Name As String, ByVal Subscribed As Boolean)
         Dim Local, Remote As Integer
         Dim Updated As Date
         For Each Servergroup As ServergroupItem In DB.Servergroup
@@ -597,7 +614,14 @@ Partial Public Class MainForm
                 If Servergroup.Updated > Updated Then Updated = Servergroup.Updated
             End If
         Next
-        Row.Value("I") = Icons.Newsgroup
+        Dim Item As NewsgroupItem = DB.Newsgroup(Name)
+        If Item IsNot Nothing Then
+            Row.Value("I") = Item.Image
+            If Not Subscribed Then Remote = Item.Count
+        Else
+            Row.Value("I") = Icons.Newsgroup
+        End If
+        Row.ForeColor = If(Subscribed, Setting.Options.Appearance.Colors.NormalItems, Setting.Options.Appearance.Colors.DisabledItems)
         Row.Value("Newsgroup") = Name
         Row.Value("Local") = Local
         Row.Value("Remote") = Remote
@@ -717,7 +741,7 @@ Partial Public Class MainForm
                 Dim Kind As TypeList.TypeItem = TypeList.Item(Info.Name)
                 With Fgr.Rows.Add
                     .Tag = Info.FullName
-                    .Value("I") = Kind.Image
+                    .Value("I") = ThumbOrIcon(Info.FullName, Kind.Image)
                     .Value("File") = Info.Name
                     .Value("Size") = KB(Info.Length)
                     .Value("Date") = Info.LastWriteTime
@@ -727,6 +751,24 @@ Partial Public Class MainForm
             Next
         Catch ex As UnauthorizedAccessException
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' With View > Thumbnails, the picture of an image file once made; until then its icon.
+    ''' </summary>
+    Private Function ThumbOrIcon(ByVal Filename As String, ByVal Icon As Image) As Image
+        If Not tsmViewThumbnails.Checked Then Return Icon
+        Dim Picture As Image = Thumbs(Filename)
+        If Picture IsNot Nothing Then Return Picture
+        Thumbs.Add(Filename)
+        Return Icon
+    End Function
+
+    Private Sub Thumbs_Ready(ByVal sender As Thumbnails, ByVal Filename As String, ByVal Thumbnail As Image) Handles Thumbs.Ready
+        If Not tsmViewThumbnails.Checked OrElse (List <> Lists.File AndAlso List <> Lists.Library) Then Exit Sub
+        For Each Row As FastGrid.Row In Fgr.Rows
+            If CStr(Row.Tag) = Filename Then Row.Value("I") = Thumbnail
+        Next
     End Sub
 
     ''' <summary>
@@ -1169,6 +1211,11 @@ Partial Public Class MainForm
 
     Private Sub tsmViewAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmViewAll.Click, tsbAll.Click
         Setting.Main.List.All(List) = Not Setting.Main.List.All(List)
+        tsmViewRefresh.PerformClick()
+    End Sub
+
+    Private Sub tsmViewThumbnails_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmViewThumbnails.Click
+        tsmViewThumbnails.Checked = Not tsmViewThumbnails.Checked
         tsmViewRefresh.PerformClick()
     End Sub
 

@@ -156,7 +156,7 @@ Partial Class NewsgroupForm
         '
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(440, 254)
+        Me.ClientSize = New System.Drawing.Size(440, 274)
         Me.Controls.Add(Me.tlpNewsgroup)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)

@@ -98,13 +98,14 @@ Public Class QueueForm
 
     If canChangePrio = False Then comPriority.Enabled = False
     If canChangeLocation = False Then typPath.Enabled = False : btnPath.Enabled = False
+    PriorityChanged = False
   End Sub
 
   Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
     For Each job As JobItem In Queues
       ' Jobs that have already started keep their old priority and path.
       If job.Started = Nothing Then
-        job.Priority = comPriority.SelectedIndex + 1
+        If comPriority.SelectedIndex > -1 Then job.Priority = comPriority.SelectedIndex + 1
         If typPath.Edited Then job.Tag.Path = typPath.Value
 
         If job.Command = JobItem.Commands.Article Then
@@ -119,7 +120,7 @@ Public Class QueueForm
 
     ' Without a change to the priority or the path, the dialog returns Cancel even though OK was
     ' clicked.
-    If PriorityChanged = False Then DialogResult = System.Windows.Forms.DialogResult.Cancel
+    If PriorityChanged = False AndAlso typPath.Edited = False Then DialogResult = System.Windows.Forms.DialogResult.Cancel
   End Sub
 
   Private Sub comPriority_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comPriority.SelectedIndexChanged

@@ -149,7 +149,7 @@ Partial Class QuitForm
         '
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(400, 214)
+        Me.ClientSize = New System.Drawing.Size(400, 234)
         Me.Controls.Add(Me.tlpQuit)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)

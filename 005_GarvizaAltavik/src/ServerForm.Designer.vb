@@ -225,7 +225,7 @@ Partial Class ServerForm
         '
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(440, 344)
+        Me.ClientSize = New System.Drawing.Size(440, 364)
         Me.Controls.Add(Me.tlpServer)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)

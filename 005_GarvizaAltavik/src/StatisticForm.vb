@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports Garviza.Common
 
-Public Class StatisticForm
+Partial Public Class StatisticForm
 
     Private WithEvents Timer As New System.Windows.Forms.Timer
 
@@ -57,7 +57,7 @@ Public Class StatisticForm
         Calculate()
     End Sub
 
-    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click, Me.FormClosed
         Timer.Stop()
     End Sub
 

@@ -133,7 +133,8 @@ Partial Public Class TestForm : Inherits MyForm
         ByVal e As ConnectTest.EventArgs) _
         Handles ConTest.Completed
 
-        Add(Icons.Server, Translate("Possible connections"), e.Count.ToString)
+        ' The test's own connection holds one more.
+        Add(Icons.Server, Translate("Possible connections"), (e.Count + 1).ToString)
 
     End Sub
     Private Sub Nntp_Completed( _
@@ -208,7 +209,7 @@ Partial Public Class TestForm : Inherits MyForm
                 Next Ngr
 
                 Add(Icons.Message, Translate("Articles total"), Count(Articles))
-                Add(Icons.Speed, Translate("Speed"), Strings.Size(Nntp.ConnectData.Bps) & " kbps")
+                Add(Icons.Speed, Translate("Speed"), Strings.Size(Nntp.ConnectData.Bps) & "/s")
 
                 Nntp.Date()
 

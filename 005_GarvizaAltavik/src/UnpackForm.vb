@@ -478,7 +478,7 @@ Found:
                 For Each Item As Extraction.Extract.Item In e.Items
                     If Item.Directory = False Then
                         With Item.Filename
-                            Dim Position As Integer = .IndexOf("\")
+                            Dim Position As Integer = .IndexOf(IO.Path.DirectorySeparatorChar)
 
                             If Position < 0 Then
                                 ' Files at the top level of an archive holding more than one entry
@@ -528,7 +528,7 @@ Found:
 
                     If List IsNot Nothing Then
                         For Each It As Extraction.Extract.Item In List
-                            DB.Library.Add(e.Path & "\" & It.Filename)
+                            DB.Library.Add(IO.Path.Combine(e.Path, It.Filename))
                         Next
                     Else
                         ' Numbered splits are never listed, so List is Nothing here. The library
@@ -536,7 +536,7 @@ Found:
                         ' "D:\dl\movie".
                         Dim Path As String = IO.Path.GetDirectoryName(.ArchiveFile)
                         Dim Name As String = IO.Path.GetFileNameWithoutExtension(.ArchiveFile)
-                        DB.Library.Add(Path & "\" & Name)
+                        DB.Library.Add(IO.Path.Combine(Path, Name))
                     End If
                 End With
             Case Extract.Errors.Password
@@ -700,7 +700,7 @@ Found:
 
             Dim Path As String = IO.Path.GetDirectoryName(R.ArchiveFile)
             ' "D:\dl\movie.rar" extracts to "D:\dl\movie".
-            If Subfolder Then Path &= "\" & IO.Path.GetFileNameWithoutExtension(R.ArchiveFile)
+            If Subfolder Then Path = IO.Path.Combine(Path, IO.Path.GetFileNameWithoutExtension(R.ArchiveFile))
             Extract.Start(Path)
         End If
     End Sub

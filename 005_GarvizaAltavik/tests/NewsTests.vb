@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Threading
-Imports Garviza.Altavik
-Imports Xunit
-
 ''' <summary>
 ''' Starts the stand-in news server (stubs/newsserver.py) on 127.0.0.1 with its own spool folder
 ''' and stops it again.
@@ -12,13 +7,13 @@ Public Class NewsServer
 
     Public Port As Integer
     Public Spool As String = Path.Combine(Path.GetTempPath(), "altavik-news-" & Guid.NewGuid.ToString("N"))
-    Private Process As Process
+    Private Child As Diagnostics.Process
 
     Public Shared ReadOnly Stubs As String = FindStubs()
 
     Public Sub New(ByVal Arguments As String)
-        Process = Start("newsserver.py", "--port 0 --spool """ & Spool & """ --groups alt.test,alt.binaries.test " & Arguments)
-        Dim line As String = Process.StandardOutput.ReadLine()
+        Child = Start("newsserver.py", "--port 0 --spool """ & Spool & """ --groups alt.test,alt.binaries.test " & Arguments)
+        Dim line As String = Child.StandardOutput.ReadLine()
         Port = CInt(line.Split(" "c)(1))
     End Sub
 
@@ -26,17 +21,17 @@ Public Class NewsServer
     ''' Posts the file yEnc-encoded in parts with the seeding script beside the server.
     ''' </summary>
     Public Sub PostFile(ByVal File As String, ByVal PartSize As Integer, ByVal Arguments As String)
-        Using p As Process = Start("yencpost.py", "--port " & Port & " --group alt.binaries.test --part-size " & PartSize & " " & Arguments & " """ & File & """")
+        Using p As Diagnostics.Process = Start("yencpost.py", "--port " & Port & " --group alt.binaries.test --part-size " & PartSize & " " & Arguments & " """ & File & """")
             p.WaitForExit()
             Assert.Equal(0, p.ExitCode)
         End Using
     End Sub
 
-    Private Shared Function Start(ByVal Script As String, ByVal Arguments As String) As Process
-        Dim info As New ProcessStartInfo("python3", """" & Path.Combine(Stubs, Script) & """ " & Arguments)
+    Private Shared Function Start(ByVal Script As String, ByVal Arguments As String) As Diagnostics.Process
+        Dim info As New Diagnostics.ProcessStartInfo("python3", """" & Path.Combine(Stubs, Script) & """ " & Arguments)
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
-        Return Process.Start(info)
+        Return Diagnostics.Process.Start(info)
     End Function
 
     Private Shared Function FindStubs() As String
@@ -49,8 +44,8 @@ Public Class NewsServer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
-            Process.Kill()
-            Process.WaitForExit()
+            Child.Kill()
+            Child.WaitForExit()
         Catch
         End Try
         Try
@@ -65,18 +60,18 @@ End Class
 ''' the thread's own context back.
 ''' </summary>
 Public Class Pump
-    Inherits SynchronizationContext
+    Inherits Threading.SynchronizationContext
     Implements IDisposable
 
     Private Queue As New System.Collections.Concurrent.BlockingCollection(Of Action)
-    Private Previous As SynchronizationContext = SynchronizationContext.Current
+    Private Previous As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
-    Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
+    Public Overrides Sub Post(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
         Queue.Add(Sub() d(state))
     End Sub
 
-    Public Overrides Sub Send(ByVal d As SendOrPostCallback, ByVal state As Object)
-        Dim done As New ManualResetEventSlim
+    Public Overrides Sub Send(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+        Dim done As New Threading.ManualResetEventSlim
         Queue.Add(Sub()
                       d(state)
                       done.Set()
@@ -98,12 +93,12 @@ Public Class Pump
 
     Public Shared Function Install() As Pump
         Dim p As New Pump
-        SynchronizationContext.SetSynchronizationContext(p)
+        Threading.SynchronizationContext.SetSynchronizationContext(p)
         Return p
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        SynchronizationContext.SetSynchronizationContext(Previous)
+        Threading.SynchronizationContext.SetSynchronizationContext(Previous)
     End Sub
 End Class
 
@@ -115,7 +110,7 @@ Public Class NntpTests
         Public States As New List(Of Nntp.States)
         Public Sub Add(ByVal sender As Nntp, ByVal Result As Nntp.Results, ByVal Message As String)
             Results.Add(Result)
-            Threads.Add(Thread.CurrentThread.ManagedThreadId)
+            Threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
             States.Add(sender.State)
         End Sub
     End Class
@@ -153,7 +148,7 @@ Public Class NntpTests
                 pump.Run(Function() nntp.State = Nntp.States.Disconnected AndAlso log.Results.Count = 6)
 
                 Assert.Equal(New Nntp.Results() {Nntp.Results.Posting, Nntp.Results.GroupSelected, Nntp.Results.Head, Nntp.Results.List, Nntp.Results.Date, Nntp.Results.Closing}, log.Results.ToArray)
-                Assert.All(log.Threads, Sub(id) Assert.Equal(Thread.CurrentThread.ManagedThreadId, id))
+                Assert.All(log.Threads, Sub(id) Assert.Equal(Threading.Thread.CurrentThread.ManagedThreadId, id))
                 Assert.Equal(Nntp.States.Disconnected, log.States(5))
                 Assert.True(groupCount >= 2)
                 Assert.Equal(2, listCount)
