@@ -137,6 +137,14 @@ Public Class FastGrid
             Return C
         End Function
 
+        ''' <summary>Removes every column, and the rows with them, since their values go by column.</summary>
+        Public Sub Clear()
+            _Grid.Rows.Clear()
+            List.Clear()
+            _Grid._SortColumn = Nothing
+            _Grid.Changed()
+        End Sub
+
         ''' <summary>The width of each column, in column order. Set from a shorter or longer list,
         ''' only the columns both have change; Nothing changes none.</summary>
         Public Property Widths() As Integer()
@@ -183,7 +191,7 @@ Public Class FastGrid
         Private ReadOnly _Columns As ColumnCollection
         Friend _Grid As FastGrid
         Friend _Index As Integer = -1
-        Friend Selected As Boolean
+        Public Selected As Boolean
         Private _Values As Object() = New Object() {}
         Private _ForeColor As Color = Color.Empty
 

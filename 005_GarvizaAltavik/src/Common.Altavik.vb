@@ -40,14 +40,22 @@ Namespace Global.Garviza.Common
 
         ''' <summary>
         ''' The text a queue job is shown with: the subject of a queued article, otherwise the
-        ''' command and the name the job works on.
+        ''' command and the server or newsgroup it works on.
         ''' </summary>
         Public Function JobDescription(ByVal Job As Garviza.Altavik.Manager.JobItem) As String
-            If Job.Command = Garviza.Altavik.Manager.JobItem.Commands.Article Then
-                Dim itm As Garviza.Altavik.QueueItem = Garviza.Altavik.DB.Queue(Job.Tag.Id)
-                If itm IsNot Nothing Then Return itm.Subject
-            End If
-            Return Garviza.Altavik.MyForm.Translate(Job.Command.ToString) & " " & Job.Tag.Name
+            Dim Command As String = Garviza.Altavik.MyForm.Translate(Job.Command.ToString)
+            Select Case Job.Command
+                Case Garviza.Altavik.Manager.JobItem.Commands.Article
+                    Dim itm As Garviza.Altavik.QueueItem = Garviza.Altavik.DB.Queue(Job.Tag.Id)
+                    If itm IsNot Nothing Then Return itm.Subject
+                    Return Command & " " & Job.Tag.Name
+                Case Garviza.Altavik.Manager.JobItem.Commands.List, Garviza.Altavik.Manager.JobItem.Commands.Post
+                    Return Command & " " & Job.Tag.Server
+                Case Else
+                    Dim servergroupItem As Garviza.Altavik.ServergroupItem = Garviza.Altavik.DB.Servergroup(Job.Tag.Servergroup)
+                    If servergroupItem Is Nothing Then Return Command
+                    Return Command & " " & servergroupItem.Newsgroup & " (" & servergroupItem.Server & ")"
+            End Select
         End Function
 
     End Module

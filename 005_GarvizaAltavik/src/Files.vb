@@ -22,8 +22,8 @@ Public Class Files
     End Enum
 
     ''' <summary>
-    ''' False when the source could not be copied or moved, or was skipped. A moved source leaves
-    ''' the grid (the row whose Tag is its path).
+    ''' False when the source could not be copied or moved; a target the user chose to keep is no
+    ''' failure. A moved source leaves the grid (the row whose Tag is its path).
     ''' </summary>
     Public Shared Function CopyMove(ByVal Source As String, ByVal Destination As String, ByVal Move As Boolean, Optional ByVal Fgr As FastGrid = Nothing, Optional ByRef Flags As CopyMoveFlags = CopyMoveFlags.Ask, Optional ByVal Progress As ProgressForm = Nothing, Optional ByVal Silent As Boolean = False) As Boolean
         Try
@@ -42,12 +42,12 @@ Public Class Files
                         Select Case MessageForm.Open(String.Format(MyForm.Translate("{0} does already exist.|Do you want to replace it?"), Destination), "Yes|Yes to all|No|No to all|Cancel", MessageForm.Images.Question, Progress)
                             Case "Yes"
                             Case "Yes to all" : Flags = CopyMoveFlags.Overwrite
-                            Case "No" : Return False
+                            Case "No" : Return True
                             Case "No to all" : Flags = CopyMoveFlags.Skip
                             Case Else : Flags = CopyMoveFlags.Cancel
                         End Select
                     End If
-                    If Flags = CopyMoveFlags.Skip OrElse Flags = CopyMoveFlags.Cancel Then Return False
+                    If Flags = CopyMoveFlags.Skip OrElse Flags = CopyMoveFlags.Cancel Then Return True
                     If Not Delete(Destination, Nothing, True) Then Return False
                 End If
             End If

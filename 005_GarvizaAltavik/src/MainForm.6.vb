@@ -37,16 +37,7 @@ Partial Public Class MainForm
     Private QuitMode As QuitForm.ShutdownModes
     Private QuitTime As Date
 
-    Private _View As Views
-
-    Private Property View() As Views
-        Get
-            Return _View
-        End Get
-        Set(ByVal Value As Views)
-            _View = Value
-        End Set
-    End Property
+    Private Property View As Views
 
     ''' <summary>
     ''' The list of the current view. Enter and Close change it within the view.
@@ -284,6 +275,10 @@ Partial Public Class MainForm
 
     Private Sub Fgr_Sorted() Handles Fgr.Sorted
         SetState()
+    End Sub
+
+    Private Sub Criteria_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Criteria.ButtonClick
+        CriteriaSearchNow()
     End Sub
 
     Private Sub Psl_PathChanged(ByVal sender As PathSelector, ByVal SelectedPath As String) Handles Psl.PathChanged
@@ -772,17 +767,21 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
+    ''' A file name without its numbering: movie.part01.rar, movie.vol00+01.par2 and movie.r00 are movie.
+    ''' </summary>
+    Private Shared Function SeriesName(ByVal Name As String) As String
+        If Name Is Nothing Then Return String.Empty
+        Return System.Text.RegularExpressions.Regex.Replace(Name, "(\.(part|vol)[0-9+]+)?(\.[a-z0-9]{1,4})$", String.Empty, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
+
+    ''' <summary>
     ''' The group an article belongs to under the current View > Group by.
     ''' </summary>
     Private Function ArticleGroup(ByVal Item As ArticleItem) As String
         Select Case Setting.Main.List.GroupBy
             Case GroupBys.Date : Return Item.Issue.ToString("yyyy-MM-dd")
             Case GroupBys.Author : Return Item.Name
-            Case GroupBys.Series
-                ' The file name without its numbering: movie.part01.rar and movie.r00 are movie.
-                Dim Name As String = Item.Subject.Filename
-                If Name Is Nothing Then Return Item.Subject.Text
-                Return System.Text.RegularExpressions.Regex.Replace(Name, "(\.(part|vol)[0-9+]+)?(\.[a-z0-9]{1,4})$|\.[0-9]{3}$", String.Empty, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Case GroupBys.Series : Return SeriesName(If(Item.Subject.Filename, Item.Subject.Text))
             Case GroupBys.Type : Return TypeList.Item(Item.Subject.Filename).Text
             Case GroupBys.Post : Return Item.Subject.Posting
             Case Else : Return String.Empty

@@ -108,6 +108,57 @@ Partial Public Class MainForm
 
 #Region "Edit"
 
+    Private Sub tsmEditSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmEditSelectAll.Click
+        For Each Row As FastGrid.Row In Fgr.Rows
+            Row.Selected = True
+        Next
+        Fgr.Invalidate()
+        SetState()
+    End Sub
+
+    Private Sub tsmEditInvertSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmEditInvertSelection.Click
+        For Each Row As FastGrid.Row In Fgr.Rows
+            Row.Selected = Not Row.Selected
+        Next
+        Fgr.Invalidate()
+        SetState()
+    End Sub
+
+    ''' <summary>
+    ''' The text rows are matched by for Select series (the file name without its numbering) and
+    ''' Select post (the post an article belongs to).
+    ''' </summary>
+    Private Function SelectKey(ByVal Row As FastGrid.Row, ByVal Post As Boolean) As String
+        Select Case List
+            Case Lists.Article, Lists.Search
+                Dim Item As ArticleItem = DirectCast(Row.Tag, ArticleItem)
+                If Post Then Return Item.Subject.Posting
+                Return SeriesName(If(Item.Subject.Filename, Item.Subject.Text))
+            Case Lists.Queue
+                Return SeriesName(CStr(Row.Value("Description")))
+            Case Else
+                Return SeriesName(IO.Path.GetFileName(CStr(Row.Tag)))
+        End Select
+    End Function
+
+    Private Sub SelectLike(ByVal Post As Boolean)
+        If Fgr.CurrentRow Is Nothing Then Exit Sub
+        Dim Key As String = SelectKey(Fgr.CurrentRow, Post)
+        For Each Row As FastGrid.Row In Fgr.Rows
+            Row.Selected = (SelectKey(Row, Post) = Key)
+        Next
+        Fgr.Invalidate()
+        SetState()
+    End Sub
+
+    Private Sub tsmEditSelectSeries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmEditSelectSeries.Click
+        SelectLike(False)
+    End Sub
+
+    Private Sub tsmEditSelectPost_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmEditSelectPost.Click
+        SelectLike(True)
+    End Sub
+
     Private Sub tsmEditFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmEditFind.Click, tsbFind.Click
         Help.Browse("editfind")
         If Criteria.ContainsFocus Then

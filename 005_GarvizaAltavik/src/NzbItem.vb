@@ -82,14 +82,14 @@ Public Class NzbItem
     End Sub
 
     Private Sub Download()
-        Dim Server As ServerItem = DB.Server(_Host)
-        If Server Is Nothing Then Return
-        Dim Account As AccountItem = Nothing
-        For Each Name As String In Server.Accounts
-            Account = DB.Account(Name)
-            If Account IsNot Nothing Then Exit For
-        Next
         Try
+            Dim Server As ServerItem = DB.Server(_Host)
+            If Server Is Nothing Then Return
+            Dim Account As AccountItem = Nothing
+            For Each Name As String In Server.Accounts
+                Account = DB.Account(Name)
+                If Account IsNot Nothing Then Exit For
+            Next
             Client = New Net.Sockets.TcpClient(Server.Host, If(Server.Port > 0, Server.Port, 119))
             Dim Stream As Net.Sockets.NetworkStream = Client.GetStream
             Dim Reader As New IO.StreamReader(Stream, Text.Encoding.GetEncoding(28591))

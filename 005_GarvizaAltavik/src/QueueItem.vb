@@ -85,6 +85,7 @@ Return _Subject
 End Get
 Set(ByVal Value As String)
 _Subject = Value
+Parent.Modified = True
 End Set
 End Property
 

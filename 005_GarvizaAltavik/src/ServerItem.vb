@@ -191,7 +191,7 @@ Public Class ServerItem
     ''' Retry defaults to 60 seconds, and a new server marks the list as modified.
     ''' </summary>
     Public Sub New(ByVal Parent As ServerList, ByVal Host As String)
-        Me.Parent = Parent : _Host = Host : _Retry = 60 : _Priority = Common.Priorities.Normal : Parent.Modified = True
+        Me.Parent = Parent : _Host = Host : _Accounts = New String() {} : _Retry = 60 : _Priority = Common.Priorities.Normal : Parent.Modified = True
     End Sub
 
     ''' <summary>

@@ -172,7 +172,7 @@ Public Class LibraryItem
   ''' </summary>
   Public Function Remove(ByVal Volume As String, ByVal Name As String, ByVal Index As Short) As Boolean
     For Each Item As PathItem In _Pathes
-      If Item.Name = Name Then
+      If Item.Volume = Volume AndAlso Item.Name = Name Then
         Remove = Item.Remove(Index)
         ' An empty path is dropped so that Write never stores a path without ranges.
         If Item.Indexes.Count = 0 Then _Pathes.Remove(Item)

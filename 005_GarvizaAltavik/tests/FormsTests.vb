@@ -52,7 +52,7 @@ Public Class FormsTests
             ' An existing target is left when "No to all" was chosen, replaced after "Yes to all".
             File.WriteAllText(a, "second")
             Dim Flags As Files.CopyMoveFlags = Files.CopyMoveFlags.Skip
-            Assert.False(Files.CopyMove(a, b, False, Nothing, Flags))
+            Assert.True(Files.CopyMove(a, b, False, Nothing, Flags))
             Assert.Equal("first", File.ReadAllText(b))
             Flags = Files.CopyMoveFlags.Overwrite
             Assert.True(Files.CopyMove(a, b, False, Nothing, Flags))

@@ -94,6 +94,7 @@ Public Class StorageTests
         DB.Queue.Add(3, "removed", 100, Now, New Source(New Integer() {}), Common.Priorities.Low, "")
         Reload()
         Assert.Null(DB.Queue(2))
+        Reload()                                          ' saved without the expired entry
 
         DB.Queue(1).Subject = "renamed"
         Reload()

@@ -1,0 +1,215 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Garviza.Common
+
+''' <summary>
+''' The main window's lists: what Enter, Close and the keys walk through, how articles are
+''' grouped, what Quit keeps for the next start. Each window starts on a database folder of its
+''' own (the application data folder is moved into a temporary one).
+''' </summary>
+<Collection("Database")>
+Public Class MainFormTests
+    Implements IDisposable
+
+    Private ReadOnly Temp As String = Path.Combine(Path.GetTempPath(), "altavik-main-" & Guid.NewGuid.ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Temp)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
+        For Each d In Directory.GetDirectories(Path.GetTempPath, Path.GetFileName(Temp) & "*")
+            Directory.Delete(d, True)
+        Next
+    End Sub
+
+    Private Function Start() As MainForm
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Temp)
+        Dim Form As New MainForm
+        Form.Show()
+        Application.DoEvents()
+        Return Form
+    End Function
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Shared Function Member(ByVal Form As MainForm, ByVal Name As String) As Object
+        Dim Field As FieldInfo = GetType(MainForm).GetField(Name, Flags)
+        If Field IsNot Nothing Then Return Field.GetValue(Form)
+        Return GetType(MainForm).GetProperty(Name, Flags).GetValue(Form, Nothing)
+    End Function
+
+    Private Shared Function Run(ByVal Form As MainForm, ByVal Name As String, ByVal ParamArray Args As Object()) As Object
+        Return GetType(MainForm).GetMethod(Name, Flags).Invoke(Form, Args)
+    End Function
+
+    Private Shared Sub Click(ByVal Form As MainForm, ByVal Handler As String)
+        Run(Form, Handler, Form, EventArgs.Empty)
+    End Sub
+
+    Private Shared Sub Key(ByVal Form As MainForm, ByVal Code As Keys)
+        Run(Form, "MainForm_KeyDown", Form, New KeyEventArgs(Code))
+    End Sub
+
+    Private Shared Function Grid(ByVal Form As MainForm) As FastGrid
+        Return DirectCast(Member(Form, "Fgr"), FastGrid)
+    End Function
+
+    Private Shared Function Column(ByVal Form As MainForm, ByVal Name As String) As String()
+        Return Grid(Form).Rows.Select(Function(r) CStr(r.Value(Name))).ToArray
+    End Function
+
+    Private Const Nzb As String = "<?xml version=""1.0"" encoding=""iso-8859-1"" ?>" & vbLf &
+        "<nzb xmlns=""http://www.newzbin.com/DTD/2003/nzb"">" & vbLf &
+        " <file poster=""Joe &lt;joe@example.invalid&gt;"" date=""1700000000"" subject=""Holiday - &quot;beach.jpg&quot; yEnc (1/2)"">" & vbLf &
+        "  <groups><group>alt.binaries.test</group></groups>" & vbLf &
+        "  <segments><segment bytes=""1000"" number=""1"">a1@example.invalid</segment><segment bytes=""500"" number=""2"">a2@example.invalid</segment></segments>" & vbLf &
+        " </file>" & vbLf &
+        " <file poster=""Joe &lt;joe@example.invalid&gt;"" date=""1700000000"" subject=""Holiday - &quot;notes.txt&quot; yEnc (1/1)"">" & vbLf &
+        "  <groups><group>alt.binaries.test</group></groups>" & vbLf &
+        "  <segments><segment bytes=""200"" number=""1"">b1@example.invalid</segment></segments>" & vbLf &
+        " </file>" & vbLf &
+        "</nzb>"
+
+    ''' <summary>
+    ''' An opened NZB shows in the NZB view; Enter lists its files, Close goes back to it. A file
+    ''' that is no NZB adds nothing and says so, so "delete afterwards" keeps it.
+    ''' </summary>
+    <Fact>
+    Public Sub EnterAndCloseWalkIntoAnNzbAndBack()
+        Using Form As MainForm = Start()
+            Dim Filename As String = Path.Combine(Temp, "holiday.nzb")
+            File.WriteAllText(Filename, Nzb)
+            Assert.True(Form.NzbOpen(Filename))
+            Assert.Equal(Views.Nzb, Member(Form, "View"))
+            Assert.True(DirectCast(Member(Form, "tsmWindowNzb"), ToolStripMenuItem).Checked)
+            Assert.Equal({"Holiday - ""beach.jpg"""}, Column(Form, "Title"))
+
+            Click(Form, "tsmGotoEnter_Click")
+            Assert.Equal(Lists.NzbFile, Member(Form, "List"))
+            Assert.Equal(2, Grid(Form).Rows.Count)
+
+            Click(Form, "tsmGotoClose_Click")
+            Assert.Equal(Lists.NzbDownload, Member(Form, "List"))
+            Assert.Equal("Holiday - ""beach.jpg""", Grid(Form).CurrentRow.Value("Title"))
+
+            File.WriteAllText(Filename, "not an nzb")
+            Assert.False(Form.NzbOpen(Filename))
+            Assert.Equal(1, Grid(Form).Rows.Count)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Group by works in the Newsgroup view that is shown (not the one saved at the last quit):
+    ''' series group the parts of a post; Enter lists a group's articles, Close goes back to it.
+    ''' Read articles show only with View > All.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupsFollowTheShownViewAndEnterListsTheirArticles()
+        Using Form As MainForm = Start()
+            Dim Articles As ArticleList = DB.Articles.Open("alt.binaries.test")
+            Articles.Add(1, """movie.part01.rar"" yEnc (1/3)", 3000, Now, "Poster", "p@example.invalid", 3)
+            Articles.Add(2, """movie.part02.rar"" yEnc (1/3)", 3000, Now, "Poster", "p@example.invalid", 3)
+            Articles.Add(3, """song.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1)
+            Articles.Add(4, """old.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1).Read = True
+            Form.Article = Articles
+            GetType(MainForm).GetField("CurGroup", Flags).SetValue(Form, "alt.binaries.test")
+            Setting.Main.Layout.View = Views.Server
+            Setting.Main.List.All(Lists.Group) = False
+            Run(Form, "ShowView", Views.Newsgroup)
+            GetType(MainForm).GetProperty("List", Flags).SetValue(Form, Lists.Group, Nothing)
+
+            Run(Form, "GroupBy", GroupBys.Series)
+            Assert.True(DirectCast(Member(Form, "tsmViewGroupBy"), ToolStripMenuItem).Enabled)
+            Assert.Equal({"movie", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
+
+            Click(Form, "tsmViewAll_Click")
+            Assert.Equal({"movie", "old", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
+
+            Grid(Form).CurrentRow = Grid(Form).FindFirst("movie", "Group")
+            Click(Form, "tsmGotoEnter_Click")
+            Assert.Equal(Lists.Article, Member(Form, "List"))
+            Assert.Equal(2, Grid(Form).Rows.Count)
+
+            Click(Form, "tsmGotoClose_Click")
+            Assert.Equal(Lists.Group, Member(Form, "List"))
+            Assert.Equal("movie", Grid(Form).CurrentRow.Value("Group"))
+            Setting.Main.List.All(Lists.Group) = False
+            Setting.Main.List.GroupBy = GroupBys.None
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' In the Manager the keys move the current row; Enter opens a folder, Back returns to the
+    ''' folder above with the one left as the current row.
+    ''' </summary>
+    <Fact>
+    Public Sub KeysMoveTheRowAndWalkTheManagersFolders()
+        Using Form As MainForm = Start()
+            Dim Folder As String = Path.Combine(Temp, "files")
+            Directory.CreateDirectory(Path.Combine(Folder, "album"))
+            File.WriteAllText(Path.Combine(Folder, "a.txt"), "a")
+            File.WriteAllText(Path.Combine(Folder, "b.txt"), "b")
+            Run(Form, "ShowView", Views.Manager)
+            DirectCast(Member(Form, "Psl"), PathSelector).Path = Folder
+            Assert.Equal({"album", "a.txt", "b.txt"}, Column(Form, "File"))
+
+            Key(Form, Keys.End)
+            Assert.Equal(2, Grid(Form).CurrentRow.Index)
+            Key(Form, Keys.Home)
+            Assert.Equal(0, Grid(Form).CurrentRow.Index)
+
+            Key(Form, Keys.Return)
+            Assert.Equal(Path.Combine(Folder, "album"), DirectCast(Member(Form, "Psl"), PathSelector).Path)
+            Assert.Equal(0, Grid(Form).Rows.Count)
+
+            Key(Form, Keys.Back)
+            Assert.Equal(Folder, DirectCast(Member(Form, "Psl"), PathSelector).Path)
+            Assert.Equal("album", Grid(Form).CurrentRow.Value("File"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' What Quit saves comes back at the next start: view, layout, bars and the list's criteria.
+    ''' </summary>
+    <Fact>
+    Public Sub QuitKeepsViewLayoutAndCriteriaForTheNextStart()
+        Try
+            Using Form As MainForm = Start()
+                Run(Form, "ShowView", Views.Queue)
+                Click(Form, "tsmViewVertical_Click")
+                Click(Form, "tsmViewToolbar_Click")
+                DirectCast(Member(Form, "Criteria"), Control).Text = "holiday"
+                Run(Form, "CriteriaSearchNow")
+                Run(Form, "Quit", False, False, False)
+            End Using
+            Setting.Main.Layout.View = Views.Server
+            Using Form As MainForm = Start()
+                Assert.Equal(Views.Queue, Member(Form, "View"))
+                Assert.Equal(Orientation.Vertical, DirectCast(Member(Form, "spcBrowser"), System.Windows.Forms.SplitContainer).Orientation)
+                Assert.False(DirectCast(Member(Form, "tstMain"), ToolStrip).Visible)
+                Assert.Equal("holiday", DirectCast(Member(Form, "Criteria"), Control).Text)
+            End Using
+        Finally
+            Setting.Main.Layout.ToolBarVisible = True
+            Setting.Main.Layout.Split = 0
+            Setting.Main.List.Criteria(Lists.Queue) = Nothing
+            Setting.Save()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Without a registration no more than two download threads run.
+    ''' </summary>
+    <Fact>
+    Public Sub AnUnregisteredCopyRunsTwoThreadsAtMost()
+        Using Form As MainForm = Start()
+            Run(Form, "SetThreads", 5)
+            Assert.Equal(2, DirectCast(Member(Form, "Manager"), Manager).Threads.Maximum)
+            Assert.True(DirectCast(Member(Form, "tsmNewsThreads2"), ToolStripMenuItem).Checked)
+            Assert.False(DirectCast(Member(Form, "tsmNewsThreads3"), ToolStripMenuItem).Enabled)
+        End Using
+    End Sub
+
+End Class

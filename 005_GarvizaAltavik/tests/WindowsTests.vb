@@ -1,0 +1,194 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' What the Completeness, Queue and Rules windows, FolderSize and FileProcessor rest on.
+''' </summary>
+Public Class WindowsTests
+
+    Private Shared Function NewFolder() As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "altavik-win-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+        Return DirectCast(Form.Controls.Find(Name, True)(0), T)
+    End Function
+
+    Private Shared Function Evaluate(ByVal Folder As String, ByVal Name As String) As CompletenessForm
+        Dim Form As New CompletenessForm
+        Form.Series = New Series(Name)
+        Form.Source = Folder
+        Form.Show()
+        ' Painting the graph walks the parts, the repair files and the block count.
+        Dim Graph As Control = Find(Of Control)(Form, "labGraph")
+        Using Bmp As New Bitmap(Math.Max(1, Graph.Width), Math.Max(1, Graph.Height))
+            Graph.DrawToBitmap(Bmp, New Rectangle(0, 0, Bmp.Width, Bmp.Height))
+        End Using
+        Return Form
+    End Function
+
+    ''' <summary>
+    ''' A folder with parts 1, 2 and 4 of a new-style rar series and two repair files: part 3 is
+    ''' missing at the typical size, the short last part ends the series.
+    ''' </summary>
+    <Fact>
+    Public Sub CompletenessCountsAvailableMissingAndRepairParts()
+        Dim Folder As String = NewFolder()
+        Try
+            File.WriteAllBytes(Path.Combine(Folder, "show.part01.rar"), New Byte(2047) {})
+            File.WriteAllBytes(Path.Combine(Folder, "show.part02.rar"), New Byte(2047) {})
+            File.WriteAllBytes(Path.Combine(Folder, "show.part04.rar"), New Byte(1023) {})
+            File.WriteAllBytes(Path.Combine(Folder, "show.par2"), New Byte(99) {})
+            File.WriteAllBytes(Path.Combine(Folder, "show.vol00+01.par2"), New Byte(1023) {})
+            File.WriteAllBytes(Path.Combine(Folder, "other.part03.rar"), New Byte(2047) {})
+            Using Form As CompletenessForm = Evaluate(Folder, "show.part02.rar")
+                Assert.Equal("show.part01.rar", Find(Of Control)(Form, "enbSeries").Text)
+                Assert.Equal("3 files with 5 KB", Find(Of Label)(Form, "labAvailableCount").Text)
+                Assert.Equal("1 files with 2 KB", Find(Of Label)(Form, "labMissingCount").Text)
+                Assert.Equal("2 files with 1 KB", Find(Of Label)(Form, "labRepairCount").Text)
+            End Using
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An old-style rar series: x.rar is part 0, x.r00 part 1; a full-sized last part means one
+    ''' more is to come.
+    ''' </summary>
+    <Fact>
+    Public Sub CompletenessExpectsAPartAfterAFullSizedLastOne()
+        Dim Folder As String = NewFolder()
+        Try
+            For Each Name As String In {"film.rar", "film.r00", "film.r01"}
+                File.WriteAllBytes(Path.Combine(Folder, Name), New Byte(2047) {})
+            Next
+            Using Form As CompletenessForm = Evaluate(Folder, "film.r01")
+                Assert.Equal("film.rar", Find(Of Control)(Form, "enbSeries").Text)
+                Assert.Equal("3 files with 6 KB", Find(Of Label)(Form, "labAvailableCount").Text)
+                Assert.Equal("1 files with 2 KB", Find(Of Label)(Form, "labMissingCount").Text)
+            End Using
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With no part of the series in the folder the graph is empty, and painting it must not
+    ''' overflow.
+    ''' </summary>
+    <Fact>
+    Public Sub CompletenessOfASeriesWithNoPartFound()
+        Dim Folder As String = NewFolder()
+        Try
+            File.WriteAllBytes(Path.Combine(Folder, "clip.txt"), New Byte(9) {})
+            Using Form As CompletenessForm = Evaluate(Folder, "clip001.avi")
+                Assert.Equal("clip000.avi", Find(Of Control)(Form, "enbSeries").Text)
+                Assert.Equal("0 files with 0 KB", Find(Of Label)(Form, "labMissingCount").Text)
+            End Using
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Jobs of mixed priorities keep theirs when OK is pressed without a choice, and the window
+    ''' then reports that nothing changed; a chosen priority goes to every job not started.
+    ''' </summary>
+    <Fact>
+    Public Sub QueueWindowKeepsMixedPrioritiesUnlessOneIsChosen()
+        Dim Manager As New Manager
+        Dim Low As Manager.JobItem = Manager.Jobs.Add(Manager.JobItem.Commands.List, Garviza.Common.Priorities.Low, New JobTag)
+        Dim High As Manager.JobItem = Manager.Jobs.Add(Manager.JobItem.Commands.List, Garviza.Common.Priorities.High, New JobTag)
+        Using Form As New QueueForm
+            Form.Queues.AddRange({Low, High})
+            Form.Show()
+            Dim Priority As ComboBox = Find(Of ComboBox)(Form, "comPriority")
+            Assert.Equal(-1, Priority.SelectedIndex)
+            Find(Of Button)(Form, "btnOk").PerformClick()
+            Assert.Equal(Garviza.Common.Priorities.Low, Low.Priority)
+            Assert.Equal(Garviza.Common.Priorities.High, High.Priority)
+            Assert.Equal(DialogResult.Cancel, Form.DialogResult)
+        End Using
+        Using Form As New QueueForm
+            Form.Queues.AddRange({Low, High})
+            Form.Show()
+            Find(Of ComboBox)(Form, "comPriority").SelectedIndex = Garviza.Common.Priorities.Highest - 1
+            Find(Of Button)(Form, "btnOk").PerformClick()
+            Assert.Equal(Garviza.Common.Priorities.Highest, Low.Priority)
+            Assert.Equal(Garviza.Common.Priorities.Highest, High.Priority)
+            Assert.Equal(DialogResult.OK, Form.DialogResult)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A header meets an action when its subject meets the criteria text (terms, exclusions,
+    ''' quotes) and its newsgroup the action's pattern.
+    ''' </summary>
+    <Fact>
+    Public Sub RulesCheckSubjectCriteriaAndNewsgroup()
+        Dim Articles As New ArticleList
+        Dim Holiday = Articles.Add(1, "Holiday photos ""beach 01.jpg""", 100, Now, "joe", "joe@example", 1)
+        Dim Draft = Articles.Add(2, "Holiday draft ""beach 02.jpg""", 100, Now, "joe", "joe@example", 1)
+        Dim Action As New Garviza.Extraction.Rules.Action("holiday -draft")
+        Assert.True(Garviza.Extraction.Rules.Check(Holiday, "alt.test", Action))
+        Assert.False(Garviza.Extraction.Rules.Check(Draft, "alt.test", Action))
+        Assert.True(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("""photos ""beach")))
+        Assert.False(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("holiday", "alt.binaries.*")))
+    End Sub
+
+    <Fact>
+    Public Sub FolderSizeCountsFoldersFilesAndBytesBelow()
+        Dim Folder As String = NewFolder()
+        Try
+            Directory.CreateDirectory(Path.Combine(Folder, "a", "b"))
+            File.WriteAllBytes(Path.Combine(Folder, "one"), New Byte(99) {})
+            File.WriteAllBytes(Path.Combine(Folder, "a", "two"), New Byte(9) {})
+            File.WriteAllBytes(Path.Combine(Folder, "a", "b", "three"), New Byte(0) {})
+            Dim Done As Boolean, Result As FolderSize.ResultItem
+            Using Pump As Pump = Pump.Install()
+                Dim Scan As New FolderSize(Folder)
+                AddHandler Scan.Completed, Sub(r As FolderSize.ResultItem)
+                                               Result = r
+                                               Done = True
+                                           End Sub
+                Pump.Run(Function() Done, 10)
+            End Using
+            Assert.Equal(2, Result.Subfolders)
+            Assert.Equal(3, Result.Files)
+            Assert.Equal(111L, Result.Size)
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Jobs added while the worker runs, also just as it ends, are all done before Completed.
+    ''' </summary>
+    <Fact>
+    Public Sub FileProcessorDoesEveryJobAddedWhileItRuns()
+        Dim Folder As String = NewFolder()
+        Try
+            Dim Processor As New FileProcessor
+            Dim Done As Integer
+            AddHandler Processor.ItemDone, Sub(s As FileProcessor, i As FileProcessor.Item) Threading.Interlocked.Increment(Done)
+            For i As Integer = 1 To 200
+                Dim Name As String = Path.Combine(Folder, i.ToString)
+                File.WriteAllText(Name, "x")
+                Processor.Delete(Name)
+                Assert.False(Processor.Involved(Path.Combine(Folder, "none")))
+                If i Mod 20 = 0 Then Threading.Thread.Sleep(20)
+            Next
+            Dim Ends As Date = Now.AddSeconds(20)
+            Do Until Done = 200 OrElse Now > Ends
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.Equal(0, Processor.Count)
+            Assert.Empty(Directory.GetFiles(Folder))
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+End Class
