@@ -720,7 +720,11 @@ Partial Public Class MainForm
         If Path = String.Empty OrElse Not IO.Directory.Exists(Path) Then Exit Sub
         Dim Folder As New IO.DirectoryInfo(Path)
         Try
-            For Each Info As IO.DirectoryInfo In Folder.GetDirectories
+            Dim Subfolders As IO.DirectoryInfo() = Folder.GetDirectories
+            Dim Filelist As IO.FileInfo() = Folder.GetFiles
+            Array.Sort(Subfolders, Function(a, b) String.Compare(a.Name, b.Name, StringComparison.CurrentCultureIgnoreCase))
+            Array.Sort(Filelist, Function(a, b) String.Compare(a.Name, b.Name, StringComparison.CurrentCultureIgnoreCase))
+            For Each Info As IO.DirectoryInfo In Subfolders
                 If (Info.Attributes And IO.FileAttributes.Hidden) <> 0 AndAlso Not tsmViewHidden.Checked Then Continue For
                 With Fgr.Rows.Add
                     .Tag = Info.FullName
@@ -730,7 +734,7 @@ Partial Public Class MainForm
                     .Value("Type") = Strings.Folder
                 End With
             Next
-            For Each Info As IO.FileInfo In Folder.GetFiles
+            For Each Info As IO.FileInfo In Filelist
                 If (Info.Attributes And IO.FileAttributes.Hidden) <> 0 AndAlso Not tsmViewHidden.Checked Then Continue For
                 If Crt.Exists AndAlso Not Crt.Match(Info.Name) Then Continue For
                 Dim Kind As TypeList.TypeItem = TypeList.Item(Info.Name)
