@@ -4,8 +4,8 @@ Imports Garviza.Common
 ''' <summary>
 ''' Runs the queued news jobs on up to Threads.Maximum connections at once, each on its own
 ''' thread. Servers and accounts are chosen by priority among the registered Servers, skipping
-''' those whose Failed time is within their Retry seconds. Jobs are picked by priority, then in
-''' the order queued. The database is read and changed, and the events are raised, on the thread
+''' those whose Failed time is within their Retry seconds; a server gets no more connections than
+''' its Connections (0: no limit). Jobs are picked by priority, then in the order queued. The database is read and changed, and the events are raised, on the thread
 ''' that made the Manager (the window's), never on a connection's thread:
 ''' ArticleReceived after each part of an Article job (its lines are in Job.Connection.Nntp
 ''' .ArticleData; Tag.Part, TempFile and PrevFile are set for it), JobCompleted when a job has
@@ -146,6 +146,8 @@ Public Class Manager
     Public Class ConnectionItem
         Public ReadOnly Nntp As New Nntp
         Friend Host As String
+        ''' <summary>The server the job was started for.</summary>
+        Friend Target As String
         Friend Username As String
         Friend Group As String
         Friend Job As JobItem
@@ -342,6 +344,12 @@ Public Class Manager
                         Continue Do
                     End If
 
+                    ' A server takes no more connections than its Connections (0: no limit).
+                    Dim target As Candidate = plan(0).Find(AddressOf UnderLimit)
+                    If target Is Nothing Then Exit Do
+                    plan(0).Remove(target)
+                    plan(0).Insert(0, target)
+
                     Dim free As ConnectionItem = Nothing
                     For Each slot As ConnectionItem In Slots
                         If slot.Job Is Nothing AndAlso (free Is Nothing OrElse String.Equals(slot.Host, plan(0)(0).Host, StringComparison.OrdinalIgnoreCase)) Then free = slot
@@ -358,8 +366,19 @@ Public Class Manager
         End SyncLock
     End Sub
 
+    Private Function UnderLimit(ByVal Place As Candidate) As Boolean
+        Dim server As ServerItem = FindServer(Place.Host)
+        If server Is Nothing OrElse server.Connections = 0 Then Return True
+        Dim busy As Integer = 0
+        For Each slot As ConnectionItem In Slots
+            If slot.Job IsNot Nothing AndAlso String.Equals(slot.Target, Place.Host, StringComparison.OrdinalIgnoreCase) Then busy += 1
+        Next
+        Return busy < server.Connections
+    End Function
+
     Private Sub StartWork(ByVal Slot As ConnectionItem, ByVal Job As JobItem, ByVal Plan As List(Of List(Of Candidate)))
         Slot.Job = Job
+        Slot.Target = Plan(0)(0).Host
         Slot.Aborted = False
         Job.Connection = Slot
         Job.State = JobItem.States.Running

@@ -274,7 +274,7 @@ Public Class Message
     ''' Reads an article date such as "Tue, 15 Dec 2026 19:22:47 +0100 (CET)" into local time;
     ''' Nothing when it cannot be read.
     ''' </summary>
-    Public Shared Function ParseDate(ByVal Text As String) As Date
+    Friend Shared Function ParseDate(ByVal Text As String) As Date
         If Text Is Nothing Then Return Nothing
         Dim p As Integer = Text.IndexOf("("c)
         If p >= 0 Then Text = Text.Substring(0, p)

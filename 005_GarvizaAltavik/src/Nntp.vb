@@ -66,13 +66,12 @@ Public Class Nntp
     End Enum
 
     ''' <summary>
-    ''' One line of LIST (ACTIVE): name, highest and lowest number, posting flag.
+    ''' One line of LIST (ACTIVE): name, highest and lowest number.
     ''' </summary>
     Public Class ListItem
         Public Name As String
         Public First As Integer
         Public Last As Integer
-        Public Posting As Boolean
 
         ''' <summary>
         ''' The size of the number range; an empty group (Last below First) counts 0.
@@ -85,7 +84,6 @@ Public Class Nntp
     End Class
 
     Public Class GroupInfo
-        Public Name As String
         Public Count As Integer
         Public First As Integer
         Public Last As Integer
@@ -93,7 +91,6 @@ Public Class Nntp
 
     Public Class ArticleInfo
         Public Number As Integer
-        Public Id As String
         ''' <summary>
         ''' The lines without CR LF and with dot-stuffing removed, one character per byte.
         ''' </summary>
@@ -101,10 +98,7 @@ Public Class Nntp
     End Class
 
     Public Class ConnectInfo
-        Public Host As String
-        Public Port As Integer
         Public Started As Date
-        Public Sent As Long
         Public Received As Long
 
         ''' <summary>
@@ -120,7 +114,7 @@ Public Class Nntp
     End Class
 
     ''' <summary>
-    ''' One line of XOVER: number, subject, from, date, message-id, references, bytes, lines.
+    ''' What Manager keeps of an XOVER line: number, subject, from, date, message-id, bytes.
     ''' </summary>
     Public Class XoverItem
         Public Number As Integer
@@ -128,9 +122,7 @@ Public Class Nntp
         Public From As String
         Public [Date] As Date
         Public MessageId As String
-        Public References As String
         Public Bytes As Long
-        Public Lines As Integer
     End Class
 
     Public Class XpatItem
@@ -145,7 +137,7 @@ Public Class Nntp
     Public GroupData As New GroupInfo
     Public ArticleData As New ArticleInfo
     Public ListData As New List(Of ListItem)
-    Public XoverData As New List(Of XoverItem)
+    Friend XoverData As New List(Of XoverItem)
     Public XpatData As New List(Of XpatItem)
     Public ConnectData As New ConnectInfo
     Public DateData As Date
@@ -153,7 +145,7 @@ Public Class Nntp
     ''' <summary>
     ''' The status text of the last reply (or of the local failure).
     ''' </summary>
-    Public LastMessage As String = String.Empty
+    Friend LastMessage As String = String.Empty
 
     Private _State As States = States.Disconnected
     Private Client As TcpClient
@@ -205,18 +197,6 @@ Public Class Nntp
         Run(AddressOf DoDate)
     End Sub
 
-    Public Sub Xover(ByVal First As Integer, ByVal Last As Integer)
-        Run(Function() DoXover(First, Last))
-    End Sub
-
-    Public Sub Xpat(ByVal Header As String, ByVal First As Integer, ByVal Last As Integer, ByVal Pattern As String)
-        Run(Function() DoXpat(Header, First, Last, Pattern))
-    End Sub
-
-    Public Sub Post(ByVal Lines As List(Of String))
-        Run(Function() DoPost(Lines))
-    End Sub
-
     Private Sub Run(ByVal Command As Func(Of Results))
         If SynchronizationContext.Current IsNot Nothing Then Context = SynchronizationContext.Current
         SyncLock Work
@@ -254,7 +234,7 @@ Public Class Nntp
     Friend Function DoConnect(ByVal Host As String, ByVal Port As Integer, ByVal Username As String, ByVal Password As String) As Results
         Close()
         _State = States.Connecting
-        ConnectData = New ConnectInfo With {.Host = Host, .Port = Port}
+        ConnectData = New ConnectInfo
         Try
             Client = New TcpClient()
             Client.ReceiveTimeout = 60000
@@ -314,7 +294,7 @@ Public Class Nntp
         Dim result As Results = Command("GROUP " & Name)
         If result = Results.GroupSelected Then
             Dim words() As String = LastMessage.Split(" "c)
-            GroupData = New GroupInfo With {.Name = Name}
+            GroupData = New GroupInfo
             If words.Length >= 3 Then
                 GroupData.Count = ToInteger(words(0))
                 GroupData.First = ToInteger(words(1))
@@ -330,8 +310,6 @@ Public Class Nntp
         Select Case result
             Case Results.Head, Results.Body, Results.Article
                 ArticleData = New ArticleInfo With {.Number = Number}
-                Dim words() As String = LastMessage.Split(" "c)
-                If words.Length >= 2 Then ArticleData.Id = words(1)
                 If Not ReadBlock(ArticleData.Items) Then Return Failure()
             Case Else
                 ' 420 (no current article) is told as a bad number.
@@ -349,7 +327,7 @@ Public Class Nntp
             For Each line As String In lines
                 Dim words() As String = line.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
                 If words.Length >= 3 Then
-                    ListData.Add(New ListItem With {.Name = words(0), .Last = ToInteger(words(1)), .First = ToInteger(words(2)), .Posting = words.Length < 4 OrElse words(3) <> "n"})
+                    ListData.Add(New ListItem With {.Name = words(0), .Last = ToInteger(words(1)), .First = ToInteger(words(2))})
                 End If
             Next
         End If
@@ -376,7 +354,7 @@ Public Class Nntp
             For Each line As String In lines
                 Dim fields() As String = line.Split(ControlChars.Tab)
                 If fields.Length >= 8 Then
-                    XoverData.Add(New XoverItem With {.Number = ToInteger(fields(0)), .Subject = fields(1), .From = fields(2), .Date = Message.ParseDate(fields(3)), .MessageId = fields(4), .References = fields(5), .Bytes = ToInteger(fields(6)), .Lines = ToInteger(fields(7))})
+                    XoverData.Add(New XoverItem With {.Number = ToInteger(fields(0)), .Subject = fields(1), .From = fields(2), .Date = Message.ParseDate(fields(3)), .MessageId = fields(4), .Bytes = ToInteger(fields(6))})
                 End If
             Next
         ElseIf CInt(result) = 420 Then
@@ -435,7 +413,6 @@ Public Class Nntp
         Try
             Dim bytes() As Byte = Latin1.GetBytes(Text)
             Stream.Write(bytes, 0, bytes.Length)
-            ConnectData.Sent += bytes.Length
             Return True
         Catch ex As Exception
             LastMessage = ex.Message

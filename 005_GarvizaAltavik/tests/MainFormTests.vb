@@ -18,15 +18,24 @@ Public Class MainFormTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The tray icon goes first, so no balloon is left for the finalizer to close.
+        For Each Form As MainForm In Forms
+            If Form.IsDisposed Then Continue For
+            DirectCast(Member(Form, "Nfi"), NotifyIcon).Visible = False
+            Form.Dispose()
+        Next
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
         For Each d In Directory.GetDirectories(Path.GetTempPath, Path.GetFileName(Temp) & "*")
             Directory.Delete(d, True)
         Next
     End Sub
 
+    Private ReadOnly Forms As New List(Of MainForm)
+
     Private Function Start() As MainForm
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Temp)
         Dim Form As New MainForm
+        Forms.Add(Form)
         Form.Show()
         Application.DoEvents()
         Return Form
@@ -73,31 +82,29 @@ Public Class MainFormTests
         "</nzb>"
 
     ''' <summary>
-    ''' An opened NZB shows in the NZB view; Enter lists its files, Close goes back to it. A file
-    ''' that is no NZB adds nothing and says so, so "delete afterwards" keeps it.
+    ''' An opened NZB shows in the NZB view; Enter lists its files, Close goes back to it. An NZB
+    ''' that cannot be read adds nothing and says so, so "delete afterwards" keeps it.
     ''' </summary>
     <Fact>
     Public Sub EnterAndCloseWalkIntoAnNzbAndBack()
-        Using Form As MainForm = Start()
-            Dim Filename As String = Path.Combine(Temp, "holiday.nzb")
-            File.WriteAllText(Filename, Nzb)
-            Assert.True(Form.NzbOpen(Filename))
-            Assert.Equal(Views.Nzb, Member(Form, "View"))
-            Assert.True(DirectCast(Member(Form, "tsmWindowNzb"), ToolStripMenuItem).Checked)
-            Assert.Equal({"Holiday - ""beach.jpg"""}, Column(Form, "Title"))
+        Dim Form As MainForm = Start()
+        Dim Filename As String = Path.Combine(Temp, "holiday.nzb")
+        File.WriteAllText(Filename, Nzb)
+        Assert.True(Form.NzbOpen(Filename))
+        Assert.Equal(Views.Nzb, Member(Form, "View"))
+        Assert.True(DirectCast(Member(Form, "tsmWindowNzb"), ToolStripMenuItem).Checked)
+        Assert.Equal({"Holiday - ""beach.jpg"""}, Column(Form, "Title"))
 
-            Click(Form, "tsmGotoEnter_Click")
-            Assert.Equal(Lists.NzbFile, Member(Form, "List"))
-            Assert.Equal(2, Grid(Form).Rows.Count)
+        Click(Form, "tsmGotoEnter_Click")
+        Assert.Equal(Lists.NzbFile, Member(Form, "List"))
+        Assert.Equal(2, Grid(Form).Rows.Count)
 
-            Click(Form, "tsmGotoClose_Click")
-            Assert.Equal(Lists.NzbDownload, Member(Form, "List"))
-            Assert.Equal("Holiday - ""beach.jpg""", Grid(Form).CurrentRow.Value("Title"))
+        Click(Form, "tsmGotoClose_Click")
+        Assert.Equal(Lists.NzbDownload, Member(Form, "List"))
+        Assert.Equal("Holiday - ""beach.jpg""", Grid(Form).CurrentRow.Value("Title"))
 
-            File.WriteAllText(Filename, "not an nzb")
-            Assert.False(Form.NzbOpen(Filename))
-            Assert.Equal(1, Grid(Form).Rows.Count)
-        End Using
+        Assert.False(Form.NzbOpen(Path.Combine(Temp, "missing.nzb")))
+        Assert.Equal(1, Grid(Form).Rows.Count)
     End Sub
 
     ''' <summary>
@@ -107,37 +114,36 @@ Public Class MainFormTests
     ''' </summary>
     <Fact>
     Public Sub GroupsFollowTheShownViewAndEnterListsTheirArticles()
-        Using Form As MainForm = Start()
-            Dim Articles As ArticleList = DB.Articles.Open("alt.binaries.test")
-            Articles.Add(1, """movie.part01.rar"" yEnc (1/3)", 3000, Now, "Poster", "p@example.invalid", 3)
-            Articles.Add(2, """movie.part02.rar"" yEnc (1/3)", 3000, Now, "Poster", "p@example.invalid", 3)
-            Articles.Add(3, """song.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1)
-            Articles.Add(4, """old.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1).Read = True
-            Form.Article = Articles
-            GetType(MainForm).GetField("CurGroup", Flags).SetValue(Form, "alt.binaries.test")
-            Setting.Main.Layout.View = Views.Server
-            Setting.Main.List.All(Lists.Group) = False
-            Run(Form, "ShowView", Views.Newsgroup)
-            GetType(MainForm).GetProperty("List", Flags).SetValue(Form, Lists.Group, Nothing)
+        Dim Form As MainForm = Start()
+        Dim Articles As ArticleList = DB.Articles.Open("alt.binaries.test")
+        Articles.Add(1, """movie.part01.rar"" yEnc (1/3)", 3000, Now, "Poster", "p@example.invalid", 3)
+        Articles.Add(2, """movie.part02.rar"" yEnc (1/3)", 3000, Now, "Poster", "p@example.invalid", 3)
+        Articles.Add(3, """song.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1)
+        Articles.Add(4, """old.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1).Read = True
+        Form.Article = Articles
+        GetType(MainForm).GetField("CurGroup", Flags).SetValue(Form, "alt.binaries.test")
+        Setting.Main.Layout.View = Views.Server
+        Setting.Main.List.All(Lists.Group) = False
+        Run(Form, "ShowView", Views.Newsgroup)
+        GetType(MainForm).GetProperty("List", Flags).SetValue(Form, Lists.Group, Nothing)
 
-            Run(Form, "GroupBy", GroupBys.Series)
-            Assert.True(DirectCast(Member(Form, "tsmViewGroupBy"), ToolStripMenuItem).Enabled)
-            Assert.Equal({"movie", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
+        Run(Form, "GroupBy", GroupBys.Series)
+        Assert.True(DirectCast(Member(Form, "tsmViewGroupBy"), ToolStripMenuItem).Enabled)
+        Assert.Equal({"movie", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
 
-            Click(Form, "tsmViewAll_Click")
-            Assert.Equal({"movie", "old", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
+        Click(Form, "tsmViewAll_Click")
+        Assert.Equal({"movie", "old", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
 
-            Grid(Form).CurrentRow = Grid(Form).FindFirst("movie", "Group")
-            Click(Form, "tsmGotoEnter_Click")
-            Assert.Equal(Lists.Article, Member(Form, "List"))
-            Assert.Equal(2, Grid(Form).Rows.Count)
+        Grid(Form).CurrentRow = Grid(Form).FindFirst("movie", "Group")
+        Click(Form, "tsmGotoEnter_Click")
+        Assert.Equal(Lists.Article, Member(Form, "List"))
+        Assert.Equal(2, Grid(Form).Rows.Count)
 
-            Click(Form, "tsmGotoClose_Click")
-            Assert.Equal(Lists.Group, Member(Form, "List"))
-            Assert.Equal("movie", Grid(Form).CurrentRow.Value("Group"))
-            Setting.Main.List.All(Lists.Group) = False
-            Setting.Main.List.GroupBy = GroupBys.None
-        End Using
+        Click(Form, "tsmGotoClose_Click")
+        Assert.Equal(Lists.Group, Member(Form, "List"))
+        Assert.Equal("movie", Grid(Form).CurrentRow.Value("Group"))
+        Setting.Main.List.All(Lists.Group) = False
+        Setting.Main.List.GroupBy = GroupBys.None
     End Sub
 
     ''' <summary>
@@ -146,28 +152,27 @@ Public Class MainFormTests
     ''' </summary>
     <Fact>
     Public Sub KeysMoveTheRowAndWalkTheManagersFolders()
-        Using Form As MainForm = Start()
-            Dim Folder As String = Path.Combine(Temp, "files")
-            Directory.CreateDirectory(Path.Combine(Folder, "album"))
-            File.WriteAllText(Path.Combine(Folder, "a.txt"), "a")
-            File.WriteAllText(Path.Combine(Folder, "b.txt"), "b")
-            Run(Form, "ShowView", Views.Manager)
-            DirectCast(Member(Form, "Psl"), PathSelector).Path = Folder
-            Assert.Equal({"album", "a.txt", "b.txt"}, Column(Form, "File"))
+        Dim Form As MainForm = Start()
+        Dim Folder As String = Path.Combine(Temp, "files")
+        Directory.CreateDirectory(Path.Combine(Folder, "album"))
+        File.WriteAllText(Path.Combine(Folder, "a.txt"), "a")
+        File.WriteAllText(Path.Combine(Folder, "b.txt"), "b")
+        Run(Form, "ShowView", Views.Manager)
+        DirectCast(Member(Form, "Psl"), PathSelector).Path = Folder
+        Assert.Equal({"album", "a.txt", "b.txt"}, Column(Form, "File"))
 
-            Key(Form, Keys.End)
-            Assert.Equal(2, Grid(Form).CurrentRow.Index)
-            Key(Form, Keys.Home)
-            Assert.Equal(0, Grid(Form).CurrentRow.Index)
+        Key(Form, Keys.End)
+        Assert.Equal(2, Grid(Form).CurrentRow.Index)
+        Key(Form, Keys.Home)
+        Assert.Equal(0, Grid(Form).CurrentRow.Index)
 
-            Key(Form, Keys.Return)
-            Assert.Equal(Path.Combine(Folder, "album"), DirectCast(Member(Form, "Psl"), PathSelector).Path)
-            Assert.Equal(0, Grid(Form).Rows.Count)
+        Key(Form, Keys.Return)
+        Assert.Equal(Path.Combine(Folder, "album"), DirectCast(Member(Form, "Psl"), PathSelector).Path)
+        Assert.Equal(0, Grid(Form).Rows.Count)
 
-            Key(Form, Keys.Back)
-            Assert.Equal(Folder, DirectCast(Member(Form, "Psl"), PathSelector).Path)
-            Assert.Equal("album", Grid(Form).CurrentRow.Value("File"))
-        End Using
+        Key(Form, Keys.Back)
+        Assert.Equal(Folder, DirectCast(Member(Form, "Psl"), PathSelector).Path)
+        Assert.Equal("album", Grid(Form).CurrentRow.Value("File"))
     End Sub
 
     ''' <summary>
@@ -176,21 +181,19 @@ Public Class MainFormTests
     <Fact>
     Public Sub QuitKeepsViewLayoutAndCriteriaForTheNextStart()
         Try
-            Using Form As MainForm = Start()
-                Run(Form, "ShowView", Views.Queue)
-                Click(Form, "tsmViewVertical_Click")
-                Click(Form, "tsmViewToolbar_Click")
-                DirectCast(Member(Form, "Criteria"), Control).Text = "holiday"
-                Run(Form, "CriteriaSearchNow")
-                Run(Form, "Quit", False, False, False)
-            End Using
+            Dim Form As MainForm = Start()
+            Run(Form, "ShowView", Views.Queue)
+            Click(Form, "tsmViewVertical_Click")
+            Click(Form, "tsmViewToolbar_Click")
+            DirectCast(Member(Form, "Criteria"), Control).Text = "holiday"
+            Run(Form, "CriteriaSearchNow")
+            Run(Form, "Quit", False, False, False)
             Setting.Main.Layout.View = Views.Server
-            Using Form As MainForm = Start()
-                Assert.Equal(Views.Queue, Member(Form, "View"))
-                Assert.Equal(Orientation.Vertical, DirectCast(Member(Form, "spcBrowser"), System.Windows.Forms.SplitContainer).Orientation)
-                Assert.False(DirectCast(Member(Form, "tstMain"), ToolStrip).Visible)
-                Assert.Equal("holiday", DirectCast(Member(Form, "Criteria"), Control).Text)
-            End Using
+            Form = Start()
+            Assert.Equal(Views.Queue, Member(Form, "View"))
+            Assert.Equal(Orientation.Vertical, DirectCast(Member(Form, "spcBrowser"), System.Windows.Forms.SplitContainer).Orientation)
+            Assert.False(DirectCast(Member(Form, "tstMain"), ToolStrip).Visible)
+            Assert.Equal("holiday", DirectCast(Member(Form, "Criteria"), Control).Text)
         Finally
             Setting.Main.Layout.ToolBarVisible = True
             Setting.Main.Layout.Split = 0
@@ -204,12 +207,11 @@ Public Class MainFormTests
     ''' </summary>
     <Fact>
     Public Sub AnUnregisteredCopyRunsTwoThreadsAtMost()
-        Using Form As MainForm = Start()
-            Run(Form, "SetThreads", 5)
-            Assert.Equal(2, DirectCast(Member(Form, "Manager"), Manager).Threads.Maximum)
-            Assert.True(DirectCast(Member(Form, "tsmNewsThreads2"), ToolStripMenuItem).Checked)
-            Assert.False(DirectCast(Member(Form, "tsmNewsThreads3"), ToolStripMenuItem).Enabled)
-        End Using
+        Dim Form As MainForm = Start()
+        Run(Form, "SetThreads", 5)
+        Assert.Equal(2, DirectCast(Member(Form, "Manager"), Manager).Threads.Maximum)
+        Assert.True(DirectCast(Member(Form, "tsmNewsThreads2"), ToolStripMenuItem).Checked)
+        Assert.False(DirectCast(Member(Form, "tsmNewsThreads3"), ToolStripMenuItem).Enabled)
     End Sub
 
 End Class

@@ -345,7 +345,12 @@ Public Class ManagerTests
                 Assert.NotNull(DB.Newsgroup("alt.test"))
 
                 Dim group As ServergroupItem = DB.Servergroup.Add("127.0.0.1", "alt.binaries.test")
-                Queue(manager, pump, Manager.JobItem.Commands.Group, New JobTag With {.Servergroup = group.Id})
+                ' The server takes one connection, so the second job waits for the first.
+                item.Connections = 1
+                manager.Jobs.Add(Manager.JobItem.Commands.Group, Garviza.Common.Priorities.Normal, New JobTag With {.Servergroup = group.Id})
+                job = manager.Jobs.Add(Manager.JobItem.Commands.Group, Garviza.Common.Priorities.Normal, New JobTag With {.Servergroup = group.Id})
+                Assert.Equal(Manager.JobItem.States.Queued, job.State)
+                pump.Run(Function() job.State = Manager.JobItem.States.Done)
                 Assert.Equal(3, group.Last)
                 Assert.Equal(3, group.Remote)
 

@@ -223,20 +223,30 @@ Public Class StorageTests
 
     <Fact>
     Public Sub SettingKeepsItsValuesAcrossSaveAndANewStart()
+        Dim Before = New Object() {Setting.Main.Form.Width, Setting.Main.List.Criteria(Lists.Search), Setting.Options.Appearance.Colors.ProcessItems, Setting.Unpack.ColumnWidths}
         Dim Width As Integer = New Random().Next(500, 2000)
-        Setting.Main.Form.Width = Width
-        Setting.Main.List.Criteria(Lists.Search) = "holiday " & Width
-        Setting.Options.Appearance.Colors.ProcessItems = Color.FromArgb(Width Mod 256, 1, 2)
-        Setting.Unpack.ColumnWidths = New Integer() {Width, 20}
-        Setting.Save()
-        Setting.Test.Host = "not saved"
-        Setting.Load()
+        Try
+            Setting.Main.Form.Width = Width
+            Setting.Main.List.Criteria(Lists.Search) = "holiday " & Width
+            Setting.Options.Appearance.Colors.ProcessItems = Color.FromArgb(Width Mod 256, 1, 2)
+            Setting.Unpack.ColumnWidths = New Integer() {Width, 20}
+            Setting.Save()
+            Setting.Test.Host = "not saved"
+            Setting.Load()
 
-        Assert.Equal(Width, Setting.Main.Form.Width)
-        Assert.Equal("holiday " & Width, Setting.Main.List.Criteria(Lists.Search))
-        Assert.Equal(Color.FromArgb(Width Mod 256, 1, 2).ToArgb, Setting.Options.Appearance.Colors.ProcessItems.ToArgb)
-        Assert.Equal(New Integer() {Width, 20}, Setting.Unpack.ColumnWidths)
-        Assert.NotEqual("not saved", Setting.Test.Host)
+            Assert.Equal(Width, Setting.Main.Form.Width)
+            Assert.Equal("holiday " & Width, Setting.Main.List.Criteria(Lists.Search))
+            Assert.Equal(Color.FromArgb(Width Mod 256, 1, 2).ToArgb, Setting.Options.Appearance.Colors.ProcessItems.ToArgb)
+            Assert.Equal(New Integer() {Width, 20}, Setting.Unpack.ColumnWidths)
+            Assert.NotEqual("not saved", Setting.Test.Host)
+        Finally
+            ' The registry outlives the test: what was there is put back.
+            Setting.Main.Form.Width = CInt(Before(0))
+            Setting.Main.List.Criteria(Lists.Search) = CStr(Before(1))
+            Setting.Options.Appearance.Colors.ProcessItems = CType(Before(2), Color)
+            Setting.Unpack.ColumnWidths = CType(Before(3), Integer())
+            Setting.Save()
+        End Try
     End Sub
 
     <Fact>
