@@ -233,8 +233,10 @@ Partial Public Class MainForm
 
         Select Case View
             Case Views.Nzb
+                ' The NZB list is repainted whole, so a download that ended shows its last state;
+                ' a file list only while its NZB downloads.
                 For Each Nzb As NzbItem In DB.Nzb
-                    If Nzb.Busy Then NzbRepaint(Nzb)
+                    If Nzb.Busy OrElse List = Lists.NzbDownload Then NzbRepaint(Nzb)
                 Next
             Case Views.Queue
                 For Each Row As FastGrid.Row In Fgr.Rows
