@@ -116,7 +116,8 @@ Public Class FormsTests
         Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If TypeOf f Is MessageForm Then
+                                   ' Only this test's message, should another test show one meanwhile.
+                                   If TypeOf f Is MessageForm AndAlso f.Controls.Find("labText", True)(0).Text.StartsWith(Text.Split("|"c)(0)) Then
                                        t.Stop()
                                        Act(f)
                                        Exit For
