@@ -29,7 +29,7 @@ passed=0; failed=0
 for p in "${projects[@]}"; do
   case "$p" in */tests/*) ;; *) continue ;; esac
   dll=$(dirname "$p")/bin/Debug/net48/$(basename "$p" .vbproj).dll
-  out=$(xvfb-run -a mono "$runner" "$dll" -noshadow 2>&1); echo "$out"
+  out=$(timeout 900 xvfb-run -a mono "$runner" "$dll" -noshadow 2>&1); echo "$out"
   line=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)
   if [ -z "$line" ]; then failed=$((failed + 1)); continue; fi
   total=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/')

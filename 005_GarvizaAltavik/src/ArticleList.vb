@@ -289,8 +289,8 @@ Public Class ArticleItem
 End Class
 
 ''' <summary>
-''' Where an article can be fetched: a flat list of sources, four numbers each: the service
-''' (0 for a news server), the server, the servergroup id (stored negated) and the article number
+''' Where an article can be fetched: a flat list of sources, four numbers each: the part of a
+''' multi-part post (the service slot), the server, the servergroup id (stored negated) and the article number
 ''' in that servergroup. A multi-part article has one source per part and servergroup. First and
 ''' Next walk the sources.
 ''' </summary>

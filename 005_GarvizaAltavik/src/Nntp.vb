@@ -305,11 +305,18 @@ Public Class Nntp
     End Function
 
     Friend Function DoArticle(ByVal Number As Integer, ByVal Segment As Segments) As Results
+        Return DoArticle(Number.ToString, Segment)
+    End Function
+
+    ''' <summary>
+    ''' Fetches by article number, or by message-id ("&lt;id&gt;", as an NZB file names its segments).
+    ''' </summary>
+    Friend Function DoArticle(ByVal Id As String, ByVal Segment As Segments) As Results
         Static verbs() As String = {"HEAD ", "BODY ", "ARTICLE "}
-        Dim result As Results = Command(verbs(Segment) & Number.ToString)
+        Dim result As Results = Command(verbs(Segment) & Id)
         Select Case result
             Case Results.Head, Results.Body, Results.Article
-                ArticleData = New ArticleInfo With {.Number = Number}
+                ArticleData = New ArticleInfo With {.Number = CInt(Val(Id))}
                 If Not ReadBlock(ArticleData.Items) Then Return Failure()
             Case Else
                 ' 420 (no current article) is told as a bad number.

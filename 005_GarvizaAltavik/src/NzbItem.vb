@@ -13,7 +13,7 @@ Public Class NzbItem
     Private _Host As String
     Private _ActiveFile As File
     Private Worker As Threading.Thread
-    Private Client As Net.Sockets.TcpClient
+    Private Client As Nntp
     Private Stopping As Boolean
 #End Region
 
@@ -75,7 +75,7 @@ Public Class NzbItem
     ''' </summary>
     Public Sub [Stop]()
         Stopping = True
-        Dim Connection As Net.Sockets.TcpClient = Client
+        Dim Connection As Nntp = Client
         If Connection IsNot Nothing Then Connection.Close()
         If Worker IsNot Nothing Then Worker.Join(5000)
         _Host = Nothing
@@ -90,40 +90,27 @@ Public Class NzbItem
                 Account = DB.Account(Name)
                 If Account IsNot Nothing Then Exit For
             Next
-            Client = New Net.Sockets.TcpClient(Server.Host, If(Server.Port > 0, Server.Port, 119))
-            Dim Stream As Net.Sockets.NetworkStream = Client.GetStream
-            Dim Reader As New IO.StreamReader(Stream, Text.Encoding.GetEncoding(28591))
-            Dim Writer As New IO.StreamWriter(Stream, Text.Encoding.GetEncoding(28591))
-            Writer.NewLine = vbCrLf
-            Writer.AutoFlush = True
-            If Not Reader.ReadLine.StartsWith("20") Then Return
-            If Account IsNot Nothing AndAlso Account.Username <> String.Empty Then
-                Writer.WriteLine("AUTHINFO USER " & Account.Username)
-                If Reader.ReadLine.StartsWith("381") Then Writer.WriteLine("AUTHINFO PASS " & Account.Password) : Reader.ReadLine()
-            End If
+            Client = New Nntp
+            Select Case Client.DoConnect(Server.Host, If(Server.Port > 0, Server.Port, 119), If(Account Is Nothing, Nothing, Account.Username), If(Account Is Nothing, Nothing, Account.Password))
+                Case Nntp.Results.Posting, Nntp.Results.NoPosting
+                Case Else : Return
+            End Select
             For Each Item As File In _Files
                 If Item.Failed OrElse Item.Done >= Item.Segments.Count Then Continue For
                 _ActiveFile = Item
                 Do While Item.Done < Item.Segments.Count AndAlso Not Stopping
-                    Writer.WriteLine("BODY " & Item.Segments(Item.Done))
-                    If Not Reader.ReadLine.StartsWith("222") Then
-                        ' The article is gone (or refused): the file cannot be completed.
+                    If Client.DoArticle(Item.Segments(Item.Done), Nntp.Segments.Body) <> Nntp.Results.Body Then
+                        ' A lost connection ends the download; a missing (or refused) article
+                        ' means the file cannot be completed.
+                        If Client.State = Nntp.States.Disconnected Then Return
                         Item.Failed = True
                         Exit Do
                     End If
-                    Dim Lines As New List(Of String)
-                    Do
-                        Dim Line As String = Reader.ReadLine
-                        If Line Is Nothing Then Return
-                        If Line = "." Then Exit Do
-                        If Line.StartsWith("..") Then Line = Line.Substring(1)
-                        Lines.Add(Line)
-                    Loop
-                    Item.Save(New Message(Lines))
+                    Item.Save(New Message(Client.ArticleData.Items))
                 Loop
                 If Stopping Then Exit For
             Next
-            Writer.WriteLine("QUIT")
+            Client.DoQuit()
         Catch
         Finally
             If Client IsNot Nothing Then Client.Close()
