@@ -169,7 +169,10 @@ Public Class WindowsTests
     <Fact>
     Public Sub FileProcessorDoesEveryJobAddedWhileItRuns()
         Dim Folder As String = NewFolder()
+        Dim Previous As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Try
+            ' As in the program, the events come back on the thread that adds the jobs.
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
             Dim Processor As New FileProcessor
             Dim Done As Integer
             AddHandler Processor.ItemDone, Sub(s As FileProcessor, i As FileProcessor.Item) Threading.Interlocked.Increment(Done)
@@ -178,15 +181,17 @@ Public Class WindowsTests
                 File.WriteAllText(Name, "x")
                 Processor.Delete(Name)
                 Assert.False(Processor.Involved(Path.Combine(Folder, "none")))
-                If i Mod 20 = 0 Then Threading.Thread.Sleep(20)
+                If i Mod 20 = 0 Then Application.DoEvents() : Threading.Thread.Sleep(20)
             Next
             Dim Ends As Date = Now.AddSeconds(20)
             Do Until Done = 200 OrElse Now > Ends
+                Application.DoEvents()
                 Threading.Thread.Sleep(20)
             Loop
             Assert.Equal(0, Processor.Count)
             Assert.Empty(Directory.GetFiles(Folder))
         Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(Previous)
             Directory.Delete(Folder, True)
         End Try
     End Sub
