@@ -383,7 +383,7 @@ Partial Public Class MainForm
             End If
             FastGridGoto(Fgr, Index, False)
             StatusbarListCount(DB.Library.Count)
-            If spcBrowser.Panel1Collapsed Then
+            If ListHidden Then
               EnterItem()
             Else
               Fgr.Focus()
@@ -420,7 +420,7 @@ Partial Public Class MainForm
           Next
           FastGridGoto(Fgr, Index, False)
           StatusbarListCount(0)
-          If spcBrowser.Panel1Collapsed Then
+          If ListHidden Then
             EnterItem()
           Else
             Fgr.Focus()

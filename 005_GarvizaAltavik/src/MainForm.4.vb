@@ -172,7 +172,7 @@ Partial Public Class MainForm
         Dim currentList = List
         Dim hasRows = (Fgr.Rows.Count > 0)
         Dim hasCurrentRow = (Fgr.CurrentRow IsNot Nothing)
-        Dim browserVisible = Not spcBrowser.Panel1Collapsed
+        Dim browserVisible = Not ListHidden
 
         ' Menu's
         tsmFileOpen.Enabled = browserVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Library OrElse currentList = Lists.File)
@@ -266,8 +266,8 @@ Partial Public Class MainForm
         tsmWindowLibrary.Checked = (View = Views.Library)
         tsmWindowManager.Checked = (View = Views.Manager)
 
-        tsmGotoClose.Enabled = (currentList = Lists.NzbFile OrElse currentList = Lists.Article OrElse currentList = Lists.File OrElse currentList = Lists.Group OrElse ((currentList = Lists.Search OrElse currentList = Lists.Library) AndAlso spcBrowser.Panel1Collapsed))
-        tsmGotoEnter.Enabled = hasRows AndAlso (Not spcBrowser.Panel1Collapsed) AndAlso currentList <> Lists.Server AndAlso currentList <> Lists.Account AndAlso currentList <> Lists.NzbFile AndAlso currentList <> Lists.Queue
+        tsmGotoClose.Enabled = (currentList = Lists.NzbFile OrElse currentList = Lists.Article OrElse currentList = Lists.File OrElse currentList = Lists.Group OrElse ((currentList = Lists.Search OrElse currentList = Lists.Library) AndAlso ListHidden))
+        tsmGotoEnter.Enabled = hasRows AndAlso (Not ListHidden) AndAlso currentList <> Lists.Server AndAlso currentList <> Lists.Account AndAlso currentList <> Lists.NzbFile AndAlso currentList <> Lists.Queue
         tsmGotoFirst.Enabled = Not (currentList = Lists.Queue)
         tsmGotoPrevious.Enabled = Not (currentList = Lists.Queue)
         tsmGotoNext.Enabled = Not (currentList = Lists.Queue)

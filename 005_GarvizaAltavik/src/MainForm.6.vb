@@ -20,6 +20,8 @@ Partial Public Class MainForm
     Public Enum LayoutSplits
         Horizontal
         Vertical
+        ' Added to either: the browser stands before the list (View > Flip).
+        Flipped
     End Enum
 
     ' Product number of the registration entries.
@@ -53,17 +55,53 @@ Partial Public Class MainForm
 
     Private Property LayoutSplit() As LayoutSplits
         Get
-            If spcBrowser.Orientation = Orientation.Vertical Then Return LayoutSplits.Vertical
-            Return LayoutSplits.Horizontal
+            LayoutSplit = If(spcBrowser.Orientation = Orientation.Vertical, LayoutSplits.Vertical, LayoutSplits.Horizontal)
+            If spcBrowser.Panel2.Contains(Fgr) Then LayoutSplit = LayoutSplit Or LayoutSplits.Flipped
         End Get
         Set(ByVal Value As LayoutSplits)
-            If Value = LayoutSplits.Vertical Then
+            ' The panels keep their shares of the pane, and the browser its full screen.
+            Dim Hidden As Boolean = ListHidden
+            spcBrowser.Panel1Collapsed = False
+            spcBrowser.Panel2Collapsed = False
+            Dim Share As Single = spcBrowser.SplitterPercent
+            If (Value And LayoutSplits.Vertical) <> 0 Then
                 spcBrowser.Orientation = Orientation.Vertical
             Else
                 spcBrowser.Orientation = Orientation.Horizontal
             End If
-            tsmViewHorizontal.Checked = (Value <> LayoutSplits.Vertical)
-            tsmViewVertical.Checked = (Value = LayoutSplits.Vertical)
+            If ((Value And LayoutSplits.Flipped) <> 0) <> spcBrowser.Panel2.Contains(Fgr) Then
+                ' The list and the browser change panels.
+                Dim First(spcBrowser.Panel1.Controls.Count - 1), Second(spcBrowser.Panel2.Controls.Count - 1) As Control
+                spcBrowser.Panel1.Controls.CopyTo(First, 0)
+                spcBrowser.Panel2.Controls.CopyTo(Second, 0)
+                spcBrowser.Panel1.Controls.AddRange(Second)
+                spcBrowser.Panel2.Controls.AddRange(First)
+                Dim Padding As Padding = spcBrowser.Panel1.Padding
+                spcBrowser.Panel1.Padding = spcBrowser.Panel2.Padding
+                spcBrowser.Panel2.Padding = Padding
+                Share = 1 - Share
+            End If
+            spcBrowser.SplitterPercent = Share
+            ListHidden = Hidden
+            tsmViewHorizontal.Checked = ((Value And LayoutSplits.Vertical) = 0)
+            tsmViewVertical.Checked = ((Value And LayoutSplits.Vertical) <> 0)
+            tsmViewFlip.Checked = ((Value And LayoutSplits.Flipped) <> 0)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The browser fills the pane and the list's panel is collapsed (Browser > Full screen).
+    ''' </summary>
+    Private Property ListHidden() As Boolean
+        Get
+            Return If(spcBrowser.Panel2.Contains(Fgr), spcBrowser.Panel2Collapsed, spcBrowser.Panel1Collapsed)
+        End Get
+        Set(ByVal Value As Boolean)
+            If spcBrowser.Panel2.Contains(Fgr) Then
+                spcBrowser.Panel2Collapsed = Value
+            Else
+                spcBrowser.Panel1Collapsed = Value
+            End If
         End Set
     End Property
 
@@ -144,7 +182,7 @@ Partial Public Class MainForm
         With Setting.Main.Layout
             If .SplitSpeedBar > 0 AndAlso .SplitSpeedBar < spcSpeedbar.Height Then spcSpeedbar.SplitterDistance = .SplitSpeedBar
             If .SplitHelpBar > 0 AndAlso .SplitHelpBar < spcHelpbar.Width Then spcHelpbar.SplitterDistance = .SplitHelpBar
-            If .SplitBrowser > 0 AndAlso .SplitBrowser < If(LayoutSplit = LayoutSplits.Vertical, spcBrowser.Width, spcBrowser.Height) Then spcBrowser.SplitterDistance = .SplitBrowser
+            If .SplitBrowser > 0 AndAlso .SplitBrowser < If(spcBrowser.Orientation = Orientation.Vertical, spcBrowser.Width, spcBrowser.Height) Then spcBrowser.SplitterDistance = .SplitBrowser
         End With
 
         If New Registration(Product).GetState() = Registration.States.Expired Then
@@ -1022,8 +1060,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub tsmGotoClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmGotoClose.Click, tsbClose.Click
         Help.Browse("gotoclose")
-        If spcBrowser.Panel1Collapsed Then
-            spcBrowser.Panel1Collapsed = False
+        If ListHidden Then
+            ListHidden = False
             Fgr.Focus()
             SetState()
             Exit Sub
@@ -1068,7 +1106,7 @@ Partial Public Class MainForm
         Fgr.CurrentRow = Fgr.Rows(Index)
         Fgr.CurrentRow.EnsureVisible(FastGrid.Row.Positions.Center)
         ' With the list hidden, the browser follows the cursor.
-        If spcBrowser.Panel1Collapsed Then EnterItem()
+        If ListHidden Then EnterItem()
     End Sub
 
     Private Sub tsmGotoFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmGotoFirst.Click
@@ -1170,15 +1208,19 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tsmViewHorizontal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmViewHorizontal.Click
-        LayoutSplit = LayoutSplits.Horizontal
+        LayoutSplit = LayoutSplit And LayoutSplits.Flipped
     End Sub
 
     Private Sub tsmViewVertical_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmViewVertical.Click
-        LayoutSplit = LayoutSplits.Vertical
+        LayoutSplit = LayoutSplits.Vertical Or (LayoutSplit And LayoutSplits.Flipped)
+    End Sub
+
+    Private Sub tsmViewFlip_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmViewFlip.Click
+        LayoutSplit = LayoutSplit Xor LayoutSplits.Flipped
     End Sub
 
     Private Sub tsbLayout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbLayout.Click
-        LayoutSplit = If(LayoutSplit = LayoutSplits.Horizontal, LayoutSplits.Vertical, LayoutSplits.Horizontal)
+        LayoutSplit = LayoutSplit Xor LayoutSplits.Vertical
     End Sub
 
     Private Sub GroupBy(ByVal Value As GroupBys)

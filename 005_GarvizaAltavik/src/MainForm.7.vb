@@ -242,7 +242,7 @@ Partial Public Class MainForm
     ''' The browser fills the pane; Go to > Close brings the list back.
     ''' </summary>
     Private Sub tsmBrowserFullscreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmBrowserFullscreen.Click
-        spcBrowser.Panel1Collapsed = Not spcBrowser.Panel1Collapsed
+        ListHidden = Not ListHidden
         SetState()
     End Sub
 

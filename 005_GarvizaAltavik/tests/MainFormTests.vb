@@ -184,6 +184,7 @@ Public Class MainFormTests
             Dim Form As MainForm = Start()
             Run(Form, "ShowView", Views.Queue)
             Click(Form, "tsmViewVertical_Click")
+            Click(Form, "tsmViewFlip_Click")
             Click(Form, "tsmViewToolbar_Click")
             DirectCast(Member(Form, "Criteria"), Control).Text = "holiday"
             Run(Form, "CriteriaSearchNow")
@@ -192,6 +193,7 @@ Public Class MainFormTests
             Form = Start()
             Assert.Equal(Views.Queue, Member(Form, "View"))
             Assert.Equal(Orientation.Vertical, DirectCast(Member(Form, "spcBrowser"), System.Windows.Forms.SplitContainer).Orientation)
+            Assert.True(DirectCast(Member(Form, "spcBrowser"), System.Windows.Forms.SplitContainer).Panel1.Contains(DirectCast(Member(Form, "Browser"), Control)))
             Assert.False(DirectCast(Member(Form, "tstMain"), ToolStrip).Visible)
             Assert.Equal("holiday", DirectCast(Member(Form, "Criteria"), Control).Text)
         Finally
