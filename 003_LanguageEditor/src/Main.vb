@@ -125,6 +125,22 @@ Public Class Main
     If (MsgBox("Do you really want to delete the current row?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes) Then e.Cancel = True
   End Sub
 
+
+  Private Sub Dgv_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Dgv.KeyDown
+    ' Mono's grid deletes the selected rows on the Delete key without raising UserDeletingRow, so
+    ' the key asks through that handler here and removes the rows itself.
+    If (e.KeyCode = Keys.Delete AndAlso Not Dgv.IsCurrentCellInEditMode AndAlso Dgv.SelectedRows.Count > 0) Then
+      e.Handled = True
+      Dim rows(Dgv.SelectedRows.Count - 1) As DataGridViewRow
+      Dgv.SelectedRows.CopyTo(rows, 0)
+      For Each row As DataGridViewRow In rows
+        Dim args As New DataGridViewRowCancelEventArgs(row)
+        Dgv_UserDeletingRow(Dgv, args)
+        If (Not args.Cancel) Then Dgv.Rows.Remove(row)
+      Next
+    End If
+  End Sub
+
 #End Region
 
 #End Region
