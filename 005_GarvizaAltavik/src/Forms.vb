@@ -106,7 +106,7 @@ Public Class SelectByIconForm
     AddButton(Icons.Folder)
     Dim BtnWidth As Integer = Tst.Padding.Left + Tst.Padding.Right
     For Each Btn In Tst.Items
-      BtnWidth += Btn.width
+      BtnWidth += Btn.GetPreferredSize(Size.Empty).Width
     Next
     ' Adds the non-client width to the summed item widths, separators included, plus a 4-pixel
     ' margin.
