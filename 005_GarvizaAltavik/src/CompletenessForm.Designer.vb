@@ -188,6 +188,7 @@ Partial Class CompletenessForm
         Me.labAvailableCount.Size = New System.Drawing.Size(8, 25)
         Me.labAvailableCount.TabIndex = 5
         Me.labAvailableCount.UseMnemonic = False
+        Me.labAvailableCount.UseCompatibleTextRendering = True
         '
         'labMissingCount
         '
@@ -201,6 +202,7 @@ Partial Class CompletenessForm
         Me.labMissingCount.Size = New System.Drawing.Size(8, 25)
         Me.labMissingCount.TabIndex = 9
         Me.labMissingCount.UseMnemonic = False
+        Me.labMissingCount.UseCompatibleTextRendering = True
         '
         'labRepairCount
         '
@@ -214,6 +216,7 @@ Partial Class CompletenessForm
         Me.labRepairCount.Size = New System.Drawing.Size(8, 25)
         Me.labRepairCount.TabIndex = 12
         Me.labRepairCount.UseMnemonic = False
+        Me.labRepairCount.UseCompatibleTextRendering = True
         '
         'chkRepair
         '
