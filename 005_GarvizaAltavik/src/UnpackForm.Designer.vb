@@ -214,6 +214,7 @@ Partial Class UnpackForm
         '
         'tstPassword
         '
+        Me.tstPassword.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
         Me.tstPassword.Name = "tstPassword"
         Me.tstPassword.Size = New System.Drawing.Size(100, 24)
         Me.tstPassword.ToolTipText = "Password required for extraction"
