@@ -180,7 +180,7 @@ Partial Public Class MainForm
         ' Or, not AndAlso: with the browser pane collapsed, Save stays enabled even for an empty
         ' list.
         tsmFileSave.Enabled = (currentList = Lists.Article OrElse currentList = Lists.Search) AndAlso (hasRows Or Not browserVisible)
-        tsmFileSaveAs.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = 0) OrElse currentList = Lists.Queue)
+        tsmFileSaveAs.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = Search.Sources.Keyword) OrElse currentList = Lists.Queue)
         tsmFileCopy.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
         tsmFileMove.Enabled = tsmFileCopy.Enabled
         tsmFileBackup.Enabled = hasCurrentRow AndAlso (currentList = Lists.File OrElse currentList = Lists.Drive)
@@ -198,7 +198,7 @@ Partial Public Class MainForm
         tsmEditCut.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
         tsmEditCopy.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.File OrElse currentList = Lists.Library)
         tsmEditPaste.Enabled = browserVisible AndAlso currentList = Lists.File AndAlso Clip.Count > 0
-        tsmEditToggle.Enabled = browserVisible AndAlso hasRows AndAlso (currentList <> Lists.Search OrElse Setting.Main.Search.Source <> 0) AndAlso currentList <> Lists.NzbDownload AndAlso currentList <> Lists.Library AndAlso currentList <> Lists.Drive
+        tsmEditToggle.Enabled = browserVisible AndAlso hasRows AndAlso (currentList <> Lists.Search OrElse Setting.Main.Search.Source <> Search.Sources.Keyword) AndAlso currentList <> Lists.NzbDownload AndAlso currentList <> Lists.Library AndAlso currentList <> Lists.Drive
         tsmEditSelectAll.Enabled = browserVisible AndAlso hasRows
         tsmEditInvertSelection.Enabled = browserVisible AndAlso hasRows
         tsmEditSelectSeries.Enabled = browserVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.File OrElse currentList = Lists.Library OrElse currentList = Lists.Search OrElse currentList = Lists.Queue)
@@ -282,7 +282,7 @@ Partial Public Class MainForm
         tsmNewsBlockAuthor.Enabled = hasCurrentRow AndAlso currentList = Lists.Article
 
         tsmToolsLookup.Enabled = hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.Search OrElse currentList = Lists.File)
-        tsmToolsCompleteness.Enabled = hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = 0) OrElse currentList = Lists.File)
+        tsmToolsCompleteness.Enabled = hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = Search.Sources.Keyword) OrElse currentList = Lists.File)
 
         tsmHelpUpdate.Enabled = Not Updater.Busy
 

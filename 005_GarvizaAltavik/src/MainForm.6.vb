@@ -317,7 +317,28 @@ Partial Public Class MainForm
         SetState()
     End Sub
 
+    Private CriteriaSources As New ContextMenuStrip
+
     Private Sub Criteria_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Criteria.ButtonClick
+        If View <> Views.Search Then
+            CriteriaSearchNow()
+            Exit Sub
+        End If
+        ' In the Search view the button chooses where results come from: the local headers
+        ' (Setting.Main.Search.Source 0) or a web provider (1 and up); choosing one searches.
+        Dim names As New List(Of String)({"Local headers"})
+        names.AddRange(NzbSearch.GetProviderNames())
+        CriteriaSources.Items.Clear()
+        For i = 0 To names.Count - 1
+            Dim item = CriteriaSources.Items.Add(names(i), Nothing, AddressOf CriteriaSource_Click)
+            item.Tag = i
+            DirectCast(item, ToolStripMenuItem).Checked = (i = Setting.Main.Search.Source)
+        Next
+        CriteriaSources.Show(Criteria, New Point(Criteria.Width, 0), ToolStripDropDownDirection.AboveLeft)
+    End Sub
+
+    Private Sub CriteriaSource_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Setting.Main.Search.Source = CInt(DirectCast(sender, ToolStripItem).Tag)
         CriteriaSearchNow()
     End Sub
 

@@ -147,6 +147,35 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' In the Search view the box's button chooses a web provider and searches it; Save keeps the
+    ''' chosen result as an NZB download.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSearchButtonChoosesAWebProviderAndSaveKeepsAResultAsNzb()
+        Using Web As New WebServer
+            Try
+                Dim Form As MainForm = Start()
+                Run(Form, "ShowView", Views.Search)
+                DirectCast(Member(Form, "Criteria"), Control).Text = "Linux"
+                Click(Form, "Criteria_ButtonClick")
+                Dim Sources = DirectCast(Member(Form, "CriteriaSources"), ContextMenuStrip)
+                Assert.Equal("Binsearch", Sources.Items(1).Text)
+                Sources.Items(1).PerformClick()
+                Assert.Equal(1, Setting.Main.Search.Source)
+                Assert.NotEmpty(Column(Form, "Subject"))
+                Assert.All(Column(Form, "Subject"), Sub(s) Assert.Contains("linux", s, StringComparison.OrdinalIgnoreCase))
+
+                Dim Subject = Column(Form, "Subject")(0)
+                Grid(Form).CurrentRow = Grid(Form).Rows(0)
+                Click(Form, "tsmFileSave_Click")
+                Assert.NotEmpty(DB.Nzb(Subject).Files)
+            Finally
+                Setting.Main.Search.Source = 0
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' In the Manager the keys move the current row; Enter opens a folder, Back returns to the
     ''' folder above with the one left as the current row.
     ''' </summary>
