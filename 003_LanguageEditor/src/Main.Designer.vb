@@ -169,6 +169,7 @@ Partial Class Main
     'Dgv
     '
     Me.Dgv.AllowUserToAddRows = False
+    Me.Dgv.AllowUserToDeleteRows = False
     Me.Dgv.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
     Me.Dgv.BorderStyle = System.Windows.Forms.BorderStyle.None
     Me.Dgv.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None

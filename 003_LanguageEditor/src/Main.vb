@@ -127,8 +127,9 @@ Public Class Main
 
 
   Private Sub Dgv_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Dgv.KeyDown
-    ' Mono's grid deletes the selected rows on the Delete key without raising UserDeletingRow, so
-    ' the key asks through that handler here and removes the rows itself.
+    ' The grid deletes no rows by itself (AllowUserToDeleteRows is off: Mono's grid would delete them
+    ' on the Delete key whatever e.Handled says), so the key asks through UserDeletingRow here and
+    ' removes the rows itself.
     If (e.KeyCode = Keys.Delete AndAlso Not Dgv.IsCurrentCellInEditMode AndAlso Dgv.SelectedRows.Count > 0) Then
       e.Handled = True
       Dim rows(Dgv.SelectedRows.Count - 1) As DataGridViewRow
