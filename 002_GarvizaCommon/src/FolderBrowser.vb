@@ -7,6 +7,7 @@ Public Class FolderBrowser
     Private _ShowHidden As Boolean
     Private _ShowSystem As Boolean
     Private _ShowLines As Boolean = True
+    Private _SelectedPath As String = String.Empty
     Dim Setting As New Settings
 
 #End Region
@@ -54,6 +55,11 @@ Public Class FolderBrowser
                     End If
                 End If
         End Select
+    End Sub
+
+    Private Sub Tvw_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles Tvw.AfterSelect
+        ' Kept when chosen: Mono clears the tree's selection when ShowDialog returns and the handles go.
+        _SelectedPath = CStr(e.Node.Tag)
     End Sub
 
     Private Sub Tvw_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles Tvw.BeforeExpand
@@ -119,8 +125,7 @@ Public Class FolderBrowser
 
     Public Property SelectedPath() As String
         Get
-            If Tvw.SelectedNode Is Nothing Then Return String.Empty
-            Return CStr(Tvw.SelectedNode.Tag)
+            Return _SelectedPath
         End Get
         Set(ByVal value As String)
             Dim Parent As Object
@@ -129,11 +134,11 @@ Public Class FolderBrowser
             Dim Index As Integer = -1
             Nodes = Tvw.Nodes
             Do
-                Index = value.IndexOf("\", Index + 1)
+                Index = value.IndexOf(IO.Path.DirectorySeparatorChar, Index + 1)
                 If Index = -1 Then
                     Index = value.Length
-                ElseIf Index = 2 Then
-                    Index = 3
+                ElseIf Index = IO.Path.GetPathRoot(value).Length - 1 Then
+                    Index += 1
                 End If
                 Parent = value.Substring(0, Index)
                 For Each Node In Nodes
