@@ -89,7 +89,7 @@ Public Class Editor
             .Name = Name
             .Minimum = Minimum
             .Maximum = Maximum
-            .AutoSize = True
+            .Width = 200
             .Value = CType(Between(Value, Minimum, Maximum), Decimal)
         End With
         AddValue(tmp, ToolTip)
