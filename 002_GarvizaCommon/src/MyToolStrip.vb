@@ -42,6 +42,7 @@ Public Class MyToolStrip
         allowance = Me.Width - Me.Padding.Horizontal
         For Each Item As Item In AutoSizeItems
             If total < allowance Then
+                Me.PerformLayout()
                 Exit Sub
             Else
                 Dim w As Integer = Item.Item.Width
@@ -55,6 +56,8 @@ Public Class MyToolStrip
                 End Select
             End If
         Next
+        ' Mono does not lay the strip out again when the items' sizes change.
+        Me.PerformLayout()
     End Sub
     Public Sub HideText(ByVal Item As ToolStripItem)
         Dim nItem As New Item
