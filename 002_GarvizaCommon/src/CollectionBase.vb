@@ -59,7 +59,7 @@ Public Class CollectionBase
 
     ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get
-            Return Nothing
+            Return _itemArray.SyncRoot
         End Get
     End Property
 
@@ -73,8 +73,8 @@ Public Class CollectionBase
     Public Function Contains(ByVal value As Object) As Boolean
         Dim cont As Object
         For Each cont In _itemArray
-            ' The match is by reference, so a different instance with equal content is not found.
-            If cont Is value Then
+            ' The match is by value (Equals), so a 5 added before is found.
+            If Object.Equals(cont, value) Then
                 Return True
             End If
         Next
