@@ -1,9 +1,7 @@
 Option Compare Text
 
-Imports System.Drawing.Drawing2D
-
 ''' <summary>
-''' Small symbols drawn at any pixel size, so no image files are needed.
+''' Symbols at any pixel size; missing art, so each is a blank placeholder image.
 ''' </summary>
 Public Class Symbols
 
@@ -24,39 +22,17 @@ Public Class Symbols
     End Class
 
     ''' <summary>
-    ''' A hard disk: a grey box with a green light.
+    ''' A drive: a blank placeholder image of the asked size.
     ''' </summary>
     Public Shared Function Drive(ByVal Size As Integer) As Symbol
-        Dim bmp As New Bitmap(Size, Size)
-        Using g As Graphics = Graphics.FromImage(bmp)
-            g.SmoothingMode = SmoothingMode.AntiAlias
-            Dim r As New RectangleF(Size * 0.06F, Size * 0.3F, Size * 0.88F, Size * 0.42F)
-            Using b As New LinearGradientBrush(r, Color.Gainsboro, Color.Gray, LinearGradientMode.Vertical)
-                g.FillRectangle(b, r)
-            End Using
-            g.DrawRectangle(Pens.DimGray, r.X, r.Y, r.Width, r.Height)
-            Dim d As Single = Math.Max(2, Size * 0.12F)
-            g.FillEllipse(Brushes.LimeGreen, r.Right - d * 2, r.Y + (r.Height - d) / 2, d, d)
-        End Using
-        Return New Symbol(bmp)
+        Return New Symbol(New Bitmap(Size, Size))
     End Function
 
     ''' <summary>
-    ''' A yellow folder with a tab.
+    ''' A folder: a blank placeholder image of the asked size.
     ''' </summary>
     Public Shared Function Folder(ByVal Size As Integer) As Symbol
-        Dim bmp As New Bitmap(Size, Size)
-        Using g As Graphics = Graphics.FromImage(bmp)
-            g.SmoothingMode = SmoothingMode.AntiAlias
-            Dim tab As New RectangleF(Size * 0.06F, Size * 0.16F, Size * 0.4F, Size * 0.2F)
-            g.FillRectangle(Brushes.Goldenrod, tab)
-            Dim r As New RectangleF(Size * 0.06F, Size * 0.28F, Size * 0.88F, Size * 0.58F)
-            Using b As New LinearGradientBrush(r, Color.Khaki, Color.Goldenrod, LinearGradientMode.Vertical)
-                g.FillRectangle(b, r)
-            End Using
-            g.DrawRectangle(Pens.DarkGoldenrod, r.X, r.Y, r.Width, r.Height)
-        End Using
-        Return New Symbol(bmp)
+        Return New Symbol(New Bitmap(Size, Size))
     End Function
 
 End Class
