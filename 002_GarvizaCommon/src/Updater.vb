@@ -6,12 +6,12 @@ Imports System.Net
 ''' <summary>
 ''' Fetches the program from its URL in the background. The events come on the thread that called
 ''' Start (the UI thread in a form). The file is kept only when its assembly version is newer than
-''' the running program's.
+''' the running program's, and then takes the running program's place.
 ''' </summary>
 Public Class Updater
 
     Public Event Progress(ByVal sender As Updater, ByVal Percent As Integer)
-    ''' <summary>A newer program was fetched to Filename.</summary>
+    ''' <summary>A newer program was fetched and put in place of this one, Filename (the old one kept as Filename.old).</summary>
     Public Event Completed(ByVal sender As Updater, ByVal Filename As String)
     ''' <summary>The program at the URL is not newer than this one.</summary>
     Public Event UpToDate(ByVal sender As Updater)
@@ -32,12 +32,11 @@ Public Class Updater
     End Property
 
     ''' <summary>
-    ''' Starts the download into the program's folder as "name.new". Does nothing while busy.
+    ''' Starts the download beside the program as "its file name.new". Does nothing while busy.
     ''' </summary>
     Public Sub Start()
         If Busy Then Exit Sub
-        Dim exe As String = Reflection.Assembly.GetEntryAssembly.Location
-        Target = IO.Path.Combine(IO.Path.GetDirectoryName(exe), IO.Path.GetFileName(New Uri(Url).LocalPath) & ".new")
+        Target = Reflection.Assembly.GetEntryAssembly.Location & ".new"
         Client = New WebClient
         Client.DownloadFileAsync(New Uri(Url), Target)
     End Sub
@@ -69,7 +68,13 @@ Public Class Updater
                 Exit Sub
             End Try
             If Newer Then
-                RaiseEvent Completed(Me, Target)
+                ' A running program's file can be renamed but not overwritten: it goes aside as
+                ' .old and the fetched one takes its name, so that the restart runs the new version.
+                Dim exe As String = Reflection.Assembly.GetEntryAssembly.Location
+                IO.File.Delete(exe & ".old")
+                IO.File.Move(exe, exe & ".old")
+                IO.File.Move(Target, exe)
+                RaiseEvent Completed(Me, exe)
             Else
                 IO.File.Delete(Target)
                 RaiseEvent UpToDate(Me)
