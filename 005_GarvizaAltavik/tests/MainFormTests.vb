@@ -245,4 +245,54 @@ Public Class MainFormTests
         Assert.False(DirectCast(Member(Form, "tsmNewsThreads3"), ToolStripMenuItem).Enabled)
     End Sub
 
+    ''' <summary>
+    ''' Help > Update with a newer program at the update URL puts it in place of the running
+    ''' program's file and keeps the old one aside.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpUpdatePutsTheNewerProgramInPlace()
+        ' The running program is one made here, so that no built file is replaced.
+        Dim Running As String = Program(Temp, "1.0")
+        AppDomain.CurrentDomain.ExecuteAssembly(Running)
+        Assert.Equal(Running, Assembly.GetEntryAssembly.Location)
+        Dim Served As String = Program(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/files/updates.example"), "2.0")
+        Dim Newer As Byte() = File.ReadAllBytes(Served)
+        Dim Asked As String = Nothing
+        Using Web As New WebServer, Answer As New Timer With {.Interval = 100, .Enabled = True}
+            ' Closing the question answers No: no restart.
+            AddHandler Answer.Tick, Sub()
+                                        For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
+                                            Asked = f.Controls.Find("labText", True)(0).Text
+                                            f.Close()
+                                        Next
+                                    End Sub
+            Try
+                Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+                Click(Start(), "tsmHelpUpdate_Click")
+                Do While Asked Is Nothing
+                    Application.DoEvents()
+                Loop
+            Finally
+                File.Delete(Served)
+            End Try
+        End Using
+        Assert.StartsWith("A new version", Asked)
+        ' Mono answers the version of a loaded file from memory: its bytes tell the file's.
+        Assert.Equal(Newer, File.ReadAllBytes(Running))
+        Assert.Equal(1, AssemblyName.GetAssemblyName(Running & ".old").Version.Major)
+    End Sub
+
+    ''' <summary>An empty program of that version, saved in that folder as altavik.exe.</summary>
+    Private Shared Function Program(ByVal Folder As String, ByVal Version As String) As String
+        Directory.CreateDirectory(Folder)
+        Dim Builder = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Update" & Version) With {.Version = New Version(Version)}, Emit.AssemblyBuilderAccess.Save, Folder)
+        Dim Type = Builder.DefineDynamicModule("Update", "altavik.exe").DefineType("Program")
+        Dim Main = Type.DefineMethod("Main", MethodAttributes.Static)
+        Main.GetILGenerator.Emit(Emit.OpCodes.Ret)
+        Type.CreateType()
+        Builder.SetEntryPoint(Main)
+        Builder.Save("altavik.exe")
+        Return Path.GetFullPath(Path.Combine(Folder, "altavik.exe"))
+    End Function
+
 End Class
