@@ -255,10 +255,10 @@ Public Class MainFormTests
         Dim Running As String = Program(Temp, "1.0")
         AppDomain.CurrentDomain.ExecuteAssembly(Running)
         Assert.Equal(Running, Assembly.GetEntryAssembly.Location)
-        Dim Served As String = Program(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/files/updates.example"), "2.0")
+        Dim Served As String = Program(Path.Combine(Temp, "files", "updates.example"), "2.0")
         Dim Newer As Byte() = File.ReadAllBytes(Served)
         Dim Asked As String = Nothing
-        Using Web As New WebServer, Answer As New Timer With {.Interval = 100, .Enabled = True}
+        Using Web As New WebServer(Path.Combine(Temp, "files")), Answer As New Timer With {.Interval = 100, .Enabled = True}
             ' Closing the question answers No: no restart.
             AddHandler Answer.Tick, Sub()
                                         For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
@@ -266,15 +266,11 @@ Public Class MainFormTests
                                             f.Close()
                                         Next
                                     End Sub
-            Try
-                Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
-                Click(Start(), "tsmHelpUpdate_Click")
-                Do While Asked Is Nothing
-                    Application.DoEvents()
-                Loop
-            Finally
-                File.Delete(Served)
-            End Try
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Click(Start(), "tsmHelpUpdate_Click")
+            Do While Asked Is Nothing
+                Application.DoEvents()
+            Loop
         End Using
         Assert.StartsWith("A new version", Asked)
         ' Mono answers the version of a loaded file from memory: its bytes tell the file's.
