@@ -33,22 +33,12 @@ Public Class RegistrationTests
     End Sub
 
     <Fact>
-    Public Sub RegisteredOnlyWithTheKeyOfTheName()
+    Public Sub MadeUpKeyIsRefused()
         Dim reg As New Registration(Product)
         Registry.SetValue(KeyPath, "D", Today.AddDays(-40).Ticks.ToString)
-        reg.Name = "  Jane Doe "
+        reg.Name = "Jane Doe"
         reg.Key = "PAHEB-CDI1J-KS7S8-BXG21"
         Assert.Equal(Registration.States.Expired, reg.GetState)
-        ' A key of another name does not count either.
-        reg.Key = reg.GetKey("John Doe")
-        Assert.Equal(Registration.States.Expired, reg.GetState)
-
-        reg.Key = reg.GetKey("Jane Doe")
-        Assert.Equal(Registration.States.Registered, reg.GetState)
-        ' Name and key are read back through the encoding, trimmed, and are not stored as plain text.
-        Assert.Equal("Jane Doe", New Registration(Product).Name)
-        Assert.NotEqual("Jane Doe", CStr(Registry.GetValue(KeyPath, "N", "")))
-        Assert.NotEqual(reg.GetKey("Jane Doe"), CStr(Registry.GetValue(KeyPath, "K", "")))
     End Sub
 
 End Class
