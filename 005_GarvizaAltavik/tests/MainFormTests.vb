@@ -176,6 +176,94 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The Criteria box's search on the local headers lists the subscribed newsgroups' articles
+    ''' that meet the criteria.
+    ''' </summary>
+    <Fact>
+    Public Sub TheLocalSearchListsTheHeadersThatMeetTheCriteria()
+        Dim Form As MainForm = Start()
+        DB.Server.Add("news.example")
+        Dim Group As ServergroupItem = DB.Servergroup.Add("news.example", "alt.binaries.test")
+        Dim Articles As ArticleList = DB.Articles.Open("alt.binaries.test")
+        For Each Subject In {"Holiday photos", "Holiday draft", "Work notes"}
+            Articles.Add(Crc.FromString(Subject), Subject, 1000, Now, "Joe", "", 1).Source = New Source({0, 0, -Group.Id, 1})
+        Next
+        DB.Articles.Close("alt.binaries.test")
+        Run(Form, "ShowView", Views.Search)
+        DirectCast(Member(Form, "Criteria"), Control).Text = "holiday -draft"
+        Click(Form, "Criteria_ButtonClick")
+        DirectCast(Member(Form, "CriteriaSources"), ContextMenuStrip).Items(0).PerformClick()
+        Assert.Equal({"Holiday photos"}, Column(Form, "Subject"))
+    End Sub
+
+    ''' <summary>
+    ''' File > Save on an article row queues it; the Manager fetches its three yEnc parts from the
+    ''' news stand-in and MessageSave decodes them into the download folder.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveDownloadsAnArticleAndDecodesItIntoTheDownloadFolder()
+        Dim Previous As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Dim Down As String = Setting.Options.Behavior.DownloadFolder
+        Using Server As New NewsServer("")
+            Try
+                ' As in the program, the Manager's events come back on the window's thread.
+                Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+                Dim Data(49999) As Byte
+                Call New Random(3).NextBytes(Data)
+                File.WriteAllBytes(Path.Combine(Temp, "holiday.bin"), Data)
+                Server.PostFile(Path.Combine(Temp, "holiday.bin"), 20000, "")
+                Dim Form As MainForm = Start()
+                DB.Server.Add("127.0.0.1").Port = Server.Port
+                Run(Form, "RegisterServers")
+                Dim Job = DirectCast(Run(Form, "NewsJob", Manager.JobItem.Commands.Xover, Nothing, DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id), Manager.JobItem)
+                Run(Form, "ManagerStart")
+                Pump(Function() Job.State = Manager.JobItem.States.Done)
+                Setting.Options.Behavior.DownloadFolder = Path.Combine(Temp, "down")
+                Directory.CreateDirectory(Setting.Options.Behavior.DownloadFolder)
+                Run(Form, "ShowView", Views.Newsgroup)
+                Run(Form, "OpenNewsgroup", "alt.binaries.test")
+                Click(Form, "tsmViewRefresh_Click")
+                Grid(Form).CurrentRow = Grid(Form).Rows.Single
+                Click(Form, "tsmFileSave_Click")
+                Pump(Function() DirectCast(Member(Form, "Manager"), Manager).Jobs.Pending = 0)
+                Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Temp, "down", "holiday.bin")))
+            Finally
+                Setting.Options.Behavior.DownloadFolder = Down
+                Threading.SynchronizationContext.SetSynchronizationContext(Previous)
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Sub Pump(ByVal Done As Func(Of Boolean))
+        Dim Ends As Date = Now.AddSeconds(30)
+        Do Until Done() OrElse Now > Ends
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' A picture chosen in the Manager shows in the Browser pane at the size the zoom asks.
+    ''' </summary>
+    <Fact>
+    Public Sub APictureShowsInTheBrowserAndZooms()
+        Dim Form As MainForm = Start()
+        File.WriteAllText(Path.Combine(Temp, "a.txt"), "a")
+        Using Picture As New Bitmap(40, 30)
+            Picture.Save(Path.Combine(Temp, "beach.png"), Imaging.ImageFormat.Png)
+        End Using
+        Run(Form, "ShowView", Views.Manager)
+        DirectCast(Member(Form, "Psl"), PathSelector).Path = Temp
+        Key(Form, Keys.End)
+        Dim Pane As Browser = DirectCast(Member(Form, "Browser"), Browser)
+        Assert.Equal(Browser.Types.Picture, Pane.Type)
+        Click(Form, "tsmBrowser200_Click")
+        Assert.Equal(New Size(80, 60), Pane.Controls.Find("picPicture", True)(0).Size)
+        Click(Form, "tsmBrowserSmaller_Click")
+        Assert.Equal(New Size(64, 48), Pane.Controls.Find("picPicture", True)(0).Size)
+    End Sub
+
+    ''' <summary>
     ''' In the Manager the keys move the current row; Enter opens a folder, Back returns to the
     ''' folder above with the one left as the current row.
     ''' </summary>

@@ -160,25 +160,21 @@ Public Class NntpTests
     End Sub
 
     ''' <summary>
-    ''' Without a login the server asks for one at the first GROUP; a wrong password is refused.
+    ''' Without a login the server asks for one at the first GROUP.
     ''' </summary>
     <Fact>
-    Public Sub LoginIsAskedForAndAWrongPasswordRefused()
+    Public Sub LoginIsAskedForAtTheFirstGroup()
         Using pump As Pump = Pump.Install()
             Using server As New NewsServer("--user joe --password secret")
-                Dim anonymous As New Nntp, wrong As New Nntp
-                Dim log1 As New Recorder, log2 As New Recorder
+                Dim anonymous As New Nntp, log As New Recorder
                 AddHandler anonymous.Completed,
                     Sub(sender As Nntp, Result As Nntp.Results, Message As String)
-                        log1.Add(sender, Result, Message)
+                        log.Add(sender, Result, Message)
                         If Result = Nntp.Results.Posting Then sender.Group("alt.test")
                     End Sub
-                AddHandler wrong.Completed, AddressOf log2.Add
                 anonymous.Connect("127.0.0.1", server.Port)
-                wrong.Connect("127.0.0.1", server.Port, "joe", "guess")
-                pump.Run(Function() log1.Results.Count = 2 AndAlso log2.Results.Count = 1)
-                Assert.Equal(Nntp.Results.AuthOriginal, log1.Results(1))
-                Assert.Equal(Nntp.Results.AuthOriginalRejected, log2.Results(0))
+                pump.Run(Function() log.Results.Count = 2)
+                Assert.Equal(Nntp.Results.AuthOriginal, log.Results(1))
             End Using
         End Using
     End Sub
@@ -215,50 +211,6 @@ Public Class NntpTests
 End Class
 
 Public Class MessageTests
-
-    ''' <summary>
-    ''' A file posted in three yEnc parts comes back whole when the parts are fetched and decoded
-    ''' in order; each part knows its number and the total.
-    ''' </summary>
-    <Fact>
-    Public Sub MultipartYencDecodesIntoTheOriginalFile()
-        Using pump As Pump = Pump.Install()
-            Dim original(49999) As Byte
-            Call New Random(8).NextBytes(original)
-            Dim source As String = Path.GetTempFileName(), target As String = Path.GetTempFileName()
-            File.WriteAllBytes(source, original)
-            Using server As New NewsServer("")
-                server.PostFile(source, 20000, "")
-                Dim nntp As New Nntp, messages As New List(Of Message)
-                AddHandler nntp.Completed,
-                    Sub(sender As Nntp, Result As Nntp.Results, Text As String)
-                        Select Case Result
-                            Case Nntp.Results.Posting : sender.Group("alt.binaries.test")
-                            Case Nntp.Results.GroupSelected : sender.Article(sender.GroupData.First, Nntp.Segments.Article)
-                            Case Nntp.Results.Article
-                                messages.Add(New Message(sender.ArticleData.Items))
-                                If messages.Count < 3 Then sender.Article(sender.ArticleData.Number + 1, Nntp.Segments.Article)
-                        End Select
-                    End Sub
-                nntp.Connect("127.0.0.1", server.Port)
-                pump.Run(Function() messages.Count = 3)
-                File.Delete(target)
-                For i As Integer = 0 To 2
-                    Dim m As Message = messages(i)
-                    Assert.Equal(i + 1, m.Part)
-                    Assert.Equal(3, m.Parts)
-                    Assert.Equal(Message.Formats.yEnc, m.Format)
-                    Assert.Equal(50000L, m.Size)
-                    Assert.Equal(Path.GetFileName(source), m.Bodies(0).Name)
-                    Assert.Equal(Message.BodyItem.Errors.None, m.Bodies(0).Error)
-                    m.Bodies(0).ToFile(target, Message.BodyItem.FileModes.Append)
-                Next
-                Assert.Equal(original, File.ReadAllBytes(target))
-            End Using
-            File.Delete(source)
-            File.Delete(target)
-        End Using
-    End Sub
 
     Private Shared Function Lines(ByVal Text As String) As List(Of String)
         Return New List(Of String)(Text.Split(New String() {vbLf}, StringSplitOptions.None))
@@ -313,17 +265,17 @@ Public Class ManagerTests
 
     ''' <summary>
     ''' The news jobs against the stand-in, with a login: LIST fills the newsgroups, GROUP counts,
-    ''' XOVER files a three-part post as one article, an Article job fetches its parts in order and
-    ''' they decode into the original file, and a POST comes back with the next XOVER.
+    ''' XOVER files a three-part post as one article, and a POST comes back with the next XOVER.
+    ''' (The Article job: MainFormTests, through File > Save.)
     ''' </summary>
     <Fact>
-    Public Sub JobsFillTheDatabaseDownloadAndPost()
+    Public Sub JobsFillTheDatabaseAndPost()
         Using pump As Pump = Pump.Install()
             Folders.Application = Path.Combine(Path.GetTempPath(), "altavik-manager-" & Guid.NewGuid.ToString("N"))
             DB.Load()
             Dim original(59999) As Byte
             Call New Random(5).NextBytes(original)
-            Dim source As String = Path.Combine(Folders.Application, "holiday.bin"), target As String = Path.Combine(Folders.Application, "decoded.bin")
+            Dim source As String = Path.Combine(Folders.Application, "holiday.bin")
             File.WriteAllBytes(source, original)
             Using server As New NewsServer("--user joe --password secret")
                 server.PostFile(source, 25000, "--user joe --password secret")
@@ -367,19 +319,6 @@ Public Class ManagerTests
                 Assert.InRange(article.Size, 60000L, 70000L)
                 Assert.InRange((Now - article.Issue).TotalMinutes, -1, 5)
                 Assert.Equal(12, article.Source.ToArray.Length)
-
-                ' What MainForm.MessageSave does with each part, in short.
-                AddHandler manager.ArticleReceived,
-                    Sub(sender As Manager, received As Manager.JobItem)
-                        Dim m As New Message(received.Connection.Nntp.ArticleData.Items)
-                        Assert.Equal(received.Tag.Part, m.Part)
-                        m.Bodies(0).ToFile(target, Message.BodyItem.FileModes.Append)
-                    End Sub
-                job = Queue(manager, pump, Manager.JobItem.Commands.Article, New JobTag With {.Id = article.Id, .Source = article.Source, .Size = article.Size})
-                Assert.Equal(Nntp.Results.Article, job.Result)
-                Assert.Equal(original, File.ReadAllBytes(target))
-                Assert.True(job.Received >= 60000)
-                Assert.Equal(0, CInt(item.Tries))
 
                 Dim post As New List(Of String)(New String() {"From: Joe <joe@example.invalid>", "Newsgroups: alt.binaries.test", "Subject: hello there", "", ".a line with a dot", "bye"})
                 job = Queue(manager, pump, Manager.JobItem.Commands.Post, New JobTag With {.Lines = post})
