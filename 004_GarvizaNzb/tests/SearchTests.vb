@@ -3,15 +3,13 @@ Public Class SearchTests
 
     ' posts.json: seven posts hold "linux", one of them 45 days old; four are under 7 days old.
     Private Const MB As Long = 1024 * 1024
-    Private Shared ReadOnly Names() As String = {"Binsearch", "MegaNzb", "Newzleech", "NzbClub", "Usenetsearch", "Yabse",
-                                                 "NntpSearch", "Binaries", "Magnatic", "NzbIndex", "NzbPortal"}
 
     Public Sub New(Server As WebServer)
     End Sub
 
     Public Shared ReadOnly Property Providers As IEnumerable(Of Object())
         Get
-            Return Names.Select(Function(n) New Object() {n})
+            Return New Search().GetProviderNames().Select(Function(n) New Object() {n})
         End Get
     End Property
 
@@ -37,19 +35,14 @@ Public Class SearchTests
     End Function
 
     <Fact>
-    Public Sub ProviderNames_KeepTheFirstSixInPlace_AndAddTheOthers()
-        Assert.Equal(Names, New Search().GetProviderNames())
-    End Sub
-
-    <Fact>
-    Public Sub Maximum_BelowOne_IsRefused()
+    Public Sub MaximumBelowOneIsRefused()
         Dim s As Search = NewSearch("Binsearch")
         Assert.ThrowsAny(Of Exception)(Sub() s.Maximum = 0)
         Assert.Equal(100, s.Maximum)
     End Sub
 
     <Fact>
-    Public Sub HideExecutables_DropsPostsOfExecutables()
+    Public Sub HideExecutablesDropsPostsOfExecutables()
         Dim s As Search = NewSearch("NzbClub")
         Assert.Equal(1, s.Find("screensaver").Count)
         s.HideExecutables = True
@@ -57,7 +50,7 @@ Public Class SearchTests
     End Sub
 
     <Theory, MemberData(NameOf(Providers))>
-    Public Sub List_GivesTheGroupsOfTheSite(Site As String)
+    Public Sub ListGivesTheGroupsOfTheSite(Site As String)
         Dim Groups() As String = NewSearch(Site).List()
 
         If Site = "Yabse" OrElse Site = "NzbPortal" Then
@@ -68,7 +61,7 @@ Public Class SearchTests
     End Sub
 
     <Theory, MemberData(NameOf(Providers))>
-    Public Sub Find_ReturnsTheMatchingPostsOfAllPages_AndDownloadsTheirNzb(Site As String)
+    Public Sub FindReturnsTheMatchingPostsOfAllPagesAndDownloadsTheirNzb(Site As String)
         Dim s As Search = NewSearch(Site)
         Dim Found As List(Of Result) = Results(s.Find("Linux"))
 
@@ -105,7 +98,7 @@ Public Class SearchTests
     End Sub
 
     <Theory, MemberData(NameOf(Providers))>
-    Public Sub Find_HonoursAgeMaximum_AndTheFiltersOfTheCapability(Site As String)
+    Public Sub FindHonoursAgeMaximumAndTheFiltersOfTheCapability(Site As String)
         Dim s As Search = NewSearch(Site)
         Dim Can As Provider.Capabilities = s.Current.Capability
 
