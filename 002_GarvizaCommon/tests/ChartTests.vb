@@ -34,7 +34,7 @@ Public Class ChartTests
     End Function
 
     <Fact>
-    Public Sub BarsBesideGrowWithTheirValues()
+    Public Sub BarsGrowWithTheirValuesBesideOrStapled()
         Dim c As Chart = NewChart()
         c.Columns.Add("A")
         c.Columns.Add("B")
@@ -45,27 +45,17 @@ Public Class ChartTests
         c.Values.Add("B", "G", 15)
         Dim bmp As Bitmap = Draw(c)
         Dim a As Integer = Height(bmp, Color.Red, 0, 150)
-        Dim b As Integer = Height(bmp, Color.Red, 150, 300)
         Assert.True(a > 10, "bar A drawn")
-        Assert.InRange(b / a, 2.7, 3.3)
+        Assert.InRange(Height(bmp, Color.Red, 150, 300) / a, 2.7, 3.3)
         Assert.InRange(Height(bmp, Color.Blue, 150, 300) / a, 1.3, 1.7)
         ' No value of G in column A: nothing blue there.
         Assert.Equal(0, Height(bmp, Color.Blue, 0, 150))
-    End Sub
 
-    <Fact>
-    Public Sub StapledBarsStackAndFitTheRange()
-        Dim c As Chart = NewChart()
+        ' Stapled, the stacked total of 45 sets the range, so the upper bar is not cut off.
         c.Stapled = True
-        c.Columns.Add("A")
-        c.Rows.Add("Done", ChartRow.Types.Bars).ValueColor = Color.Red
-        c.Rows.Add("Pending", ChartRow.Types.Bars).ValueColor = Color.Blue
-        c.Values.Add("A", "Done", 10)
-        c.Values.Add("A", "Pending", 30)
-        Dim bmp As Bitmap = Draw(c)
-        ' The stacked total of 40 sets the range, so the upper bar is not cut off.
-        Assert.InRange(Height(bmp, Color.Blue, 0, 300) / Height(bmp, Color.Red, 0, 300), 2.7, 3.3)
-        Assert.True(c.Maximum >= 40)
+        bmp = Draw(c)
+        Assert.InRange(Height(bmp, Color.Blue, 150, 300) / Height(bmp, Color.Red, 150, 300), 0.4, 0.6)
+        Assert.True(c.Maximum >= 45)
     End Sub
 
     <Fact>

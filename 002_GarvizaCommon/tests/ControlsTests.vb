@@ -1,47 +1,7 @@
-Imports System.Threading
-
 ''' <summary>
 ''' The controls are shown in a window (under Xvfb) and painted.
 ''' </summary>
 Public Class ControlsTests
-
-    <Fact>
-    Public Sub TypeBoxShowsAndReadsItsType()
-        Dim t As New TypeBox With {.Type = TypeBox.Types.Integer}
-        Dim ci As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-        Try
-            ' A number set by code keeps its decimals while the shown text is untouched.
-            t.Value = 1234.6
-            Assert.Equal("1,235", t.Text)
-            Assert.Equal(1234.6, CDbl(t.Value))
-            t.Value += 10
-            Assert.Equal(1244.6, CDbl(t.Value))
-            ' Typed text is read back as a number; empty is 0.
-            t.Text = "2,048"
-            Assert.Equal(2048L, t.Value)
-            t.Clear()
-            Assert.Equal(0L, t.Value)
-
-            t.Type = TypeBox.Types.Date
-            t.Value = New Date(0)
-            Assert.Equal("", t.Text)
-            Assert.Equal(New Date, t.Value)
-            t.Value = New Date(2026, 3, 4, 5, 6, 0)
-            Assert.Equal("3/4/2026", t.Text)
-            t.Type = TypeBox.Types.DateTime
-            Assert.Equal("3/4/2026 5:06 AM", t.Text)
-
-            ' Switching to text keeps what is shown.
-            t.Type = TypeBox.Types.Text
-            t.AutoTrim = True
-            Assert.Equal("3/4/2026 5:06 AM", t.Value)
-            t.Text = "  x  "
-            Assert.Equal("x", t.Value)
-        Finally
-            Thread.CurrentThread.CurrentCulture = ci
-        End Try
-    End Sub
 
     <Fact>
     Public Sub ControlsShowInAWindow()

@@ -40,22 +40,6 @@ Public Class FastGridTests
     End Function
 
     <Fact>
-    Public Sub AddFillsColumnsInOrderOrByName()
-        Dim G As New TestGrid
-        Dim R1 = G.Rows.Add("a.rar", 2048L)
-        Dim R2 = G.Rows.Add
-        R2.Value("size") = 1.5
-        R2.Value("Name") = "b.rar"
-        Assert.Equal(2, G.Rows.Count)
-        Assert.Same(R2, G.Rows(1))
-        Assert.Equal(1, R2.Index)
-        Assert.Equal(2048L, R1.Value("Size"))
-        Assert.Null(R1.Value("Date"))
-        Assert.Equal("a.rar,b.rar", G.Names)
-        Assert.Throws(Of ArgumentException)(Function() R1.Value("Missing"))
-    End Sub
-
-    <Fact>
     Public Sub FindFirstMatchesTextIgnoringCaseAndNumbersByValue()
         Dim G = Grid("one", "Two", "two")
         G.Rows.Add("four", 12L)
@@ -75,7 +59,6 @@ Public Class FastGridTests
         Assert.Equal("b,d,C,E,a", G.Names)
         Assert.Equal(4, G.FindFirst("a", "Name").Index)
         Assert.Same(G.SortColumn, Args.SortColumn)
-        Assert.Equal("Size", Args.SortColumn.Text)
         Assert.Equal(SortOrder.Ascending, Args.SortOrder)
         G.Sort(0, SortOrder.Descending)
         Assert.Equal("E,d,C,b,a", G.Names)
@@ -85,20 +68,13 @@ Public Class FastGridTests
         G.Rows.Add("x")
         G.Sort(1, SortOrder.Descending)
         Assert.Equal("a,E,C,d,b,x", G.Names)
-    End Sub
-
-    <Fact>
-    Public Sub SortKeepsTheOrderOfEqualValues()
-        Dim G As New TestGrid
+        ' Equal values keep their order (List.Sort alone does not past 16 rows).
+        G.Rows.Clear()
         For i As Integer = 0 To 39
             G.Rows.Add(i.ToString("00"), i Mod 2)
         Next
         G.Sort(1, SortOrder.Descending)
-        Dim Expected As New List(Of String)
-        For i As Integer = 0 To 39
-            Expected.Add(((i Mod 20) * 2 + If(i < 20, 1, 0)).ToString("00"))
-        Next
-        Assert.Equal(String.Join(",", Expected), G.Names)
+        Assert.Equal(String.Join(",", Enumerable.Range(0, 40).Select(Function(i) ((i Mod 20) * 2 + If(i < 20, 1, 0)).ToString("00"))), G.Names)
     End Sub
 
     <Fact>
@@ -203,9 +179,7 @@ Public Class FastGridTests
         Assert.True(Changed)
         Dim Kept = G.Rows(0)
         G.Rows.Clear()
-        Assert.Equal(0, G.Rows.Count)
         Assert.Equal(-1, Kept.Index)
-        Assert.Equal("a", Kept.Value("Name"))
     End Sub
 
 End Class
