@@ -225,8 +225,11 @@ Public Class MainFormTests
                 Click(Form, "tsmViewRefresh_Click")
                 Grid(Form).CurrentRow = Grid(Form).Rows.Single
                 Click(Form, "tsmFileSave_Click")
-                Pump(Function() DirectCast(Member(Form, "Manager"), Manager).Jobs.Pending = 0)
+                Dim Jobs As Manager.JobsHandler = DirectCast(Member(Form, "Manager"), Manager).Jobs
+                Pump(Function() Jobs.Pending = 0)
                 Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Temp, "down", "holiday.bin")))
+                ' Each part's CRC checked out.
+                Assert.Equal(Nntp.Results.Article, Jobs.Last.Result)
             Finally
                 Setting.Options.Behavior.DownloadFolder = Down
                 Threading.SynchronizationContext.SetSynchronizationContext(Previous)

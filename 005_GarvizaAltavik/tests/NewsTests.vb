@@ -221,14 +221,14 @@ Public Class MessageTests
     ''' </summary>
     <Fact>
     Public Sub YencChecksCrcSizeAndEnd()
-        ' "Cat" is 0x43 0x61 0x74; yEnc adds 42 to each byte.
+        ' "Cat" is 0x43 0x61 0x74 (CRC-32 A6130548); yEnc adds 42 to each byte.
         Dim encoded As String = "m" & ChrW(&H8B) & ChrW(&H9E)
-        Dim good As New Message(Lines("Subject: cat" & vbLf & vbLf & "=ybegin part=1 total=1 line=128 size=3 name=cat.txt" & vbLf & "=ypart begin=1 end=3" & vbLf & encoded & vbLf & "=yend size=3 part=1 pcrc32=" & Hex(Garviza.Common.Crc.FromBytes(New Byte() {&H43, &H61, &H74}))))
+        Dim good As New Message(Lines("Subject: cat" & vbLf & vbLf & "=ybegin part=1 total=1 line=128 size=3 name=cat.txt" & vbLf & "=ypart begin=1 end=3" & vbLf & encoded & vbLf & "=yend size=3 part=1 pcrc32=A6130548"))
         Assert.Equal("cat.txt", good.Bodies(0).Name)
         Assert.Equal(3L, good.Bodies(0).Size)
         Assert.Equal(Message.BodyItem.Errors.None, good.Bodies(0).Error)
 
-        Dim damaged As New Message(Lines("=ybegin part=1 total=1 line=128 size=3 name=cat.txt" & vbLf & "n" & ChrW(&H8B) & ChrW(&H9E) & vbLf & "=yend size=3 part=1 pcrc32=" & Hex(Garviza.Common.Crc.FromBytes(New Byte() {&H43, &H61, &H74}))))
+        Dim damaged As New Message(Lines("=ybegin part=1 total=1 line=128 size=3 name=cat.txt" & vbLf & "n" & ChrW(&H8B) & ChrW(&H9E) & vbLf & "=yend size=3 part=1 pcrc32=A6130548"))
         Assert.Equal(Message.BodyItem.Errors.Crc, damaged.Bodies(0).Error)
 
         Dim cut As New Message(Lines("=ybegin line=128 size=3 name=cat.txt" & vbLf & encoded))

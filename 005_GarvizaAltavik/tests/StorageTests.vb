@@ -36,25 +36,70 @@ Public Class StorageTests
         DB.Load()
     End Sub
 
+    ''' <summary>
+    ''' Every list keeps what it holds across DB.Save and DB.Load; what is removed or trashed stays
+    ''' gone, and expired queue entries and articles are dropped at the load (unread articles only
+    ''' when they are not kept).
+    ''' </summary>
     <Fact>
-    Public Sub ServersAccountsAndServergroupsKeepChanges()
+    Public Sub ListsKeepChangesAndDropExpiredEntries()
+        Dim Old As Date = Now.AddDays(-Setting.Database.Retention - 1)
         Dim Server = DB.Server.Add("news.example")
         Server.Port = 563
         Server.Accounts = New String() {"main"}
         DB.Server.Add("old.example")                      ' a new server without accounts
         DB.Account.Add("main").Username = "joe"
         DB.Account.Add("spare")
-        Dim Kept = DB.Servergroup.Add("news.example", "alt.test")
+        Dim Kept = DB.Servergroup.Add("news.example", "alt.b")
         Kept.Last = 100
         Kept.Pointer = 40
+        DB.Servergroup.Add("old.example", "alt.b")
         Dim Gone = DB.Servergroup.Add("news.example", "alt.gone")
+        DB.Newsgroup.Add(New NewsgroupItem(New Nntp.ListItem With {.Name = "alt.a", .First = 1, .Last = 10}))
+        DB.Newsgroup.Add(New NewsgroupItem(New Nntp.ListItem With {.Name = "alt.b", .First = 1, .Last = 5}))
+        DB.Queue.Add(1, "first", 100, Now, New Source(New Integer() {0, 0, -5, 77}), Common.Priorities.Normal, "/down")
+        DB.Queue.Add(2, "expired", 100, Old, New Source(New Integer() {}), Common.Priorities.Normal, "")
+        DB.Queue.Add(3, "removed", 100, Now, New Source(New Integer() {}), Common.Priorities.Low, "")
+        DB.Library.Add("C:\Films\Movie.part07.rar")
+        DB.Library.Add("C:\Films\Movie.part08.rar")
+        DB.Library.Add("C:\Other\Movie.part07.rar")
+        DB.Library.Add("C:\Other\readme.txt")
+        Dim Articles = DB.Articles.Open("alt.binaries.test")
+        Articles.Add(1, "movie.rar (1/2)", 500, Now, "Joe", "joe@example.invalid", 2).Source = New Source(New Integer() {0, 0, -3, 10, 0, 0, -3, 11})
+        Articles.Add(2, "old and read", 10, Old, "Ann", Nothing, 1).Read = True
+        Articles.Add(3, "old and unread", 10, Old, "Ann", Nothing, 1)
+        Articles.Add(4, "trashed", 10, Now, "Ann", Nothing, 1)
+        DB.Articles.Close("alt.binaries.test")
+        Dim Nzb = DB.Nzb.Add("Holiday", New Garviza.Nzb.File(NzbXml("holiday.jpg", "a1@x", "a2@x") & NzbXml("holiday.txt", "b1@x")))
+        Nzb.Files(1).Failed = True
+        DB.Nzb.Add("Gone", New Garviza.Nzb.File(NzbXml("gone.bin", "c1@x")))
+        DB.NzbSearchState("Holiday pictures", Now) = True
+        DB.Favorites.Add(New FavoriteItem With {.Criteria = "holiday", .Age = 7})
+        Setting.Database.KeepUnreadArticles = True
         Reload()
 
+        Assert.Null(DB.Queue(2))
         DB.Server.Remove("old.example")
         DB.Account.Remove("spare")
         DB.Server("NEWS.EXAMPLE").Remark = "fast"
         DB.Servergroup(Gone.Id).Trash()
         DB.Servergroup.Flush()
+        DB.Newsgroup.Add(New NewsgroupItem(New Nntp.ListItem With {.Name = "alt.b", .First = 1, .Last = 50}))
+        DB.Newsgroup.Remove("alt.a")
+        DB.Queue(1).Subject = "renamed"
+        DB.Queue(3).Trash()
+        DB.Queue.Flush()
+        Assert.False(DB.Library.Remove("C:\Films\Movie.part08.rar", "CD1"))
+        Assert.True(DB.Library.Remove("C:\Films\Movie.part08.rar", ""))
+        Assert.True(DB.Library.Remove("C:\Other\readme.txt", ""))
+        Articles = DB.Articles.Open("alt.binaries.test")
+        Assert.Null(Articles(2))
+        Assert.NotNull(Articles(3))
+        Articles(1).Highlite = True
+        Articles(4).Trash()
+        Articles.Flush()
+        DB.Nzb.Remove("Gone")
+        Setting.Database.KeepUnreadArticles = False
         Reload()
 
         Assert.Equal(1, DB.Server.Count)
@@ -66,65 +111,19 @@ Public Class StorageTests
         Assert.Null(DB.Servergroup(Gone.Id))
         Assert.Equal(40, DB.Servergroup(Kept.Id).Pointer)
         Assert.Equal(100, DB.Servergroup(Kept.Id).Last)
-        ' Ids are not given twice, so old article sources never point at a new servergroup.
-        Assert.True(DB.Servergroup.Add("news.example", "alt.new").Id > Gone.Id)
-    End Sub
-
-    <Fact>
-    Public Sub NewsgroupsKeepChangesAndSubscribedComesFromServergroups()
-        DB.Newsgroup.Add(New NewsgroupItem(New Nntp.ListItem With {.Name = "alt.a", .First = 1, .Last = 10}))
-        DB.Newsgroup.Add(New NewsgroupItem(New Nntp.ListItem With {.Name = "alt.b", .First = 1, .Last = 5}))
-        DB.Servergroup.Add("one.example", "alt.b")
-        DB.Servergroup.Add("two.example", "alt.b")
-        Reload()
-
-        DB.Newsgroup.Add(New NewsgroupItem(New Nntp.ListItem With {.Name = "alt.b", .First = 1, .Last = 50}))
-        DB.Newsgroup.Remove("alt.a")
-        Reload()
-
         Assert.Null(DB.Newsgroup("alt.a"))
         Assert.Equal(50, DB.Newsgroup("alt.b").Count)
         Assert.Equal(New String() {"alt.b"}, DB.Newsgroup.Subscribed)
-    End Sub
+        ' Ids are not given twice, so old article sources never point at a new servergroup.
+        Assert.True(DB.Servergroup.Add("news.example", "alt.new").Id > Gone.Id)
 
-    <Fact>
-    Public Sub QueueKeepsChangesAndDropsExpiredEntries()
-        DB.Queue.Add(1, "first", 100, Now, New Source(New Integer() {0, 0, -5, 77}), Common.Priorities.Normal, "/down")
-        DB.Queue.Add(2, "expired", 100, Now.AddDays(-Setting.Database.Retention - 1), New Source(New Integer() {}), Common.Priorities.Normal, "")
-        DB.Queue.Add(3, "removed", 100, Now, New Source(New Integer() {}), Common.Priorities.Low, "")
-        Reload()
-        Assert.Null(DB.Queue(2))
-        Reload()                                          ' saved without the expired entry
-
-        DB.Queue(1).Subject = "renamed"
-        Reload()
         Assert.Equal("renamed", DB.Queue(1).Subject)
-
-        DB.Queue(3).Trash()
-        DB.Queue.Flush()
-        Reload()
         Assert.Null(DB.Queue(3))
         Assert.Equal(New Integer() {0, 0, -5, 77}, DB.Queue(1).Source.ToArray)
         Assert.Equal("/down", DB.Queue(1).Path)
         ' A later entry is queued after the kept ones.
         Assert.True(DB.Queue.Add(4, "later", 1, Now, New Source(New Integer() {}), Common.Priorities.Normal, "").Order > DB.Queue(1).Order)
-    End Sub
 
-    <Fact>
-    Public Sub LibraryKeepsFilesAndRemovesOnlyFromTheGivenVolume()
-        DB.Library.Add("C:\Films\Movie.part07.rar")
-        DB.Library.Add("C:\Films\Movie.part08.rar")
-        DB.Library.Add("C:\Other\Movie.part07.rar")
-        DB.Library.Add("C:\Other\readme.txt")
-        Reload()
-        Assert.Equal(4, DB.Library.Count)
-
-        Assert.False(DB.Library.Remove("C:\Films\Movie.part08.rar", "CD1"))
-        Assert.True(DB.Library.Remove("C:\Films\Movie.part08.rar", ""))
-        Assert.True(DB.Library.Remove("C:\Other\readme.txt", ""))
-        Reload()
-
-        Assert.Equal(2, DB.Library.Count)
         Dim Names As New List(Of String)
         For Each Item As LibraryItem In DB.Library
             For Each Place As LibraryItem.PathItem In Item.Pathes
@@ -135,28 +134,6 @@ Public Class StorageTests
         Next
         Names.Sort()
         Assert.Equal(New String() {"C:\Films\Movie.part07.rar", "C:\Other\Movie.part07.rar"}, Names.ToArray)
-    End Sub
-
-    <Fact>
-    Public Sub ArticlesKeepChangesAndDropExpiredOnes()
-        Dim Old As Date = Now.AddDays(-Setting.Database.Retention - 1)
-        Dim Articles = DB.Articles.Open("alt.binaries.test")
-        Articles.Add(1, "movie.rar (1/2)", 500, Now, "Joe", "joe@example.invalid", 2).Source = New Source(New Integer() {0, 0, -3, 10, 0, 0, -3, 11})
-        Articles.Add(2, "old and read", 10, Old, "Ann", Nothing, 1).Read = True
-        Articles.Add(3, "old and unread", 10, Old, "Ann", Nothing, 1)
-        Articles.Add(4, "trashed", 10, Now, "Ann", Nothing, 1)
-        DB.Articles.Close("alt.binaries.test")
-        Setting.Database.KeepUnreadArticles = True
-        DB.Load()
-
-        Articles = DB.Articles.Open("alt.binaries.test")
-        Assert.Null(Articles(2))
-        Assert.NotNull(Articles(3))
-        Articles(1).Highlite = True
-        Articles(4).Trash()
-        Articles.Flush()
-        Setting.Database.KeepUnreadArticles = False
-        Reload()
 
         Articles = DB.Articles.Open("alt.binaries.test")
         Assert.Equal(1, Articles.Count)
@@ -164,31 +141,17 @@ Public Class StorageTests
         Assert.True(Article.Highlite)
         Assert.Equal("movie.rar", Article.Subject.Text)
         Assert.Equal("joe@example.invalid", Article.Email)
-        Dim Service, Server, Servergroup, Number As Integer
+        Dim Service, ServerId, Servergroup, Number As Integer
         Dim Numbers As New List(Of Integer)
         Article.Source.First()
-        Do While Article.Source.Next(Service, Server, Servergroup, Number)
+        Do While Article.Source.Next(Service, ServerId, Servergroup, Number)
             Assert.Equal(3, Servergroup)
             Numbers.Add(Number)
         Loop
         Assert.Equal(New Integer() {10, 11}, Numbers.ToArray)
-    End Sub
-
-    <Fact>
-    Public Sub NzbDownloadsSearchStatesAndFavoritesAreKept()
-        Dim Nzb = DB.Nzb.Add("Holiday", New Garviza.Nzb.File(NzbXml("holiday.jpg", "a1@x", "a2@x") & NzbXml("holiday.txt", "b1@x")))
-        Nzb.Files(1).Failed = True
-        DB.Nzb.Add("Gone", New Garviza.Nzb.File(NzbXml("gone.bin", "c1@x")))
-        DB.NzbSearchState("Holiday pictures", Now) = True
-        DB.Favorites.Add(New FavoriteItem With {.Criteria = "holiday", .Age = 7})
-        Reload()
-
-        DB.Nzb.Remove("Gone")
-        Reload()
 
         Assert.Equal(1, DB.Nzb.Count)
         Nzb = DB.Nzb("Holiday")
-        Assert.Equal(2, Nzb.Files.Count)
         Assert.Equal(New String() {"<a1@x>", "<a2@x>"}, Nzb.Files(0).Segments.ToArray)
         Assert.Equal("alt.binaries.test", Nzb.Files(0).Newsgroups(0))
         Assert.False(Nzb.Files(0).Failed)

@@ -30,7 +30,9 @@ Public Class WindowsTests
 
     ''' <summary>
     ''' A folder with parts 1, 2 and 4 of a new-style rar series and two repair files: part 3 is
-    ''' missing at the typical size, the short last part ends the series.
+    ''' missing at the typical size, the short last part ends the series. An old-style series
+    ''' (x.rar is part 0, x.r00 part 1) whose last part is full-sized has one more to come. With no
+    ''' part found the graph is empty, and painting it must not overflow.
     ''' </summary>
     <Fact>
     Public Sub CompletenessCountsAvailableMissingAndRepairParts()
@@ -41,48 +43,20 @@ Public Class WindowsTests
             File.WriteAllBytes(Path.Combine(Folder, "show.part04.rar"), New Byte(1023) {})
             File.WriteAllBytes(Path.Combine(Folder, "show.par2"), New Byte(99) {})
             File.WriteAllBytes(Path.Combine(Folder, "show.vol00+01.par2"), New Byte(1023) {})
-            File.WriteAllBytes(Path.Combine(Folder, "other.part03.rar"), New Byte(2047) {})
+            For Each Name As String In {"other.part03.rar", "film.rar", "film.r00", "film.r01"}
+                File.WriteAllBytes(Path.Combine(Folder, Name), New Byte(2047) {})
+            Next
             Using Form As CompletenessForm = Evaluate(Folder, "show.part02.rar")
                 Assert.Equal("show.part01.rar", Find(Of Control)(Form, "enbSeries").Text)
                 Assert.Equal("3 files with 5 KB", Find(Of Label)(Form, "labAvailableCount").Text)
                 Assert.Equal("1 files with 2 KB", Find(Of Label)(Form, "labMissingCount").Text)
                 Assert.Equal("2 files with 1 KB", Find(Of Label)(Form, "labRepairCount").Text)
             End Using
-        Finally
-            Directory.Delete(Folder, True)
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' An old-style rar series: x.rar is part 0, x.r00 part 1; a full-sized last part means one
-    ''' more is to come.
-    ''' </summary>
-    <Fact>
-    Public Sub CompletenessExpectsAPartAfterAFullSizedLastOne()
-        Dim Folder As String = NewFolder()
-        Try
-            For Each Name As String In {"film.rar", "film.r00", "film.r01"}
-                File.WriteAllBytes(Path.Combine(Folder, Name), New Byte(2047) {})
-            Next
             Using Form As CompletenessForm = Evaluate(Folder, "film.r01")
                 Assert.Equal("film.rar", Find(Of Control)(Form, "enbSeries").Text)
                 Assert.Equal("3 files with 6 KB", Find(Of Label)(Form, "labAvailableCount").Text)
                 Assert.Equal("1 files with 2 KB", Find(Of Label)(Form, "labMissingCount").Text)
             End Using
-        Finally
-            Directory.Delete(Folder, True)
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' With no part of the series in the folder the graph is empty, and painting it must not
-    ''' overflow.
-    ''' </summary>
-    <Fact>
-    Public Sub CompletenessOfASeriesWithNoPartFound()
-        Dim Folder As String = NewFolder()
-        Try
-            File.WriteAllBytes(Path.Combine(Folder, "clip.txt"), New Byte(9) {})
             Using Form As CompletenessForm = Evaluate(Folder, "clip001.avi")
                 Assert.Equal("clip000.avi", Find(Of Control)(Form, "enbSeries").Text)
                 Assert.Equal("0 files with 0 KB", Find(Of Label)(Form, "labMissingCount").Text)
