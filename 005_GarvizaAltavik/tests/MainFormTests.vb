@@ -217,7 +217,7 @@ Public Class MainFormTests
                 Run(Form, "RegisterServers")
                 Dim Job = DirectCast(Run(Form, "NewsJob", Manager.JobItem.Commands.Xover, Nothing, DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id), Manager.JobItem)
                 Run(Form, "ManagerStart")
-                Pump(Function() Job.State = Manager.JobItem.States.Done)
+                WaitFor(Function() Job.State = Manager.JobItem.States.Done)
                 Setting.Options.Behavior.DownloadFolder = Path.Combine(Temp, "down")
                 Directory.CreateDirectory(Setting.Options.Behavior.DownloadFolder)
                 Run(Form, "ShowView", Views.Newsgroup)
@@ -226,7 +226,7 @@ Public Class MainFormTests
                 Grid(Form).CurrentRow = Grid(Form).Rows.Single
                 Click(Form, "tsmFileSave_Click")
                 Dim Jobs As Manager.JobsHandler = DirectCast(Member(Form, "Manager"), Manager).Jobs
-                Pump(Function() Jobs.Pending = 0)
+                WaitFor(Function() Jobs.Pending = 0)
                 Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Temp, "down", "holiday.bin")))
                 ' Each part's CRC checked out.
                 Assert.Equal(Nntp.Results.Article, Jobs.Last.Result)
@@ -237,7 +237,7 @@ Public Class MainFormTests
         End Using
     End Sub
 
-    Private Shared Sub Pump(ByVal Done As Func(Of Boolean))
+    Private Shared Sub WaitFor(ByVal Done As Func(Of Boolean))
         Dim Ends As Date = Now.AddSeconds(30)
         Do Until Done() OrElse Now > Ends
             Application.DoEvents()

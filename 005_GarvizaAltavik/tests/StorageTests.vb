@@ -214,41 +214,33 @@ Public Class StorageTests
 
     <Fact>
     Public Sub NzbStartDownloadsTheFilesFromTheServer()
-        Dim Stubs As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(Stubs, "stubs"))
-            Stubs = Path.GetDirectoryName(Stubs.TrimEnd("/"c, "\"c))
-        Loop
-        Stubs = Path.Combine(Stubs, "stubs")
-        Dim Spool = Folder & "-spool"
-        Dim Server = Process.Start(New ProcessStartInfo("python3", "-u " & Path.Combine(Stubs, "newsserver.py") & " --port 0 --groups alt.binaries.test --spool " & Spool) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Try
-            Dim Port = CInt(Server.StandardOutput.ReadLine.Split(" "c)(1))
-            Dim Data(49999) As Byte
-            Call New Random(7).NextBytes(Data)
-            Dim Original = Path.Combine(Folder & "-up", "data.bin")
-            Directory.CreateDirectory(Path.GetDirectoryName(Original))
-            File.WriteAllBytes(Original, Data)
-            Process.Start(New ProcessStartInfo("python3", Path.Combine(Stubs, "yencpost.py") & " --port " & Port & " --group alt.binaries.test --part-size 20000 " & Original) With {.UseShellExecute = False}).WaitForExit()
-            Dim Ids = Enumerable.Range(1, 3).Select(Function(n) File.ReadAllLines(Path.Combine(Spool, "alt.binaries.test", n.ToString)).First(Function(l) l.StartsWith("Message-ID:")).Substring(11).Trim.Trim("<"c, ">"c)).ToArray
+        Using Server As New NewsServer("")
+            Try
+                Dim Data(49999) As Byte
+                Call New Random(7).NextBytes(Data)
+                Dim Original = Path.Combine(Folder, "data.bin")
+                File.WriteAllBytes(Original, Data)
+                Server.PostFile(Original, 20000, "")
+                Dim Ids = Enumerable.Range(1, 3).Select(Function(n) File.ReadAllLines(Path.Combine(Server.Spool, "alt.binaries.test", n.ToString)).First(Function(l) l.StartsWith("Message-ID:")).Substring(11).Trim.Trim("<"c, ">"c)).ToArray
 
-            DB.Server.Add("127.0.0.1").Port = Port
-            Setting.Options.Behavior.DownloadFolder = Folder & "-down"
-            Directory.CreateDirectory(Setting.Options.Behavior.DownloadFolder)
-            Dim Nzb = DB.Nzb.Add("Data", New Garviza.Nzb.File(NzbXml("data.bin", Ids) & NzbXml("lost.bin", "missing@x")))
-            Nzb.Start("127.0.0.1")
-            Dim Until = Now.AddSeconds(30)
-            Do While Nzb.Busy AndAlso Now < Until
-                Threading.Thread.Sleep(100)
-            Loop
+                DB.Server.Add("127.0.0.1").Port = Server.Port
+                Setting.Options.Behavior.DownloadFolder = Folder & "-down"
+                Directory.CreateDirectory(Setting.Options.Behavior.DownloadFolder)
+                Dim Nzb = DB.Nzb.Add("Data", New Garviza.Nzb.File(NzbXml("data.bin", Ids) & NzbXml("lost.bin", "missing@x")))
+                Nzb.Start("127.0.0.1")
+                Dim Until = Now.AddSeconds(30)
+                Do While Nzb.Busy AndAlso Now < Until
+                    Threading.Thread.Sleep(100)
+                Loop
 
-            Assert.Equal(Data, File.ReadAllBytes(Setting.Options.Behavior.DownloadFolder & "\data.bin"))
-            Assert.Equal(3, Nzb.Files(0).Done)
-            Assert.True(Nzb.Files(1).Failed)
-            Assert.Equal(0.75, Nzb.Progress)
-        Finally
-            Server.Kill()
-            Setting.Load()
-        End Try
+                Assert.Equal(Data, File.ReadAllBytes(Setting.Options.Behavior.DownloadFolder & "\data.bin"))
+                Assert.Equal(3, Nzb.Files(0).Done)
+                Assert.True(Nzb.Files(1).Failed)
+                Assert.Equal(0.75, Nzb.Progress)
+            Finally
+                Setting.Load()
+            End Try
+        End Using
     End Sub
 
     ''' <summary>
