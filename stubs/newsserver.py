@@ -1,6 +1,7 @@
 #!/usr/bin/env python3
-"""Stand-in for a Usenet news server (NNTP, RFC 3977 reader commands), which Altavik reads
-from and posts to and which cannot be had here.
+"""Stand-in for a Usenet news server (NNTP), which Altavik reads from and posts to and which
+cannot be had here. It answers the commands Altavik's news client (Nntp.vb) sends, with the
+reply codes of RFC 3977.
 
 It keeps its newsgroups and articles in a spool folder: one sub-folder per newsgroup, one file
 per article named by its number (the raw article: headers, an empty line, the body). POST stores
@@ -27,7 +28,6 @@ import threading
 import time
 
 LOCK = threading.Lock()
-OVERVIEW = ["Subject:", "From:", "Date:", "Message-ID:", "References:", ":bytes", ":lines"]
 
 
 class Spool:
@@ -100,7 +100,6 @@ class Handler(socketserver.StreamRequestHandler):
     def setup(self):
         super().setup()
         self.group = None
-        self.current = None
         self.user = None
         self.authenticated = not self.server.options.user
 
@@ -142,7 +141,7 @@ class Handler(socketserver.StreamRequestHandler):
                 method = getattr(self, "do_" + command, None)
                 if method is None:
                     self.send("500 unknown command")
-                elif not self.authenticated and command not in ("AUTHINFO", "MODE", "DATE", "CAPABILITIES"):
+                elif not self.authenticated and command not in ("AUTHINFO", "MODE", "DATE"):
                     self.send("480 authentication required")
                 else:
                     method(args)
@@ -153,15 +152,6 @@ class Handler(socketserver.StreamRequestHandler):
                 self.server.clients -= 1
 
     # --- session -------------------------------------------------------------------------------
-
-    def do_CAPABILITIES(self, args):
-        caps = ["VERSION 2", "READER", "OVER", "LIST ACTIVE NEWSGROUPS OVERVIEW.FMT"]
-        if not self.server.options.no_posting:
-            caps.append("POST")
-        if not self.authenticated:
-            caps.append("AUTHINFO USER")
-        self.send("101 capability list follows")
-        self.send_lines(caps)
 
     def do_MODE(self, args):
         if args and args[0].upper() == "READER":
@@ -195,25 +185,13 @@ class Handler(socketserver.StreamRequestHandler):
 
     def do_LIST(self, args):
         spool = self.server.spool
-        keyword = args[0].upper() if args else "ACTIVE"
-        pattern = args[1] if len(args) > 1 else "*"
-        if keyword == "ACTIVE":
-            lines = []
-            for g in spool.groups():
-                if fnmatch.fnmatchcase(g, pattern):
-                    numbers = spool.numbers(g)
-                    high, low = (numbers[-1], numbers[0]) if numbers else (0, 1)
-                    lines.append("%s %d %d %s" % (g, high, low, "n" if self.server.options.no_posting else "y"))
-            self.send("215 list of newsgroups follows")
-            self.send_lines(lines)
-        elif keyword == "NEWSGROUPS":
-            self.send("215 descriptions follow")
-            self.send_lines(["%s\t" % g for g in spool.groups() if fnmatch.fnmatchcase(g, pattern)])
-        elif keyword == "OVERVIEW.FMT":
-            self.send("215 order of fields in overview database")
-            self.send_lines(OVERVIEW)
-        else:
-            self.send("501 unknown list keyword")
+        lines = []
+        for g in spool.groups():
+            numbers = spool.numbers(g)
+            high, low = (numbers[-1], numbers[0]) if numbers else (0, 1)
+            lines.append("%s %d %d %s" % (g, high, low, "n" if self.server.options.no_posting else "y"))
+        self.send("215 list of newsgroups follows")
+        self.send_lines(lines)
 
     def do_GROUP(self, args):
         spool = self.server.spool
@@ -222,7 +200,6 @@ class Handler(socketserver.StreamRequestHandler):
             return
         self.group = args[0]
         numbers = spool.numbers(self.group)
-        self.current = numbers[0] if numbers else None
         if numbers:
             self.send("211 %d %d %d %s" % (len(numbers), numbers[0], numbers[-1], self.group))
         else:
@@ -231,9 +208,10 @@ class Handler(socketserver.StreamRequestHandler):
     # --- articles ------------------------------------------------------------------------------
 
     def find(self, args):
-        """Returns (number, lines) of the article the arguments name, or sends the error."""
+        """Returns (number, lines) of the article the argument names (a number in the current
+        group or a message-id), or sends the error."""
         spool = self.server.spool
-        if args and args[0].startswith("<"):
+        if args[0].startswith("<"):
             where = spool.ids.get(args[0].encode("latin-1"))
             if where is None:
                 self.send("430 no article with that message-id")
@@ -242,20 +220,15 @@ class Handler(socketserver.StreamRequestHandler):
         if self.group is None:
             self.send("412 no newsgroup selected")
             return None
-        if args:
-            try:
-                number = int(args[0])
-            except ValueError:
-                self.send("501 syntax error")
-                return None
-            if number not in spool.numbers(self.group):
-                self.send("423 no article with that number")
-                return None
-            self.current = number
-        elif self.current is None:
-            self.send("420 current article number is invalid")
+        try:
+            number = int(args[0])
+        except ValueError:
+            self.send("501 syntax error")
             return None
-        return self.current, spool.read(self.group, self.current)
+        if number not in spool.numbers(self.group):
+            self.send("423 no article with that number")
+            return None
+        return number, spool.read(self.group, number)
 
     def reply(self, code, args, part):
         found = self.find(args)
@@ -265,12 +238,7 @@ class Handler(socketserver.StreamRequestHandler):
         mid = (self.server.spool.header(lines, b"message-id") or b"<>").decode("latin-1")
         self.send("%d %d %s" % (code, number, mid))
         head, body = Spool.split(lines)
-        if part == "head":
-            self.send_lines(head)
-        elif part == "body":
-            self.send_lines(body)
-        elif part == "article":
-            self.send_lines(lines)
+        self.send_lines({"head": head, "body": body, "article": lines}[part])
 
     def do_ARTICLE(self, args):
         self.reply(220, args, "article")
@@ -281,18 +249,11 @@ class Handler(socketserver.StreamRequestHandler):
     def do_BODY(self, args):
         self.reply(222, args, "body")
 
-    def do_STAT(self, args):
-        self.reply(223, args, None)
-
     def selection(self, text):
-        """Article numbers of the current group in a range such as "5", "5-" or "5-9"."""
-        numbers = self.server.spool.numbers(self.group)
-        if text is None:
-            return [self.current] if self.current is not None else []
-        low, dash, high = text.partition("-")
-        low = int(low)
-        high = int(high) if high else (numbers[-1] if dash and numbers else low)
-        return [n for n in numbers if low <= n <= high]
+        """Article numbers of the current group in a range such as "5-9"."""
+        low, _, high = text.partition("-")
+        low, high = int(low), int(high)
+        return [n for n in self.server.spool.numbers(self.group) if low <= n <= high]
 
     def do_XOVER(self, args):
         spool = self.server.spool
@@ -300,7 +261,7 @@ class Handler(socketserver.StreamRequestHandler):
             self.send("412 no newsgroup selected")
             return
         try:
-            numbers = self.selection(args[0] if args else None)
+            numbers = self.selection(args[0])
         except ValueError:
             self.send("501 syntax error")
             return
@@ -320,8 +281,6 @@ class Handler(socketserver.StreamRequestHandler):
             out.append(b"\t".join(fields))
         self.send_lines(out)
 
-    do_OVER = do_XOVER
-
     def do_XPAT(self, args):
         spool = self.server.spool
         if len(args) < 3:
@@ -329,20 +288,14 @@ class Handler(socketserver.StreamRequestHandler):
             return
         name = args[0].lower().encode("latin-1")
         patterns = [p.encode("latin-1") for p in args[2:]]
-        if args[1].startswith("<"):
-            found = self.find(args[1:2])
-            if found is None:
-                return
-            items = [(0, found[1])]
-        else:
-            if self.group is None:
-                self.send("412 no newsgroup selected")
-                return
-            try:
-                items = [(n, spool.read(self.group, n)) for n in self.selection(args[1])]
-            except ValueError:
-                self.send("501 syntax error")
-                return
+        if self.group is None:
+            self.send("412 no newsgroup selected")
+            return
+        try:
+            items = [(n, spool.read(self.group, n)) for n in self.selection(args[1])]
+        except ValueError:
+            self.send("501 syntax error")
+            return
         self.send("221 header follows")
         out = []
         for n, lines in items:

@@ -4,7 +4,7 @@ files yEnc-encoded, split into parts of --part-size bytes, one article per part,
 such as  "name.bin" yEnc (1/3).
 
     python3 yencpost.py --port 1119 --group alt.binaries.test FILE [FILE ...]
-                        [--part-size 20000] [--user U --password P] [--from "Poster <p@example.invalid>"]
+                        [--part-size 20000] [--user U --password P]
 """
 
 import argparse
@@ -102,11 +102,10 @@ def main():
     parser.add_argument("--part-size", type=int, default=20000)
     parser.add_argument("--user")
     parser.add_argument("--password")
-    parser.add_argument("--from", dest="poster", default="Poster <poster@example.invalid>")
     options = parser.parse_args()
     client = Client(options.port, options.user, options.password)
     for path in options.files:
-        for lines in articles(path, options.group, options.poster, options.part_size):
+        for lines in articles(path, options.group, "Poster <poster@example.invalid>", options.part_size):
             client.post(lines)
     client.quit()
 
