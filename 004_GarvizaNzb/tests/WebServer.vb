@@ -8,7 +8,11 @@ Public Class WebServer
 
     Private Server As Process
 
-    Public Sub New(Optional ByVal Files As String = Nothing)
+    Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    Friend Sub New(ByVal Files As String)
         Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.File.Exists(IO.Path.Combine(Root, "stubs", "webserver.py"))
             Root = IO.Path.GetDirectoryName(Root.TrimEnd("/"c, "\"c))
