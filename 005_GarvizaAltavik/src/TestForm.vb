@@ -133,8 +133,7 @@ Partial Public Class TestForm : Inherits MyForm
         ByVal e As ConnectTest.EventArgs) _
         Handles ConTest.Completed
 
-        ' The test's own connection holds one more.
-        Add(Icons.Server, Translate("Possible connections"), (e.Count + 1).ToString)
+        Add(Icons.Server, Translate("Possible connections"), e.Count.ToString)
 
     End Sub
     Private Sub Nntp_Completed( _
@@ -168,6 +167,10 @@ Partial Public Class TestForm : Inherits MyForm
             Case Nntp.Results.AuthOriginal, Nntp.Results.AuthSimple
                 Add(Icons.AccountFailed, Translate("Authentication"), Translate("Required"))
 
+                Nntp.Disconnect()
+
+            Case Nntp.Results.AuthOriginalRejected, Nntp.Results.AuthSimpleRejected
+                Add(Icons.AccountFailed, Translate("Authentication"), Translate("Failed"))
                 Nntp.Disconnect()
 
             Case Nntp.Results.GroupSelected
