@@ -350,6 +350,7 @@ NoFile:
                     ' Names failing NotExe are never saved out.
                     If body.Name <> String.Empty AndAlso body.Size > 0 AndAlso Common.NotExe(body.Name) Then
                         Job.Tag.Name = body.Name
+                        body.ToFile(Job.Tag.TempFile, Message.BodyItem.FileModes.Overwrite)
                         Dim attachment As String = MoveAttachment(Job)
                         body.Name = System.IO.Path.GetFileName(attachment)
                     End If
@@ -397,13 +398,15 @@ NoFile:
                     End While
                     For Each body In Browsing.Message.Bodies
                         If body.Name = String.Empty Then
-                            Dim toolStripMenuItem As ToolStripMenuItem = .Add(body.ToString.Split(vbCr)(0), Icons.Message, AddressOf tsmNewsMessageItem_Click)
+                            Dim toolStripMenuItem As ToolStripMenuItem = .Add(body.ToString.Trim.Split(vbCr)(0), Icons.Message, AddressOf tsmNewsMessageItem_Click)
+                            toolStripMenuItem.Tag = body
                             If bodyMenuHighest Is Nothing OrElse body.Size > bodyMenuHighest.Size Then
                                 bodyMenuHighest = body
                                 toolStripMenuItemMenuHighest = toolStripMenuItem
                             End If
                         ElseIf body.Size > 0 AndAlso Common.NotExe(body.Name) Then
                             Dim toolStripMenuItem As ToolStripMenuItem = .Add(body.Name, TypeList.Item(body.Name).Image, AddressOf tsmNewsMessageItem_Click)
+                            toolStripMenuItem.Tag = body
                             If bodyHighest Is Nothing OrElse body.Size > bodyHighest.Size Then
                                 bodyHighest = body
                                 toolStripMenuItemHighest = toolStripMenuItem

@@ -1328,10 +1328,10 @@ Partial Public Class MainForm
         If Browsing.Message Is Nothing Then Exit Sub
         MessageCheck(Item)
         For Each Body As Message.BodyItem In Browsing.Message.Bodies
-            If Body.Name <> String.Empty AndAlso Body.Name = Item.Text Then
+            If Body.Name <> String.Empty AndAlso Body Is Item.Tag Then
                 PlayBrowser(Browsing.Job.Tag.Path & "\" & Body.Name)
                 Exit Sub
-            ElseIf Body.Name = String.Empty AndAlso Body.ToString.Split(vbCr)(0) = Item.Text Then
+            ElseIf Body.Name = String.Empty AndAlso Body Is Item.Tag Then
                 ShowText(Body.ToString)
                 Exit Sub
             End If

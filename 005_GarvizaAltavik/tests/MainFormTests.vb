@@ -325,6 +325,29 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' An article with text, an attachment, more text and a second attachment: each attachment is
+    ''' saved under its own name with its own bytes.
+    ''' </summary>
+    <Fact>
+    Public Sub EachAttachmentOfAnArticleIsSavedWithItsOwnBytes()
+        Using Server As New NewsServer("")
+            Dim Form As MainForm = Start()
+            Dim Yenc = Function(Name As String, Data As String) "=ybegin line=128 size=" & Data.Length & " name=" & Name & vbLf & New String(Data.Select(Function(c) ChrW(AscW(c) + 42)).ToArray) & vbLf & "=yend size=" & Data.Length & vbLf
+            File.WriteAllText(Path.Combine(Server.Spool, "alt.binaries.test", "1"), "Subject: two files" & vbLf & vbLf & "Here they are." & vbLf & Yenc("one.txt", "first file") & vbLf & "One more." & vbLf & Yenc("two.txt", "second file"), System.Text.Encoding.GetEncoding(28591))
+            DB.Server.Add("127.0.0.1").Port = Server.Port
+            Run(Form, "RegisterServers")
+            Dim Job As Manager.JobItem = Form.ArticleQueue(1, "two files", New Source({1, 0, -DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id, 1}), Garviza.Common.Priorities.Normal, 100, Now, Temp)
+            Form.ManagerStart()
+            Dim Ends As Date = Now.AddSeconds(30)
+            Do Until Job.State = Manager.JobItem.States.Done OrElse Now > Ends
+                Application.DoEvents()
+            Loop
+            Assert.Equal("first file", File.ReadAllText(Path.Combine(Temp, "one.txt")))
+            Assert.Equal("second file", File.ReadAllText(Path.Combine(Temp, "two.txt")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Without a registration no more than two download threads run.
     ''' </summary>
     <Fact>
