@@ -295,6 +295,7 @@ Public Class Manager
         Public Newsgroup As String
         Public Number As Integer
         Public Pointer As Integer
+        Public Priority As Priorities
     End Class
 
     ''' <summary>
@@ -439,7 +440,7 @@ Public Class Manager
                     Return Nothing
                 End If
                 Dim c As Candidate = ServerCandidate(FindServer(servergroup.Server))
-                If c IsNot Nothing Then
+                If c IsNot Nothing AndAlso servergroup.Priority > Priorities.Disabled Then
                     c.Servergroup = servergroup.Id
                     c.Newsgroup = servergroup.Newsgroup
                     c.Pointer = servergroup.Pointer
@@ -464,21 +465,22 @@ Public Class Manager
                         Loop
                         known(part - 1) = True
                         Dim servergroup As ServergroupItem = DB.Servergroup(servergroupId)
-                        If servergroup Is Nothing Then Continue For
+                        If servergroup Is Nothing OrElse servergroup.Priority <= Priorities.Disabled Then Continue For
                         Dim c As Candidate = ServerCandidate(FindServer(servergroup.Server))
                         If c Is Nothing Then Continue For
                         c.Servergroup = servergroupId
                         c.Newsgroup = servergroup.Newsgroup
                         c.Number = number
+                        c.Priority = servergroup.Priority
                         plan(part - 1).Add(c)
                     Next
                 End If
                 ' A part nobody has is not found; one only on unusable servers has no connection.
                 Failure = If(plan.Count = 0 OrElse known.Contains(False), Nntp.Results.ArticleNotFound, Nntp.Results.NotConnected)
-                ' Places on better servers come first.
+                ' Places in servergroups of higher priority come first, then those on better servers.
                 For Each steps As List(Of Candidate) In plan
                     Dim order As List(Of ServerItem) = SortedServers()
-                    steps.Sort(Function(a, b) order.FindIndex(Function(s) s.Host = a.Host).CompareTo(order.FindIndex(Function(s) s.Host = b.Host)))
+                    steps.Sort(Function(a, b) If(a.Priority = b.Priority, order.FindIndex(Function(s) s.Host = a.Host).CompareTo(order.FindIndex(Function(s) s.Host = b.Host)), b.Priority.CompareTo(a.Priority)))
                 Next
         End Select
 

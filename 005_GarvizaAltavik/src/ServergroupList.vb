@@ -57,6 +57,7 @@ Public Class ServergroupList
         Dim NewItem As New ServergroupItem(Me, Counter)
         NewItem.Server = Server
         NewItem.Newsgroup = Newsgroup
+        NewItem.Priority = Common.Priorities.Normal
         Items.Add(NewItem.Id, NewItem)
         Return NewItem
     End Function

@@ -305,6 +305,10 @@ Public Class ManagerTests
                 pump.Run(Function() job.State = Manager.JobItem.States.Done)
                 Assert.Equal(3, group.Last)
                 Assert.Equal(3, group.Remote)
+                ' A disabled servergroup is left out: the job finds no place to run.
+                group.Priority = Garviza.Common.Priorities.Disabled
+                Assert.Equal(Nntp.Results.NotConnected, Queue(manager, pump, Manager.JobItem.Commands.Group, New JobTag With {.Servergroup = group.Id}).Result)
+                group.Priority = Garviza.Common.Priorities.Normal
 
                 Queue(manager, pump, Manager.JobItem.Commands.Xover, New JobTag With {.Servergroup = group.Id})
                 Assert.Equal(0, group.Remote)
