@@ -9,7 +9,7 @@ Imports Garviza.Common
 ''' that made the Manager (the window's), never on a connection's thread:
 ''' ArticleReceived after each part of an Article job (its lines are in Job.Connection.Nntp
 ''' .ArticleData; Tag.Part, TempFile and PrevFile are set for it), JobCompleted when a job has
-''' ended (not when cancelled).
+''' ended (cancelled too).
 ''' </summary>
 Public Class Manager
 
@@ -570,6 +570,11 @@ Public Class Manager
         End If
 
         If Job.State = JobItem.States.Cancelled Then
+            ' Cancelled: the job ends with nothing saved, and its temp file goes.
+            If tag.TempFile IsNot Nothing AndAlso IO.File.Exists(tag.TempFile) Then IO.File.Delete(tag.TempFile)
+            Job.Result = Nntp.Results.Closed
+            Job.Message = MyForm.Translate("Cancelled")
+            RaiseEvent JobCompleted(Me, Job)
             Dispatch()
             Exit Sub
         End If

@@ -324,6 +324,13 @@ Public Class ManagerTests
                 Assert.InRange((Now - article.Issue).TotalMinutes, -1, 5)
                 Assert.Equal(12, article.Source.ToArray.Length)
 
+                ' A job cancelled while it runs ends, and its temp file goes.
+                AddHandler manager.ArticleReceived, Sub(sender As Manager, received As Manager.JobItem) If received.Tag.Part = 2 Then File.Create(received.Tag.TempFile).Close() : received.Cancel()
+                AddHandler manager.JobCompleted, Sub(sender As Manager, ended As Manager.JobItem) job = ended
+                Dim cancelled As Manager.JobItem = manager.Jobs.Add(Manager.JobItem.Commands.Article, Garviza.Common.Priorities.Normal, New JobTag With {.Id = article.Id, .Source = article.Source, .Size = article.Size})
+                pump.Run(Function() job Is cancelled)
+                Assert.False(File.Exists(cancelled.Tag.TempFile))
+
                 Dim post As New List(Of String)(New String() {"From: Joe <joe@example.invalid>", "Newsgroups: alt.binaries.test", "Subject: hello there", "", ".a line with a dot", "bye"})
                 job = Queue(manager, pump, Manager.JobItem.Commands.Post, New JobTag With {.Lines = post})
                 Assert.Equal(Nntp.Results.None, job.Result)
