@@ -59,8 +59,6 @@ Public Class FileEnum
             End If
 
             Dim DI As DirectoryInfo
-            Dim SDI As DirectoryInfo
-            Dim FI As FileInfo
             ' Any exception, such as access denied, is swallowed, so an unreadable folder yields
             ' nothing instead of ending the walk.
             On Error Resume Next
@@ -69,16 +67,13 @@ Public Class FileEnum
                 ' The folder is dequeued before it is read, so a folder that fails is not tried
                 ' again and the loop still advances.
                 Parent.Folders.RemoveAt(0)
+                ' One statement each: when reading fails it is skipped whole, and nothing is added.
                 If Parent.Recursive Then
                     ' Subfolders go to the back of the queue, which gives breadth-first order.
-                    For Each SDI In DI.GetDirectories()
-                        Parent.Folders.Add(SDI.FullName)
-                    Next
+                    Parent.Folders.AddRange(Array.ConvertAll(DI.GetDirectories(), Function(SDI) SDI.FullName))
                 End If
 
-                For Each FI In DI.GetFiles()
-                    Parent.Files.Add(New FileItem(FI))
-                Next
+                Parent.Files.AddRange(Array.ConvertAll(DI.GetFiles(), Function(FI) New FileItem(FI)))
 
                 If Index < Parent.Files.Count Or Parent.Folders.Count = 0 Then Exit Do
             Loop

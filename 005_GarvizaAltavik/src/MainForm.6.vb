@@ -418,7 +418,8 @@ Partial Public Class MainForm
         Dim Crt As New Criteria(Setting.Main.List.Criteria(List))
         Dim All As Boolean = Setting.Main.List.All(List)
 
-        If ShownList >= 0 AndAlso Fgr.CurrentRow IsNot Nothing Then
+        ' A folder's current row is kept only while that folder is still the one to show.
+        If ShownList >= 0 AndAlso Fgr.CurrentRow IsNot Nothing AndAlso (ShownList <> Lists.File OrElse IO.Path.GetDirectoryName(CStr(Fgr.CurrentRow.Tag)) = Psl.Path) Then
             CurrentRowText(ShownList) = CStr(Fgr.CurrentRow.Value(KeyColumn(CType(ShownList, Lists))))
         End If
 
@@ -1163,8 +1164,8 @@ Partial Public Class MainForm
 
     Private Sub tsmGotoLocation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmGotoLocation.Click
         Dim Filename As String = CStr(Fgr.CurrentRow.Tag)
-        ShowView(Views.Manager)
         CurrentRowText(Lists.File) = IO.Path.GetFileName(Filename)
+        ShowView(Views.Manager)
         Psl.Path = IO.Path.GetDirectoryName(Filename)
     End Sub
 

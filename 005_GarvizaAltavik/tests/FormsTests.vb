@@ -104,6 +104,23 @@ Public Class FormsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Library > Edit > Add walks the folder with FileEnum, subfolders too; one that cannot be read
+    ''' yields nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub FileEnumWalksSubfoldersAndYieldsNothingForAMissingFolder()
+        Dim Folder As String = NewFolder()
+        Try
+            Directory.CreateDirectory(Path.Combine(Folder, "sub"))
+            File.WriteAllText(Path.Combine(Folder, "sub", "a.txt"), "a")
+            Assert.Equal({"a.txt"}, New Garviza.Common.FileEnum(Folder, True).Cast(Of Garviza.Common.FileItem).Select(Function(f) f.Name))
+            Assert.Empty(New Garviza.Common.FileEnum(Path.Combine(Folder, "missing"), True))
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MessageFormReturnsTheClickedButton()
         ' The button's text as the caller wrote it.

@@ -268,31 +268,42 @@ Public Class MainFormTests
 
     ''' <summary>
     ''' In the Manager the keys move the current row; Enter opens a folder, Back returns to the
-    ''' folder above with the one left as the current row.
+    ''' folder above with the one left as the current row. Go to > Location lands on a Library file.
     ''' </summary>
     <Fact>
     Public Sub KeysMoveTheRowAndWalkTheManagersFolders()
         Dim Form As MainForm = Start()
         Dim Folder As String = Path.Combine(Temp, "files")
+        Dim Photos As String = Path.Combine(Folder, "photos")
         Directory.CreateDirectory(Path.Combine(Folder, "album"))
+        Directory.CreateDirectory(Photos)
+        File.WriteAllText(Path.Combine(Photos, "w.txt"), "w")
+        File.WriteAllText(Path.Combine(Photos, "x.txt"), "x")
         File.WriteAllText(Path.Combine(Folder, "a.txt"), "a")
         File.WriteAllText(Path.Combine(Folder, "b.txt"), "b")
         Run(Form, "ShowView", Views.Manager)
         DirectCast(Member(Form, "Psl"), PathSelector).Path = Folder
-        Assert.Equal({"album", "a.txt", "b.txt"}, Column(Form, "File"))
+        Assert.Equal({"album", "photos", "a.txt", "b.txt"}, Column(Form, "File"))
 
         Key(Form, Keys.End)
-        Assert.Equal(2, Grid(Form).CurrentRow.Index)
+        Assert.Equal(3, Grid(Form).CurrentRow.Index)
         Key(Form, Keys.Home)
         Assert.Equal(0, Grid(Form).CurrentRow.Index)
 
+        Key(Form, Keys.Down)
         Key(Form, Keys.Return)
-        Assert.Equal(Path.Combine(Folder, "album"), DirectCast(Member(Form, "Psl"), PathSelector).Path)
-        Assert.Equal(0, Grid(Form).Rows.Count)
+        Assert.Equal(Photos, DirectCast(Member(Form, "Psl"), PathSelector).Path)
+        Assert.Equal(2, Grid(Form).Rows.Count)
 
         Key(Form, Keys.Back)
         Assert.Equal(Folder, DirectCast(Member(Form, "Psl"), PathSelector).Path)
-        Assert.Equal("album", Grid(Form).CurrentRow.Value("File"))
+        Assert.Equal("photos", Grid(Form).CurrentRow.Value("File"))
+
+        DB.Library.Add(Path.Combine(Photos, "x.txt"))
+        Run(Form, "ShowView", Views.Library)
+        Click(Form, "tsmGotoLocation_Click")
+        Assert.Equal(Photos, DirectCast(Member(Form, "Psl"), PathSelector).Path)
+        Assert.Equal("x.txt", Grid(Form).CurrentRow.Value("File"))
     End Sub
 
     ''' <summary>
