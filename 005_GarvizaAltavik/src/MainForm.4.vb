@@ -62,7 +62,7 @@ Partial Public Class MainForm
             articleItem.Read = True
             ' The article is marked read and retrieved even when the download fails; the row then
             ' gets the error icon instead.
-            DB.NzbSearchState.Item(articleItem.Subject.Text, articleItem.Issue) = True
+            DB.NzbSearchState.Item(articleItem.Search.Result.Subject, articleItem.Issue) = True
             row.ForeColor = Setting.Options.Appearance.Colors.DisabledItems
             If nzb Is Nothing OrElse nzb.Files.Count = 0 Then
                 row.Value("S") = Icons.Error

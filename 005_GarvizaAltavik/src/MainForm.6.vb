@@ -157,7 +157,6 @@ Partial Public Class MainForm
         Psl.Path = Setting.Main.Other.ManagerPath
         If Psl.Path = String.Empty Then ViewList(Views.Manager) = Lists.Drive
         View = Setting.Main.Layout.View
-        Criteria.Text = Setting.Main.List.Criteria(List)
 
         RegisterServers()
         SetThreads(Setting.Main.Other.Threads)
@@ -395,7 +394,6 @@ Partial Public Class MainForm
 
     Private Sub ShowView(ByVal NewView As Views)
         View = NewView
-        Criteria.Text = Setting.Main.List.Criteria(List)
         Psl.Visible = (View = Views.Manager) AndAlso tsmViewPathBar.Checked
         tsbServer.Checked = (View = Views.Server)
         tsbAccount.Checked = (View = Views.Account)
@@ -422,6 +420,7 @@ Partial Public Class MainForm
         If ShownList >= 0 AndAlso Fgr.CurrentRow IsNot Nothing AndAlso (ShownList <> Lists.File OrElse IO.Path.GetDirectoryName(CStr(Fgr.CurrentRow.Tag)) = Psl.Path) Then
             CurrentRowText(ShownList) = CStr(Fgr.CurrentRow.Value(KeyColumn(CType(ShownList, Lists))))
         End If
+        If List <> ShownList Then Criteria.Text = Setting.Main.List.Criteria(List)
 
         Cursor = Cursors.WaitCursor
         Static RowHeight As Integer = Fgr.RowHeight
@@ -734,6 +733,17 @@ Partial Public Class MainForm
         Row.Value("Title") = Nzb.Title
         Row.Value("Size") = KB(Nzb.Size)
         Row.Value("Progress") = Strings.Progress(CLng(Nzb.Progress * 1000), 1000)
+        ' Speed and time left come from what came in since the download was first painted busy;
+        ' when it ends they are cleared as NzbStartStop clears them.
+        Static Begun As New Dictionary(Of NzbItem, KeyValuePair(Of Date, Double))
+        If Not Nzb.Busy Then
+            If Begun.Remove(Nzb) Then Row.Value("Speed") = 0 : Row.Value("Remain") = Date.MinValue
+        ElseIf Not Begun.ContainsKey(Nzb) Then
+            Begun(Nzb) = New KeyValuePair(Of Date, Double)(Now, Nzb.Progress)
+        Else
+            Dim Speed As Double = (Nzb.Progress - Begun(Nzb).Value) * Nzb.Size / (Now - Begun(Nzb).Key).TotalSeconds
+            If Speed > 0 Then Row.Value("Speed") = CLng(KB(Speed)) : Row.Value("Remain") = Duration(New Date().AddSeconds((1 - Nzb.Progress) * Nzb.Size / Speed))
+        End If
         Row.Value("Host") = Nzb.Host
         Row.Value("Date") = Nzb.Date
         Row.ForeColor = If(Nzb.Busy, Setting.Options.Appearance.Colors.ProcessItems, Setting.Options.Appearance.Colors.NormalItems)
@@ -768,7 +778,8 @@ Partial Public Class MainForm
             Row.Value("I") = If(Job.Result = Nntp.Results.Article OrElse Job.Result = Nntp.Results.None, Icons.QueueOk, Icons.QueueFailed)
         End If
         Row.Value("Priority") = Strings.Priority(Job.Priority)
-        Row.Value("Progress") = Strings.Progress(Job.Received, Job.Tag.Size)
+        ' A post receives only the server's replies: once it went through, all of it was sent.
+        Row.Value("Progress") = Strings.Progress(If(Job.Command = Manager.JobItem.Commands.Post AndAlso Job.Ended <> Date.MinValue AndAlso Job.Result = Nntp.Results.None, Job.Tag.Size, Job.Received), Job.Tag.Size)
         Row.Value("Result") = Job.Message
         Row.Value("Started") = Job.Started
         Row.Value("Ended") = Job.Ended

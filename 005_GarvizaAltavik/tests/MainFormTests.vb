@@ -124,8 +124,10 @@ Public Class MainFormTests
         GetType(MainForm).GetField("CurGroup", Flags).SetValue(Form, "alt.binaries.test")
         Setting.Main.Layout.View = Views.Server
         Setting.Main.List.All(Lists.Group) = False
+        Setting.Main.List.Criteria(Lists.Article) = "movie"
         Run(Form, "ShowView", Views.Newsgroup)
         GetType(MainForm).GetProperty("List", Flags).SetValue(Form, Lists.Group, Nothing)
+        Dim Criteria As Control = DirectCast(Member(Form, "Criteria"), Control)
 
         Run(Form, "GroupBy", GroupBys.Series)
         Assert.True(DirectCast(Member(Form, "tsmViewGroupBy"), ToolStripMenuItem).Enabled)
@@ -138,10 +140,13 @@ Public Class MainFormTests
         Click(Form, "tsmGotoEnter_Click")
         Assert.Equal(Lists.Article, Member(Form, "List"))
         Assert.Equal(2, Grid(Form).Rows.Count)
+        Assert.Equal("movie", Criteria.Text)
 
         Click(Form, "tsmGotoClose_Click")
         Assert.Equal(Lists.Group, Member(Form, "List"))
         Assert.Equal("movie", Grid(Form).CurrentRow.Value("Group"))
+        Assert.Equal("", Criteria.Text)
+        Setting.Main.List.Criteria(Lists.Article) = Nothing
         Setting.Main.List.All(Lists.Group) = False
         Setting.Main.List.GroupBy = GroupBys.None
     End Sub
@@ -169,6 +174,9 @@ Public Class MainFormTests
                 Grid(Form).CurrentRow = Grid(Form).Rows(0)
                 Click(Form, "tsmFileSave_Click")
                 Assert.NotEmpty(DB.Nzb(Subject).Files)
+                ' Read, it is left out of the next search for the same text.
+                Sources.Items(1).PerformClick()
+                Assert.DoesNotContain(Subject, Column(Form, "Subject"))
             Finally
                 Setting.Main.Search.Source = 0
             End Try
@@ -264,6 +272,25 @@ Public Class MainFormTests
         Assert.Equal(New Size(80, 60), Pane.Controls.Find("picPicture", True)(0).Size)
         Click(Form, "tsmBrowserSmaller_Click")
         Assert.Equal(New Size(64, 48), Pane.Controls.Find("picPicture", True)(0).Size)
+    End Sub
+
+    ''' <summary>
+    ''' A post shown in the Queue view ends at 100% once the stand-in has taken it.
+    ''' </summary>
+    <Fact>
+    Public Sub AFinishedPostShowsFullProgressInTheQueue()
+        Using Server As New NewsServer("")
+            Dim Form As MainForm = Start()
+            DB.Server.Add("127.0.0.1").Port = Server.Port
+            Run(Form, "RegisterServers")
+            Run(Form, "ShowView", Views.Queue)
+            Dim Lines As New List(Of String) From {"From: Joe <joe@example.invalid>", "Newsgroups: alt.test", "Subject: hello", "", "hello there"}
+            Dim Job As Manager.JobItem = Form.Manager.Jobs.Add(Manager.JobItem.Commands.Post, Priorities.Normal, New JobTag With {.Lines = Lines, .Size = Lines.Sum(Function(l) l.Length + 2)})
+            Click(Form, "tsmViewRefresh_Click")
+            Form.ManagerStart()
+            WaitFor(Function() Job.State = Manager.JobItem.States.Done)
+            Assert.Equal("100%", Column(Form, "Progress")(0))
+        End Using
     End Sub
 
     ''' <summary>
