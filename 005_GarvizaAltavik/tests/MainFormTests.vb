@@ -152,18 +152,31 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' In the Search view the box's button chooses a web provider and searches it; Save keeps the
-    ''' chosen result as an NZB download.
+    ''' In the Search view the box's button searches the local headers with the criteria, or a web
+    ''' provider; Save keeps a web result as an NZB download.
     ''' </summary>
     <Fact>
-    Public Sub TheSearchButtonChoosesAWebProviderAndSaveKeepsAResultAsNzb()
+    Public Sub TheSearchButtonChoosesTheLocalHeadersOrAWebProviderAndSaveKeepsAResultAsNzb()
         Using Web As New WebServer
             Try
                 Dim Form As MainForm = Start()
+                DB.Server.Add("news.example")
+                Dim Group As ServergroupItem = DB.Servergroup.Add("news.example", "alt.binaries.test")
+                Dim Articles As ArticleList = DB.Articles.Open("alt.binaries.test")
+                For Each Title In {"Holiday photos", "Holiday draft", "Work notes"}
+                    Articles.Add(Crc.FromString(Title), Title, 1000, Now, "Joe", "", 1).Source = New Source({0, 0, -Group.Id, 1})
+                Next
+                DB.Articles.Close("alt.binaries.test")
                 Run(Form, "ShowView", Views.Search)
-                DirectCast(Member(Form, "Criteria"), Control).Text = "Linux"
+                Dim Criteria = DirectCast(Member(Form, "Criteria"), Control)
+                Criteria.Text = "holiday -draft"
                 Click(Form, "Criteria_ButtonClick")
                 Dim Sources = DirectCast(Member(Form, "CriteriaSources"), ContextMenuStrip)
+                Sources.Items(0).PerformClick()
+                Assert.Equal({"Holiday photos"}, Column(Form, "Subject"))
+
+                Criteria.Text = "Linux"
+                Click(Form, "Criteria_ButtonClick")
                 Assert.Equal("Binsearch", Sources.Items(1).Text)
                 Sources.Items(1).PerformClick()
                 Assert.Equal(1, Setting.Main.Search.Source)
@@ -184,32 +197,11 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' The Criteria box's search on the local headers lists the subscribed newsgroups' articles
-    ''' that meet the criteria.
+    ''' Through the news stand-in: File > Save decodes a three-part yEnc article into the download
+    ''' folder, a single-part one saves each of its attachments with its own bytes, a post ends at 100%.
     ''' </summary>
     <Fact>
-    Public Sub TheLocalSearchListsTheHeadersThatMeetTheCriteria()
-        Dim Form As MainForm = Start()
-        DB.Server.Add("news.example")
-        Dim Group As ServergroupItem = DB.Servergroup.Add("news.example", "alt.binaries.test")
-        Dim Articles As ArticleList = DB.Articles.Open("alt.binaries.test")
-        For Each Subject In {"Holiday photos", "Holiday draft", "Work notes"}
-            Articles.Add(Crc.FromString(Subject), Subject, 1000, Now, "Joe", "", 1).Source = New Source({0, 0, -Group.Id, 1})
-        Next
-        DB.Articles.Close("alt.binaries.test")
-        Run(Form, "ShowView", Views.Search)
-        DirectCast(Member(Form, "Criteria"), Control).Text = "holiday -draft"
-        Click(Form, "Criteria_ButtonClick")
-        DirectCast(Member(Form, "CriteriaSources"), ContextMenuStrip).Items(0).PerformClick()
-        Assert.Equal({"Holiday photos"}, Column(Form, "Subject"))
-    End Sub
-
-    ''' <summary>
-    ''' File > Save on an article row queues it; the Manager fetches its three yEnc parts from the
-    ''' news stand-in and MessageSave decodes them into the download folder.
-    ''' </summary>
-    <Fact>
-    Public Sub SaveDownloadsAnArticleAndDecodesItIntoTheDownloadFolder()
+    Public Sub SaveDownloadsAndDecodesArticlesAndAPostEndsAtFullProgress()
         Dim Previous As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Dim Down As String = Setting.Options.Behavior.DownloadFolder
         Using Server As New NewsServer("")
@@ -238,7 +230,22 @@ Public Class MainFormTests
                 Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Temp, "down", "holiday.bin")))
                 ' Each part's CRC checked out.
                 Assert.Equal(Nntp.Results.Article, Jobs.Last.Result)
+
+                Dim Yenc = Function(Name As String, Text As String) "=ybegin line=128 size=" & Text.Length & " name=" & Name & vbLf & New String(Text.Select(Function(c) ChrW(AscW(c) + 42)).ToArray) & vbLf & "=yend size=" & Text.Length & vbLf
+                File.WriteAllText(Path.Combine(Server.Spool, "alt.binaries.test", "4"), "Subject: two files" & vbLf & vbLf & "Here they are." & vbLf & Yenc("one.txt", "first file") & vbLf & "One more." & vbLf & Yenc("two.txt", "second file"), System.Text.Encoding.GetEncoding(28591))
+                Job = Form.ArticleQueue(1, "two files", New Source({1, 0, -DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id, 4}), Priorities.Normal, 100, Now, Temp)
+                WaitFor(Function() Job.State = Manager.JobItem.States.Done)
+                Assert.Equal("first file", File.ReadAllText(Path.Combine(Temp, "one.txt")))
+                Assert.Equal("second file", File.ReadAllText(Path.Combine(Temp, "two.txt")))
+
+                Dim Lines As New List(Of String) From {"From: Joe <joe@example.invalid>", "Newsgroups: alt.test", "Subject: hello", "", "hello there"}
+                Job = Jobs.Add(Manager.JobItem.Commands.Post, Priorities.Normal, New JobTag With {.Lines = Lines, .Size = Lines.Sum(Function(l) l.Length + 2)})
+                WaitFor(Function() Job.State = Manager.JobItem.States.Done)
+                Setting.Main.List.All(Lists.Queue) = True
+                Run(Form, "ShowView", Views.Queue)
+                Assert.Equal("100%", Grid(Form).Rows.Single(Function(r) r.Tag Is Job).Value("Progress"))
             Finally
+                Setting.Main.List.All(Lists.Queue) = False
                 Setting.Options.Behavior.DownloadFolder = Down
                 Threading.SynchronizationContext.SetSynchronizationContext(Previous)
             End Try
@@ -272,25 +279,6 @@ Public Class MainFormTests
         Assert.Equal(New Size(80, 60), Pane.Controls.Find("picPicture", True)(0).Size)
         Click(Form, "tsmBrowserSmaller_Click")
         Assert.Equal(New Size(64, 48), Pane.Controls.Find("picPicture", True)(0).Size)
-    End Sub
-
-    ''' <summary>
-    ''' A post shown in the Queue view ends at 100% once the stand-in has taken it.
-    ''' </summary>
-    <Fact>
-    Public Sub AFinishedPostShowsFullProgressInTheQueue()
-        Using Server As New NewsServer("")
-            Dim Form As MainForm = Start()
-            DB.Server.Add("127.0.0.1").Port = Server.Port
-            Run(Form, "RegisterServers")
-            Run(Form, "ShowView", Views.Queue)
-            Dim Lines As New List(Of String) From {"From: Joe <joe@example.invalid>", "Newsgroups: alt.test", "Subject: hello", "", "hello there"}
-            Dim Job As Manager.JobItem = Form.Manager.Jobs.Add(Manager.JobItem.Commands.Post, Priorities.Normal, New JobTag With {.Lines = Lines, .Size = Lines.Sum(Function(l) l.Length + 2)})
-            Click(Form, "tsmViewRefresh_Click")
-            Form.ManagerStart()
-            WaitFor(Function() Job.State = Manager.JobItem.States.Done)
-            Assert.Equal("100%", Column(Form, "Progress")(0))
-        End Using
     End Sub
 
     ''' <summary>
@@ -360,29 +348,6 @@ Public Class MainFormTests
             Setting.Main.List.Criteria(Lists.Queue) = Nothing
             Setting.Save()
         End Try
-    End Sub
-
-    ''' <summary>
-    ''' An article with text, an attachment, more text and a second attachment: each attachment is
-    ''' saved under its own name with its own bytes.
-    ''' </summary>
-    <Fact>
-    Public Sub EachAttachmentOfAnArticleIsSavedWithItsOwnBytes()
-        Using Server As New NewsServer("")
-            Dim Form As MainForm = Start()
-            Dim Yenc = Function(Name As String, Data As String) "=ybegin line=128 size=" & Data.Length & " name=" & Name & vbLf & New String(Data.Select(Function(c) ChrW(AscW(c) + 42)).ToArray) & vbLf & "=yend size=" & Data.Length & vbLf
-            File.WriteAllText(Path.Combine(Server.Spool, "alt.binaries.test", "1"), "Subject: two files" & vbLf & vbLf & "Here they are." & vbLf & Yenc("one.txt", "first file") & vbLf & "One more." & vbLf & Yenc("two.txt", "second file"), System.Text.Encoding.GetEncoding(28591))
-            DB.Server.Add("127.0.0.1").Port = Server.Port
-            Run(Form, "RegisterServers")
-            Dim Job As Manager.JobItem = Form.ArticleQueue(1, "two files", New Source({1, 0, -DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id, 1}), Garviza.Common.Priorities.Normal, 100, Now, Temp)
-            Form.ManagerStart()
-            Dim Ends As Date = Now.AddSeconds(30)
-            Do Until Job.State = Manager.JobItem.States.Done OrElse Now > Ends
-                Application.DoEvents()
-            Loop
-            Assert.Equal("first file", File.ReadAllText(Path.Combine(Temp, "one.txt")))
-            Assert.Equal("second file", File.ReadAllText(Path.Combine(Temp, "two.txt")))
-        End Using
     End Sub
 
     ''' <summary>
