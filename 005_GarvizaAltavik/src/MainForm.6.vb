@@ -514,10 +514,12 @@ Partial Public Class MainForm
         Select Case List
             Case Lists.Server
                 For Each Server As ServerItem In DB.Server
+                    If Crt.Exists AndAlso Not Crt.Match(Server.Host) Then Continue For
                     ListServerItem(Fgr.Rows.Add, Server)
                 Next
             Case Lists.Account
                 For Each Account As AccountItem In DB.Account
+                    If Crt.Exists AndAlso Not Crt.Match(Account.Name) Then Continue For
                     ListAccountItem(Fgr.Rows.Add, Account)
                 Next
             Case Lists.Newsgroup
@@ -534,7 +536,7 @@ Partial Public Class MainForm
                     Next
                 End If
             Case Lists.Group
-                ListGroups(All)
+                ListGroups(All, Crt)
             Case Lists.Article
                 ' Within a group, the group list's All counts too, so its articles are all shown.
                 If CurrentGroup IsNot Nothing Then All = All OrElse Setting.Main.List.All(Lists.Group)
@@ -556,18 +558,19 @@ Partial Public Class MainForm
                 Total = SearchTotalCount
             Case Lists.NzbDownload
                 For Each Nzb As NzbItem In DB.Nzb
-                    If Nzb.Progress >= 1 AndAlso Not All Then Continue For
+                    If (Nzb.Progress >= 1 AndAlso Not All) OrElse (Crt.Exists AndAlso Not Crt.Match(Nzb.Title)) Then Continue For
                     ListNzbDownloadItem(Fgr.Rows.Add, Nzb)
                 Next
             Case Lists.NzbFile
                 If CurrentNzb IsNot Nothing Then
                     For Each File As NzbItem.File In CurrentNzb.Files
+                        If Crt.Exists AndAlso Not Crt.Match(File.Subject) Then Continue For
                         ListNzbFileItem(Fgr.Rows.Add, File)
                     Next
                 End If
             Case Lists.Queue
                 For Each Job As Manager.JobItem In Manager.Jobs
-                    If Job.State = Manager.JobItem.States.Done AndAlso Not All Then Continue For
+                    If (Job.State = Manager.JobItem.States.Done AndAlso Not All) OrElse (Crt.Exists AndAlso Not Crt.Match(Common.JobDescription(Job))) Then Continue For
                     QueueProgress(Job, Fgr.Rows.Add, True)
                 Next
                 Total = Manager.Jobs.Count
@@ -593,6 +596,7 @@ Partial Public Class MainForm
                 ListFolder(Psl.Path, Crt)
             Case Lists.Drive
                 For Each Drive As IO.DriveInfo In IO.DriveInfo.GetDrives
+                    If Crt.Exists AndAlso Not Crt.Match(Drive.Name) Then Continue For
                     With Fgr.Rows.Add
                         .Tag = Drive.RootDirectory.FullName
                         .Value("I") = Icons.Drive
@@ -687,12 +691,13 @@ Partial Public Class MainForm
     ''' <summary>
     ''' One row per group of the open newsgroup's articles, with their count, size and newest date.
     ''' </summary>
-    Private Sub ListGroups(ByVal All As Boolean)
+    Private Sub ListGroups(ByVal All As Boolean, ByVal Crt As Criteria)
         If Article Is Nothing Then Exit Sub
         Dim Groups As New Dictionary(Of String, FastGrid.Row)(StringComparer.OrdinalIgnoreCase)
         For Each Item As ArticleItem In Article
             If Item.Size = 0 OrElse (Item.Read AndAlso Not All) Then Continue For
             Dim Name As String = ArticleGroup(Item)
+            If Crt.Exists AndAlso Not Crt.Match(Name) Then Continue For
             Dim Row As FastGrid.Row = Nothing
             If Not Groups.TryGetValue(Name, Row) Then
                 Row = Fgr.Rows.Add
@@ -984,7 +989,7 @@ Partial Public Class MainForm
     ''' Keeps a failed article in the saved queue with its result and repaints what the job changed.
     ''' </summary>
     Private Sub Manager_JobCompleted(ByVal sender As Manager, ByVal Job As Manager.JobItem) Handles Manager.JobCompleted
-        If Job.Command = Manager.JobItem.Commands.Article AndAlso Job.Result <> Nntp.Results.Article Then
+        If Job.Command = Manager.JobItem.Commands.Article AndAlso Job.Result <> Nntp.Results.Article AndAlso Job.State <> Manager.JobItem.States.Cancelled Then
             QueueResult(Job.Tag.Id, Job.Result)
             If Job Is Browsing.Job Then tslBrowser.Text = Strings.Result(Job.Result)
         End If

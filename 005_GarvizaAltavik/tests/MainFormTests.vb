@@ -135,6 +135,11 @@ Public Class MainFormTests
 
         Click(Form, "tsmViewAll_Click")
         Assert.Equal({"movie", "old", "song"}, Column(Form, "Group").OrderBy(Function(s) s).ToArray)
+        Criteria.Text = "so"
+        Run(Form, "CriteriaSearchNow")
+        Assert.Equal({"song"}, Column(Form, "Group"))
+        Criteria.Text = ""
+        Run(Form, "CriteriaSearchNow")
 
         Grid(Form).CurrentRow = Grid(Form).FindFirst("movie", "Group")
         Click(Form, "tsmGotoEnter_Click")
@@ -250,6 +255,82 @@ Public Class MainFormTests
                 Threading.SynchronizationContext.SetSynchronizationContext(Previous)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' A download cancelled while it runs is not offered by News > Retry failed articles; an
+    ''' article the server does not have is.
+    ''' </summary>
+    <Fact>
+    Public Sub RetryOffersTheFailedArticlesButNotACancelledOne()
+        Dim Previous As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Using Server As New NewsServer(""), Answer As New Timer With {.Interval = 100, .Enabled = True}
+            Try
+                Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+                Dim Data(49999) As Byte
+                File.WriteAllBytes(Path.Combine(Temp, "holiday.bin"), Data)
+                Server.PostFile(Path.Combine(Temp, "holiday.bin"), 20000, "")
+                Dim Form As MainForm = Start()
+                DB.Server.Add("127.0.0.1").Port = Server.Port
+                Run(Form, "RegisterServers")
+                Run(Form, "ManagerStart")
+                Dim Group As Integer = DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id
+                ' As Edit > Delete in the Queue view, while the second part comes in.
+                AddHandler DirectCast(Member(Form, "Manager"), Manager).ArticleReceived, Sub(sender As Manager, Received As Manager.JobItem) If Received.Tag.Part = 2 Then Run(Form, "QueueCancel", Received)
+                Dim Job As Manager.JobItem = Form.ArticleQueue(1, "holiday", New Source({1, 0, -Group, 1, 2, 0, -Group, 2, 3, 0, -Group, 3}), Priorities.Normal, 50000, Now, Temp)
+                WaitFor(Function() Job.Result = Nntp.Results.Closed)
+                Dim Asked As String = Nothing
+                ' Closing the message answers No.
+                AddHandler Answer.Tick, Sub()
+                                            For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
+                                                Asked = f.Controls.Find("labText", True)(0).Text
+                                                f.Close()
+                                            Next
+                                        End Sub
+                Click(Form, "tsmNewsRetryFailedArticles_Click")
+                Assert.Equal("There are no failed articles.", Asked)
+
+                Job = Form.ArticleQueue(2, "missing", New Source({1, 0, -Group, 99}), Priorities.Normal, 100, Now, Temp)
+                WaitFor(Function() Job.State = Manager.JobItem.States.Done)
+                Click(Form, "tsmNewsRetryFailedArticles_Click")
+                Assert.Equal("Do you want to retry 1 failed articles?", Asked)
+            Finally
+                Threading.SynchronizationContext.SetSynchronizationContext(Previous)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The criteria text leaves the servers and jobs it names in the Server and Queue lists; an
+    ''' empty box shows them all.
+    ''' </summary>
+    <Fact>
+    Public Sub TheCriteriaFilterTheServerAndQueueLists()
+        Dim Form As MainForm = Start()
+        Dim Criteria As Control = DirectCast(Member(Form, "Criteria"), Control)
+        DB.Server.Add("news.example.invalid")
+        DB.Server.Add("reader.example.invalid")
+        Run(Form, "ShowView", Views.Server)
+        Criteria.Text = "reader"
+        Run(Form, "CriteriaSearchNow")
+        Assert.Equal({"reader.example.invalid"}, Column(Form, "Server"))
+        Criteria.Text = ""
+        Run(Form, "CriteriaSearchNow")
+        Assert.Equal(2, Grid(Form).Rows.Count)
+
+        Dim Jobs As Manager.JobsHandler = DirectCast(Member(Form, "Manager"), Manager).Jobs
+        Jobs.Add(Manager.JobItem.Commands.List, Priorities.Normal, New JobTag With {.Server = "news.example.invalid"})
+        Jobs.Add(Manager.JobItem.Commands.List, Priorities.Normal, New JobTag With {.Server = "reader.example.invalid"})
+        Try
+            Setting.Main.List.All(Lists.Queue) = True
+            Run(Form, "ShowView", Views.Queue)
+            Criteria.Text = "news"
+            Run(Form, "CriteriaSearchNow")
+            Assert.Equal({"List news.example.invalid"}, Column(Form, "Description"))
+        Finally
+            Setting.Main.List.All(Lists.Queue) = False
+            Setting.Main.List.Criteria(Lists.Queue) = Nothing
+        End Try
     End Sub
 
     Private Shared Sub WaitFor(ByVal Done As Func(Of Boolean))
