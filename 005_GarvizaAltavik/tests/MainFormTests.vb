@@ -264,7 +264,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub RetryOffersTheFailedArticlesButNotACancelledOne()
         Dim Previous As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
-        Using Server As New NewsServer(""), Answer As New Timer With {.Interval = 100, .Enabled = True}
+        Using Server As New NewsServer(""), Answer As Timer = MessageCloser()
             Try
                 Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
                 Dim Data(49999) As Byte
@@ -279,14 +279,6 @@ Public Class MainFormTests
                 AddHandler DirectCast(Member(Form, "Manager"), Manager).ArticleReceived, Sub(sender As Manager, Received As Manager.JobItem) If Received.Tag.Part = 2 Then Run(Form, "QueueCancel", Received)
                 Dim Job As Manager.JobItem = Form.ArticleQueue(1, "holiday", New Source({1, 0, -Group, 1, 2, 0, -Group, 2, 3, 0, -Group, 3}), Priorities.Normal, 50000, Now, Temp)
                 WaitFor(Function() Job.Result = Nntp.Results.Closed)
-                Dim Asked As String = Nothing
-                ' Closing the message answers No.
-                AddHandler Answer.Tick, Sub()
-                                            For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
-                                                Asked = f.Controls.Find("labText", True)(0).Text
-                                                f.Close()
-                                            Next
-                                        End Sub
                 Click(Form, "tsmNewsRetryFailedArticles_Click")
                 Assert.Equal("There are no failed articles.", Asked)
 
@@ -332,6 +324,23 @@ Public Class MainFormTests
             Setting.Main.List.Criteria(Lists.Queue) = Nothing
         End Try
     End Sub
+
+    ''' <summary>The text of the last message the program showed.</summary>
+    Private Asked As String
+
+    ''' <summary>
+    ''' Closes each message the program shows, which answers its last button, and keeps its text in Asked.
+    ''' </summary>
+    Private Function MessageCloser() As Timer
+        Dim Answer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler Answer.Tick, Sub()
+                                    For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
+                                        Asked = f.Controls.Find("labText", True)(0).Text
+                                        f.Close()
+                                    Next
+                                End Sub
+        Return Answer
+    End Function
 
     Private Shared Sub WaitFor(ByVal Done As Func(Of Boolean))
         Dim Ends As Date = Now.AddSeconds(30)
@@ -455,15 +464,8 @@ Public Class MainFormTests
         Assert.Equal(Running, Assembly.GetEntryAssembly.Location)
         Dim Served As String = Program(Path.Combine(Temp, "files", "updates.example"), "2.0")
         Dim Newer As Byte() = File.ReadAllBytes(Served)
-        Dim Asked As String = Nothing
-        Using Web As New WebServer(Path.Combine(Temp, "files")), Answer As New Timer With {.Interval = 100, .Enabled = True}
-            ' Closing the question answers No: no restart.
-            AddHandler Answer.Tick, Sub()
-                                        For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
-                                            Asked = f.Controls.Find("labText", True)(0).Text
-                                            f.Close()
-                                        Next
-                                    End Sub
+        ' Closing the question answers No: no restart.
+        Using Web As New WebServer(Path.Combine(Temp, "files")), Answer As Timer = MessageCloser()
             Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
             Click(Start(), "tsmHelpUpdate_Click")
             Do While Asked Is Nothing
