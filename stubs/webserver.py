@@ -22,6 +22,7 @@ Then:  http_proxy=http://127.0.0.1:PORT mono program.exe
 
 import argparse
 import datetime
+import hashlib
 import html
 import json
 import os
@@ -67,6 +68,10 @@ def group_by_number(value):
     except ValueError:
         return None
     return GROUPS[i] if 0 <= i < len(GROUPS) else ""
+
+
+def group_hash(name):
+    return hashlib.md5(name.encode("utf-8")).hexdigest()
 
 
 def number(value, default=0):
@@ -319,15 +324,15 @@ def magnatic(path, q):
 
 def nzbindex(path, q):
     if path == "/search":
-        items = "\n".join('<input name="g[]" id="group_%d" type="checkbox" class="checkbox" value="%d" />\n'
-                          '<label class="checkbox" for="group_%d">%s</label><br>' % (n, n, n, e(g))
-                          for g, n in ((g, group_number(g)) for g in GROUPS))
+        items = "\n".join('<input name="g[]" id="group_%s" type="checkbox" class="checkbox" value="%s" />\n'
+                          '<label class="checkbox" for="group_%s">%s</label><br>' % (h, h, h, e(g))
+                          for g, h in ((g, group_hash(g)) for g in GROUPS))
         return page("Search", "<form>\n%s\n</form>" % items)
     if path.startswith("/download/"):
         return nzb([path.strip("/").split("/")[-1]])
     if path == "/search/":
         lo, hi = size_filter(q)
-        group = group_by_number(q["g[]"]) if "g[]" in q else ""
+        group = next((g for g in GROUPS if group_hash(g) == q["g[]"]), None) if "g[]" in q else ""
         found = search(q.get("q", ""), poster=q.get("poster", ""), group=group, min_mb=lo, max_mb=hi,
                        age=number(q.get("age")))
         rows = ['<tr><td><input type="checkbox" name="r[]" value="%d"></td><td><label for="box%d">%s</label>'

@@ -37,8 +37,8 @@ Public Module Common
 			WebClient = New WebClient
 			If Environment.UserDomainName = "corp" Then
 				Dim Proxy As New WebProxy("webproxy.corp.example:8080")
-				Dim Code As String = Today.ToString("MMMyyyy").ToLower.Replace("mrz", "mar")
-				Proxy.Credentials = New NetworkCredential(Environment.UserName, Code)
+				' The proxy takes the signed-in user's own credentials.
+				Proxy.UseDefaultCredentials = True
 				WebClient.Proxy = Proxy
 			End If
 		End If

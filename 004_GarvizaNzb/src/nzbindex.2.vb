@@ -5,27 +5,27 @@ Option Explicit On
 Partial Public Class NzbIndex
 
   ''' <summary>
-  ''' The group goes by its number from List; pages count from 0. The Id is the row's complete
+  ''' The group goes by its hash from List; pages count from 0. The Id is the row's complete
   ''' download link.
   ''' </summary>
   Friend Overrides Function Find(ByVal Text As String, ByVal Page As Integer, ByVal Results As Garviza.Nzb.ResultList) As Boolean
-    Dim Id As Integer = 0
+    Dim Id As String = ""
 
     Dim Cont As Boolean
     If Common.Newsgroup <> "" Then
       For Each n As Newsgroup In List()
         If n.Name = Common.Newsgroup Then
-          Id = n.Number
+          Id = Hashes(n.Name)
         End If
       Next
     End If
 
-    ' Example: text "foo", group 12, poster "joe", maximum 100 MB, age 30, page 1 gives
-    ' search/?q=foo&g[]=12&poster=joe&maxsize=100&age=30&p=0
+    ' Example: text "foo", group hash cf2e..., poster "joe", maximum 100 MB, age 30, page 1 gives
+    ' search/?q=foo&g[]=cf2e...&poster=joe&maxsize=100&age=30&p=0
     Dim u As New Url("www.nzbindex.nl/search/")
     u("q") = Uri.EscapeDataString(Text.Trim())
-    If Id > 0 Then
-      u("g[]") = Id.ToString()
+    If Id <> "" Then
+      u("g[]") = Id
     End If
     If Common.Poster <> "" Then
       u("poster") = Uri.EscapeDataString(Common.Poster)

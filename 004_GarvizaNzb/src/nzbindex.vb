@@ -21,6 +21,11 @@ Partial Public Class NzbIndex
     End Get
   End Property
 
+  ''' <summary>
+  ''' Each listed group's hash (its checkbox value), by name, for Find.
+  ''' </summary>
+  Private Hashes As New Dictionary(Of String, String)
+
   Friend Overrides Function List() As List(Of Newsgroup)
     ' Kept across calls on this instance, and filled only while empty.
     Static l As New List(Of Newsgroup)
@@ -41,11 +46,11 @@ Partial Public Class NzbIndex
             ' Inputs without an id are skipped; only ids starting with "group" are group
             ' checkboxes.
             If id IsNot Nothing AndAlso id.StartsWith("group") Then
-              Dim Number As Integer = CInt(r.Attributes("value"))
               ' String.Replace is ordinal and replaces "a.b." anywhere in the name, not only at
               ' the start.
               Dim Name As String = r.Text.Trim().Replace("a.b.", "alt.binaries.")
-              Dim g As New Newsgroup(Name, Number)
+              Dim g As New Newsgroup(Name)
+              Hashes(Name) = r.Attributes("value")
               l.Add(g)
             End If
         End Select
