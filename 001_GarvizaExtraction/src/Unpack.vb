@@ -94,7 +94,7 @@ Public Class Unpack
     ''' <summary>Scans the directory for files to unpack</summary>
     Public Function Scan(ByVal Path As String) As Boolean
         'Files grouped by Basename
-        Dim Groups As New Dictionary(Of String, UnpackItem)
+        Dim Groups As New Dictionary(Of String, UnpackItem)(StringComparer.OrdinalIgnoreCase)
         'Read files in directory
         Dim d As New IO.DirectoryInfo(Path)
         ' Only the top level of the folder is read. Subfolders are not scanned.
@@ -103,8 +103,8 @@ Public Class Unpack
                 'Find item
                 Dim Basename As String = Common.Basename(fi.Name)
                 Dim ui As UnpackItem = Nothing
-                ' The dictionary compares keys case-sensitively, while the = comparisons in these
-                ' files ignore case under Option Compare Text.
+                ' The dictionary ignores case in its keys, as the = comparisons in these files do
+                ' under Option Compare Text.
                 If Not Groups.TryGetValue(Basename, ui) Then
                     ui = New UnpackItem(Path, Basename)
                     Groups.Add(Basename, ui)
@@ -127,15 +127,15 @@ Public Class Unpack
         If _Items.Count > 0 AndAlso Not Stopped AndAlso Not Busy Then StartItem(_Items(0))
     End Sub
     Public Sub [Stop]() 'Initiate a stop of the process
-        ' The running repair or extraction carries on. Stopped only keeps Start from taking
-        ' another item, and nothing here clears it again.
+        ' The running repair or extraction carries on. Stopped keeps EndItem from taking another
+        ' item and is cleared there, so a later Start goes on with the queue.
         Stopped = True
     End Sub
     Public Sub Start(ByVal ui As UnpackItem)
-        StartItem(ui)
-        ' Stopped stays set from here on, so Start without an argument will not take any more
-        ' queued items.
+        ' Only while nothing runs; the queued items wait for the next Start without an argument.
+        If Busy Then Exit Sub
         Stopped = True
+        StartItem(ui)
     End Sub
     Private Sub StartItem(ByVal ui As UnpackItem)
         'Initialize
@@ -195,7 +195,7 @@ Public Class Unpack
 
         'Send out event
         RaiseEvent Ended(Me, Current)
-        'Do the next item
-        Start()
+        'Do the next item, unless stopped
+        If Stopped Then Stopped = False Else Start()
     End Sub
 End Class

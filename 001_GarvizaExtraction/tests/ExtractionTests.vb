@@ -59,11 +59,31 @@ Public Class ExtractionTests
     Public Sub UnpackRepairsDamagedArchiveAndExtractsIt()
         MakeSet()
         Damage("set.7z", 3000)
+        ' Names that differ only in case are one set
+        File.Move(Path.Combine(Folder, "set.vol1+1.par2"), Path.Combine(Folder, "Set.vol1+1.par2"))
         Dim Item = RunUnpack()
         Assert.Equal(UnpackItem.Results.Extracted, Item.Result)
         Assert.Contains("Repair complete", Item.RepairOutput)
         Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Folder, "a.bin")))
         Assert.Equal("hello", File.ReadAllText(Path.Combine(Folder, "d", "c.txt")))
+    End Sub
+
+    ''' <summary>Start with one item runs that one alone, also when it ends at once; the next Start goes on with the queue.</summary>
+    <Fact>
+    Public Sub StartOfOneItemLeavesTheQueueToTheNextStart()
+        MakeSet()
+        File.WriteAllText(Path.Combine(Folder, "a.part2.rar"), "")
+        Dim Unpack As New Unpack, Ended As New Concurrent.BlockingCollection(Of UnpackItem), Item As UnpackItem = Nothing
+        AddHandler Unpack.Ended, Sub(sender, e) Ended.Add(e)
+        Assert.True(Unpack.Scan(Folder))
+        Dim Lone As UnpackItem = Unpack.Items.Single(Function(i) i.Basename = "a")
+        Unpack.Start(Lone)
+        Assert.Same(Lone, Ended.Take())
+        Assert.Equal(UnpackItem.Results.NothingFound, Lone.Result)
+        Assert.Equal("set", Unpack.Items.Single().Basename)
+        Unpack.Start()
+        Assert.True(Ended.TryTake(Item, 60000), "Unpack did not end")
+        Assert.Equal(UnpackItem.Results.Extracted, Item.Result)
     End Sub
 
     <Fact>
