@@ -55,13 +55,16 @@ Public Class Main
       My.Settings.Filename = dlg.FileName
       Me.Open()
       ' Option Compare Text makes this match case-insensitive. The English template is never saved
-      ' over: input "french" redirects saving to "French.lng" in the same folder.
+      ' over: input "french" redirects saving to "French.lng" in the same folder; no input leaves no
+      ' file to save to until Save names one.
       If (Path.GetFileNameWithoutExtension(My.Settings.Filename) = "English") Then
         Dim strLanguage As String = InputBox("Please enter the name of your language:").Trim
         If (strLanguage <> "") Then
           strLanguage = strLanguage.Substring(0, 1).ToUpper & strLanguage.Substring(1)
           My.Settings.Filename = Path.GetDirectoryName(My.Settings.Filename) & "\" & strLanguage & ".lng"
           Me.SetLanguageColumnHeader()
+        Else
+          My.Settings.Filename = ""
         End If
       End If
     End If

@@ -53,6 +53,29 @@ Public Class MainTests
     reopened.Dispose()
   End Sub
 
+  ''' <summary>
+  ''' Open > English.lng with no language given leaves the template as it was, also when the editor closes.
+  ''' </summary>
+  <Fact>
+  Public Sub EnglishTemplateIsNotSavedOverWithoutALanguage()
+    settings.Filename = Path.Combine(folder, "English.lng")
+    File.WriteAllText(settings.Filename, "File = File" & vbCrLf)
+    Using answer As New Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+      AddHandler answer.Tick, Sub()
+                                ' The file dialog opens the file it shows; the language prompt is cancelled.
+                                For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                  If f.Text = "Open" Then f.AcceptButton.PerformClick() : Exit For
+                                  If f IsNot editor Then f.CancelButton.PerformClick() : Exit For
+                                Next
+                              End Sub
+      editor.Show()
+      editor.tsbOpen.PerformClick()
+    End Using
+    editor.Dgv.Rows(0).Cells(1).Value = "Datei"
+    editor.Close()
+    Assert.Equal("File = File", File.ReadAllText(Path.Combine(folder, "English.lng")).Trim())
+  End Sub
+
   <Fact>
   Public Sub UnreadableFileIsNotOverwritten()
     settings.Filename = Path.Combine(folder, "Missing.lng")
