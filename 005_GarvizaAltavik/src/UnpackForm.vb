@@ -101,6 +101,8 @@ Partial Public Class UnpackForm
                 If MaxIndex >= _Files.Count Then Return States.Incomplete
                 If _Files.Count = 1 Then Return States.Complete
                 If ArchiveFile Is Nothing AndAlso RepairFile IsNot Nothing Then Return States.Checkable
+                ' One volume, or a zip or 7z, has no later volumes to measure.
+                If MaxIndex = 0 Then Return States.Complete
                 ' A last volume as large as the first is taken to mean more volumes are still to
                 ' come.
                 If LastSize = FirstSize Then Return States.Incomplete
@@ -563,7 +565,7 @@ Found:
         tsbStop.Enabled = Running AndAlso Stopped = False
         tsbDelete.Enabled = AnyRow AndAlso IsComplete = False
         tsbDownload.Enabled = AnyRow AndAlso IsComplete = False
-        tsbRefresh.Enabled = AnyRow AndAlso Running = False
+        tsbRefresh.Enabled = tsmIncludeSubfolders.Enabled AndAlso Running = False
         btnClose.Enabled = (Running = False)
     End Sub
 

@@ -112,6 +112,36 @@ Public Class WindowsTests
         Assert.False(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("holiday", "alt.binaries.*")))
     End Sub
 
+    ''' <summary>
+    ''' A scan of an empty manager folder leaves Refresh on, and the next scan lists the sets put
+    ''' there since: a single rar with its repair file and a zip with its checksum file are complete.
+    ''' </summary>
+    <Fact>
+    Public Sub UnpackListsTheSetsOfTheManagerFolder()
+        Dim Folder As String = NewFolder()
+        Dim Before As String = Setting.Main.Other.ManagerPath
+        Try
+            Setting.Main.Other.ManagerPath = Folder
+            Using Form As New UnpackForm
+                Form.Show()
+                Application.DoEvents()
+                Assert.Equal("0 archives", Find(Of Label)(Form, "labCount").Text)
+                Dim Refresh As ToolStripItem = Find(Of ToolStrip)(Form, "Tst").Items("tsbRefresh")
+                Assert.True(Refresh.Enabled)
+                File.WriteAllBytes(Path.Combine(Folder, "movie.rar"), New Byte(2999) {})
+                File.WriteAllBytes(Path.Combine(Folder, "movie.par2"), New Byte(99) {})
+                File.WriteAllBytes(Path.Combine(Folder, "pics.zip"), New Byte(999) {})
+                File.WriteAllText(Path.Combine(Folder, "pics.sfv"), "pics.zip 00000000")
+                Refresh.PerformClick()
+                Dim Rows = Find(Of Garviza.Common.FastGrid)(Form, "Fgr").Rows
+                Assert.Equal({"Complete", "Complete"}, Rows.Select(Function(r) CStr(r.Value("State"))).ToArray)
+            End Using
+        Finally
+            Setting.Main.Other.ManagerPath = Before
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FolderSizeCountsFoldersFilesAndBytesBelow()
         Dim Folder As String = NewFolder()
