@@ -277,6 +277,8 @@ NormalReturn:
         Dim EditErrors As Boolean = False
         Dim message As New Message(Job.Connection.Nntp.ArticleData.Items)
         If message.Part = 1 Then
+            ' A job started again starts without the error of an earlier run.
+            Job.Result = Nntp.Results.None
             For Each body As Message.BodyItem In message.Bodies
                 If body.Name <> String.Empty AndAlso body.Size > 0 Then
                     Job.Tag.Name = body.Name
@@ -315,10 +317,11 @@ Decoding:
             Try
                 ' Each later part is appended to PrevFile, and the file is then renamed to
                 ' TempFile. The growing file moves from one name to the next as parts arrive. An
-                ' append or rename failure is ignored here.
+                ' append or rename failure loses data, so it is an error.
                 body.ToFile(Job.Tag.PrevFile, Message.BodyItem.FileModes.Append)
                 System.IO.File.Move(Job.Tag.PrevFile, Job.Tag.TempFile)
             Catch
+                EditErrors = True
             End Try
             ' DecodeNone never counts as an error. Last counts only on the final part.
             Dim errors As Message.BodyItem.Errors = body.Error And Not Message.BodyItem.Errors.DecodeNone
@@ -357,12 +360,13 @@ NoFile:
                 Next
             ElseIf Job.Tag.Name <> String.Empty AndAlso Common.NotExe(Job.Tag.Name) Then
                 Dim attachment As String = MoveAttachment(Job)
-                If Browsing.Message IsNot Nothing AndAlso Browsing.Message.Bodies.Count > 0 Then
+                If Job Is Browsing.Job AndAlso Browsing.Message IsNot Nothing AndAlso Browsing.Message.Bodies.Count > 0 Then
                     Browsing.Message.Bodies.Item(0).Name = System.IO.Path.GetFileName(attachment)
                 End If
             End If
             Dim articleResultText As String
-            If EditErrors Then
+            ' Other: an earlier part or the move of the file failed.
+            If EditErrors OrElse Job.Result = Nntp.Results.Other Then
                 articleResultText = Strings.Result(Nntp.Results.Other)
                 Job.Result = Nntp.Results.Other
                 Job.Message = articleResultText
@@ -443,6 +447,9 @@ NoFile:
                     Browsing.Job = ArticleQueue(item.Id, item.Subject.Text, item.Source, Common.Priorities.Highest, item.Size, item.Issue, folder)
                 End If
             End If
+        ElseIf EditErrors Then
+            ' Kept for the last part, which gives the job its result.
+            Job.Result = Nntp.Results.Other
         End If
         SetState()
 
@@ -456,8 +463,8 @@ NoFile:
         If File.Exists(attachement) AndAlso Files.Compare(Job.Tag.TempFile, attachement) Then
             Files.Delete(Job.Tag.TempFile, Fgr, False)
         Else
-            ' If the move fails, the intended path is still returned. Only downloads not made for
-            ' browsing go into the library.
+            ' If the move fails, the intended path is still returned and the job's result is
+            ' Other. Only downloads not made for browsing go into the library.
             attachement = Files.Free(attachement)
             Try
                 System.IO.File.Move(Job.Tag.TempFile, attachement)
@@ -465,6 +472,7 @@ NoFile:
                     DB.Library.Add(attachement)
                 End If
             Catch
+                Job.Result = Nntp.Results.Other
             End Try
         End If
         Return attachement

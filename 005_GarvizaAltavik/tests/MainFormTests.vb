@@ -203,7 +203,9 @@ Public Class MainFormTests
 
     ''' <summary>
     ''' Through the news stand-in: File > Save decodes a three-part yEnc article into the download
-    ''' folder, a single-part one saves each of its attachments with its own bytes, a post ends at 100%.
+    ''' folder and leaves the name of the message browsed meanwhile; a part that cannot be added to
+    ''' the file fails the download; a single-part one saves each of its attachments with its own
+    ''' bytes, a post ends at 100%.
     ''' </summary>
     <Fact>
     Public Sub SaveDownloadsAndDecodesArticlesAndAPostEndsAtFullProgress()
@@ -229,12 +231,29 @@ Public Class MainFormTests
                 Run(Form, "OpenNewsgroup", "alt.binaries.test")
                 Click(Form, "tsmViewRefresh_Click")
                 Grid(Form).CurrentRow = Grid(Form).Rows.Single
+                Dim Browsed As New Message(New List(Of String) From {"Subject: photo", "", "=ybegin line=128 size=1 name=photo.png", "+", "=yend size=1"})
+                DirectCast(Member(Form, "Browsing"), MainForm.BrowsingItem).Message = Browsed
                 Click(Form, "tsmFileSave_Click")
                 Dim Jobs As Manager.JobsHandler = DirectCast(Member(Form, "Manager"), Manager).Jobs
                 WaitFor(Function() Jobs.Pending = 0)
                 Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Temp, "down", "holiday.bin")))
                 ' Each part's CRC checked out.
                 Assert.Equal(Nntp.Results.Article, Jobs.Last.Result)
+                Assert.Equal("photo.png", Browsed.Bodies(0).Name)
+
+                ' The growing file of the first part is kept from the second: a folder in its place.
+                Dim Blocked As String = Nothing
+                AddHandler DirectCast(Member(Form, "Manager"), Manager).ArticleReceived, Sub(sender As Manager, Received As Manager.JobItem)
+                                                                                             If Received.Tag.Id <> 3 OrElse Received.Tag.Part <> 1 Then Exit Sub
+                                                                                             Blocked = Received.Tag.TempFile
+                                                                                             File.Delete(Blocked)
+                                                                                             Directory.CreateDirectory(Blocked)
+                                                                                         End Sub
+                Dim Group As Integer = DB.Servergroup.Add("127.0.0.1", "alt.binaries.test").Id
+                Job = Form.ArticleQueue(3, "holiday", New Source({1, 0, -Group, 1, 2, 0, -Group, 2, 3, 0, -Group, 3}), Priorities.Normal, 50000, Now, Temp)
+                WaitFor(Function() Job.State = Manager.JobItem.States.Done)
+                Directory.Delete(Blocked)
+                Assert.Equal(Nntp.Results.Other, Job.Result)
 
                 Dim Yenc = Function(Name As String, Text As String) "=ybegin line=128 size=" & Text.Length & " name=" & Name & vbLf & New String(Text.Select(Function(c) ChrW(AscW(c) + 42)).ToArray) & vbLf & "=yend size=" & Text.Length & vbLf
                 File.WriteAllText(Path.Combine(Server.Spool, "alt.binaries.test", "4"), "Subject: two files" & vbLf & vbLf & "Here they are." & vbLf & Yenc("one.txt", "first file") & vbLf & "One more." & vbLf & Yenc("two.txt", "second file"), System.Text.Encoding.GetEncoding(28591))
