@@ -94,9 +94,10 @@ Partial Public Class MainForm
                                             If Search.Count = Setting.Main.Search.Maximum Then
                                                 ' A Maximum of zero or below never equals Count,
                                                 ' which is at least one here, so the search then
-                                                ' runs unlimited. The jump leaves both loops at once
-                                                ' and skips the Close of the current newsgroup's
-                                                ' article list.
+                                                ' runs unlimited. The jump leaves both loops at once,
+                                                ' so the current newsgroup's article list is closed
+                                                ' first.
+                                                DB.Articles.Close(articles.Newsgroup)
                                                 GoTo SearchDone
                                             End If
                                             Exit Do
