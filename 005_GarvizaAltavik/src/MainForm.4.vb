@@ -17,8 +17,8 @@ Partial Public Class MainForm
     End Sub
 
     Public Function NzbOpen(ByVal Filename As String) As Boolean
-        ' Any failure while reading, parsing or adding the file ends the call silently, with no
-        ' view change or balloon, and returns False.
+        ' Any failure while reading, parsing or adding the file ends the call with the warning
+        ' that Add gives, with no view change or balloon, and returns False.
         Try
             Dim text = System.IO.File.ReadAllText(Filename)
             Dim file = New Nzb.File(text)
@@ -44,6 +44,7 @@ Partial Public Class MainForm
                 Return True
             End If
         Catch
+            MessageForm.Open("The NZB file could not be loaded!", "Cancel", MessageForm.Images.Warning, Me)
         End Try
     End Function
 

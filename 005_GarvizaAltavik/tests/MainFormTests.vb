@@ -103,7 +103,9 @@ Public Class MainFormTests
         Assert.Equal(Lists.NzbDownload, Member(Form, "List"))
         Assert.Equal("Holiday - ""beach.jpg""", Grid(Form).CurrentRow.Value("Title"))
 
-        Assert.False(Form.NzbOpen(Path.Combine(Temp, "missing.nzb")))
+        Using Answer As Timer = MessageCloser()
+            Assert.False(Form.NzbOpen(Path.Combine(Temp, "missing.nzb")))
+        End Using
         Assert.Equal(1, Grid(Form).Rows.Count)
     End Sub
 
