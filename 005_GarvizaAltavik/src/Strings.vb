@@ -284,8 +284,9 @@ Public Class Subject
 
 			End If
 
-			Dim bOk As Boolean
-			Dim bQuote As Boolean
+			' Set for each dot: without an initializer they would keep the last dot's values.
+			Dim bOk As Boolean = False
+			Dim bQuote As Boolean = False
 
 			Dim e As Integer
 			Dim c As Char
@@ -460,6 +461,8 @@ NextDot:
 				Case "0"c To "9"c
 					bL = True
 
+					' Ten digits or more are no counter, and would overflow.
+					If i > 100000000 Then bL = False : Index = 0 : Exit For
 					' Left digits arrive last-first, so each one takes the next place value.
 					Index += Val(c) * i
 					i *= 10
@@ -484,6 +487,7 @@ NextDot:
 				Case "0"c To "9"c
 					bR = True
 
+					If Count > 99999999 Then bR = False : Count = 0 : Exit For
 					Count *= 10
 					Count += Val(c)
 
