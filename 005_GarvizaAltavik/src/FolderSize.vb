@@ -45,10 +45,13 @@ Public Class FolderSize
         If Canceled Then Exit Sub
         Dim Info As New DirectoryInfo(Directory)
         For Each Item As FileInfo In Info.GetFiles
+            ' A listing that failed enters the loop once, with no item.
+            If Item Is Nothing Then Exit For
             Result.Files += 1
             Result.Size += Item.Length
         Next
         For Each Item As DirectoryInfo In Info.GetDirectories
+            If Item Is Nothing Then Exit For
             Static Every As New Garviza.Common.Every(1.0, Garviza.Common.Every.Modes.Seconds)
             ' The percentage is fixed; a report only signals that Result has new totals.
             If Every.True() Then Bw.ReportProgress(50)
