@@ -430,10 +430,10 @@ Public Class Chart
 
   Private Sub DrawValues(g As Graphics, ByRef r As Rectangle)
     Dim ColumnWidth As Single = CSng(r.Width / Columns.Count)
-    For Each l As ChartRow In Rows
-      ' Previous maps row names to the last point drawn. Emptying it for each pass keeps the first
-      ' column of a pass from joining the last point of the pass before.
+      ' Previous maps row names to the last point drawn. Emptying it for each paint keeps the first
+      ' column from joining the last point of the paint before.
       Previous.Clear()
+      ' Each column draws the bars and lines of every row, so the columns are walked once.
       For Each c As ChartColumn In Columns
         Dim x As Integer = CInt(r.X + (ColumnWidth * c.Index))
         Dim vr As New Rectangle(x, r.Y, CInt(ColumnWidth), r.Height)
@@ -448,7 +448,6 @@ Public Class Chart
         End If
         DrawLines(g, vr, c.Name)
       Next
-    Next
   End Sub
 
   ''' <summary>

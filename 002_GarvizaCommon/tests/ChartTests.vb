@@ -43,7 +43,11 @@ Public Class ChartTests
         c.Values.Add("A", "R", 10)
         c.Values.Add("B", "R", 30)
         c.Values.Add("B", "G", 15)
+        Dim painted As Integer
+        AddHandler c.PaintValueAfter, Sub() painted += 1
         Dim bmp As Bitmap = Draw(c)
+        ' Each of the three values is painted once, not once for each row.
+        Assert.Equal(3, painted)
         Dim a As Integer = Height(bmp, Color.Red, 0, 150)
         Assert.True(a > 10, "bar A drawn")
         Assert.InRange(Height(bmp, Color.Red, 150, 300) / a, 2.7, 3.3)
