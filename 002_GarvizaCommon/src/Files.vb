@@ -32,6 +32,8 @@ Public Class FileEnum
 
         Public Sub New(ByRef Parent As FileEnum)
             Me.Parent = Parent
+            ' Each pass counts from zero, as after Reset.
+            Parent._Count = 0
         End Sub
 
         Dim Parent As FileEnum

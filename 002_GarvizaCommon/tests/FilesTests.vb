@@ -1,5 +1,5 @@
 ''' <summary>
-''' FileWriter and FileReader keep data in a file of their own.
+''' FileWriter and FileReader keep data in a file of their own; FileEnum walks a folder.
 ''' </summary>
 Public Class FilesTests
 
@@ -23,6 +23,24 @@ Public Class FilesTests
             fr.Close()
         Finally
             File.Delete(Name)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FileEnumCountsEachPassAlone()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "common-enum-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Path.Combine(Folder, "sub"))
+        File.WriteAllText(Path.Combine(Folder, "a.txt"), "")
+        File.WriteAllText(Path.Combine(Folder, "sub", "b.txt"), "")
+        Try
+            Dim fe As New FileEnum(Folder, True)
+            Assert.Equal(2, fe.Cast(Of FileItem).Count)
+            Assert.Equal(2, fe.Count)
+            ' The second pass replays the files found and counts them again from zero.
+            Assert.Equal(2, fe.Cast(Of FileItem).Count)
+            Assert.Equal(2, fe.Count)
+        Finally
+            Directory.Delete(Folder, True)
         End Try
     End Sub
 
