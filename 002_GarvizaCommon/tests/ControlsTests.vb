@@ -12,6 +12,7 @@ Public Class ControlsTests
             Dim tb As New TypeBox With {.Dock = DockStyle.Top}
             ' Wider than the 2048 values the bar keeps.
             Dim sb As New SpeedBar With {.Dock = DockStyle.Bottom, .Height = 80}
+            Dim fc As New FontCombo With {.Dock = DockStyle.Top}
             Dim clicked As Integer
             AddHandler eb.ButtonClick, Sub() clicked += 1
             f.Controls.Add(sc)
@@ -19,6 +20,7 @@ Public Class ControlsTests
             sc.Panel1.Controls.Add(tb)
             sc.Panel1.Controls.Add(eb)
             f.Controls.Add(sb)
+            f.Controls.Add(fc)
             For i As Integer = 1 To 100
                 sb.Add(i)
             Next
@@ -47,7 +49,31 @@ Public Class ControlsTests
             Assert.True(btn.Visible AndAlso btn.Right <= eb.ClientSize.Width AndAlso btn.Left >= txt.Right)
             btn.PerformClick()
             Assert.Equal(1, clicked)
+            ' The font list fills when it drops down, though no Text was set before.
+            fc.DroppedDown = True
+            Application.DoEvents()
+            Assert.NotEmpty(fc.Items)
+            fc.DroppedDown = False
             f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ToolStripShrinksOnlyTheItemsItMust()
+        Using ts As New MyToolStrip With {.Dock = DockStyle.None, .AutoSize = False, .Width = 600}
+            Dim a As New ToolStripButton("A"), b As New ToolStripButton("B")
+            ts.Items.AddRange({a, b})
+            ts.VaryWidth(a, 50, 200)
+            ts.VaryWidth(b, 50, 200)
+            ' Too narrow for both at full width; shrinking the last one registered is enough.
+            ts.Width = 380
+            Assert.Equal(50, b.Width)
+            Assert.Equal(200, a.Width)
+            ts.Width = 200
+            Assert.Equal(50, a.Width)
+            ts.Width = 600
+            Assert.Equal(200, a.Width)
+            Assert.Equal(200, b.Width)
         End Using
     End Sub
 
