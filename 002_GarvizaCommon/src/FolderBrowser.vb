@@ -50,8 +50,9 @@ Public Class FolderBrowser
             Case Keys.Delete
                 If SelectedPath.Length > 3 Then
                     If MsgBox("Soll das markierte Verzeichnis wirklich gelsöcht werden?", vbYesNo Or vbQuestion) = vbYes Then
-                        My.Computer.FileSystem.DeleteDirectory(SelectedPath, FileIO.UIOption.AllDialogs, FileIO.RecycleOption.SendToRecycleBin)
-                        Tvw.SelectedNode.Remove()
+                        ' Cancel in the shell's dialog keeps the folder, and its node with it.
+                        My.Computer.FileSystem.DeleteDirectory(SelectedPath, FileIO.UIOption.AllDialogs, FileIO.RecycleOption.SendToRecycleBin, FileIO.UICancelOption.DoNothing)
+                        If Not IO.Directory.Exists(SelectedPath) Then Tvw.SelectedNode.Remove()
                     End If
                 End If
         End Select
@@ -71,8 +72,13 @@ Public Class FolderBrowser
     Private Sub btnNewFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewFolder.Click
         Dim Name As String = InputBox("Bitte Namen für neuen Ordner eingeben:", btnNewFolder.Text).Trim
         If Name <> String.Empty Then
-            Dim NewPath As Object = SelectedPath.Trim("\") & "\" & Name
-            IO.Directory.CreateDirectory(NewPath)
+            Dim NewPath As Object = SelectedPath.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar & Name
+            ' A name the system refuses (a character not allowed, or a file's name) is told, and nothing changes.
+            Try
+                IO.Directory.CreateDirectory(NewPath)
+            Catch ex As Exception
+                MsgBox(ex.Message, vbExclamation) : Exit Sub
+            End Try
             Tvw.CollapseAll()
             SelectedPath = NewPath
             Tvw.Focus()

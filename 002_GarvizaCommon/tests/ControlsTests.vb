@@ -77,4 +77,50 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FolderBrowserNewFolderRefusedLeavesAll()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "common-folders-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Folder)
+        File.WriteAllText(Path.Combine(Folder, "taken"), "")
+        Dim Name As String = "taken", Asked As String = Nothing
+        ' Answers the name box with Name and closes any message, keeping its text.
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each d As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If TypeOf d Is FolderBrowser Then Continue For
+                                   Dim box As TextBox = d.Controls.OfType(Of TextBox).FirstOrDefault
+                                   If box Is Nothing Then
+                                       Asked = String.Join(" ", d.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                                       d.Close()
+                                   Else
+                                       box.Text = Name
+                                       d.AcceptButton.PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        Try
+            Using fb As New FolderBrowser
+                fb.Show()
+                fb.SelectedPath = Folder
+                Application.DoEvents()
+                Assert.Equal(Folder, fb.SelectedPath)
+                Dim btn As Button = DirectCast(fb.Controls.Find("btnNewFolder", True)(0), Button)
+                t.Start()
+                ' A file holds the name: the folder cannot be made, which is told, and nothing changes.
+                btn.PerformClick()
+                Assert.NotNull(Asked)
+                Assert.Equal(Folder, fb.SelectedPath)
+                Assert.Equal({"taken"}, Directory.GetFileSystemEntries(Folder).Select(Function(e) Path.GetFileName(e)))
+                Name = "new"
+                btn.PerformClick()
+                Assert.True(Directory.Exists(Path.Combine(Folder, "new")))
+                Assert.Equal(Path.Combine(Folder, "new"), fb.SelectedPath)
+                fb.Close()
+            End Using
+        Finally
+            t.Dispose()
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
 End Class
