@@ -28,12 +28,15 @@ Public Class Register
                             If KeyOpen IsNot Nothing Then
                                 Dim Command As String = KeyOpen.GetValue("")
                                 If Command IsNot Nothing Then
-                                    Return Command = MyCommandString()
+                                    Registered = Command = MyCommandString()
                                 End If
+                                KeyOpen.Close()
                             End If
                         End If
+                        TypeKey.Close()
                     End If
                 End If
+                eKey.Close()
             End If
         End Get
         Set(ByVal value As Boolean)
@@ -65,6 +68,7 @@ Public Class Register
         If ExtensionKey Is Nothing _
         Then ExtensionKey = Registry.ClassesRoot.CreateSubKey(Extension)
         ExtensionKey.SetValue("", Type)
+        ExtensionKey.Close()
 
         Dim TypeKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(Type, True)
         If TypeKey Is Nothing _
@@ -75,20 +79,24 @@ Public Class Register
         If KeyOpen Is Nothing _
         Then KeyOpen = TypeKey.CreateSubKey("shell\open\command")
         KeyOpen.SetValue("", MyCommandString())
+        KeyOpen.Close()
 
         DefaultIcon = TypeKey.OpenSubKey("DefaultIcon", True)
         If DefaultIcon Is Nothing _
         Then DefaultIcon = TypeKey.CreateSubKey("DefaultIcon")
         DefaultIcon.SetValue("", MyExeString() + ",0")
+        DefaultIcon.Close()
+        TypeKey.Close()
     End Sub
     ''' <summary>Unregisters the class from being handled by the currently running program.</summary>
     Private Sub Unregister()
         Dim ExtensionKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(Extension, True)
         If ExtensionKey IsNot Nothing Then
             Dim Type As String = ExtensionKey.GetValue("")
+            ExtensionKey.Close()
             If Type IsNot Nothing Then
                 Dim TypeKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(Type, True)
-                If TypeKey IsNot Nothing Then Registry.ClassesRoot.DeleteSubKeyTree(Type)
+                If TypeKey IsNot Nothing Then TypeKey.Close() : Registry.ClassesRoot.DeleteSubKeyTree(Type)
             End If
             Registry.ClassesRoot.DeleteSubKeyTree(Extension)
         End If
@@ -102,6 +110,7 @@ Public Class Register
     ''' <summary>Formats the command line string if the currently running program.</summary>
     ''' <returns>The command line string.</returns>
     Private Function MyCommandString() As String
-        Return MyExeString() + " %1"
+        ' Quoted, so a path or a file name with spaces stays one argument.
+        Return """" + MyExeString() + """ ""%1"""
     End Function
 End Class
