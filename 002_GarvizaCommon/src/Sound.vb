@@ -12,6 +12,8 @@ Public Class Sound
     Private Const SND_NODEFAULT = 2
     Private Const SND_FILENAME = 131072
     Private Const SND_RESOURCE = 262148
+    ' The wave that plays asynchronously from memory, pinned so that it stays where it is read.
+    Private Shared Pinned As GCHandle
 
     Private Declare Auto Function PlaySound Lib "winmm.dll" (ByVal name As String, ByVal hmod As Integer, ByVal flags As Integer) As Integer
     Private Declare Auto Function PlaySound Lib "winmm.dll" (ByVal name() As Byte, ByVal hmod As Integer, ByVal flags As Integer) As Integer
@@ -32,7 +34,10 @@ Public Class Sound
         Dim SoundData As Byte() = New Byte(CInt(Stream.Length)) {}
         'Reads sound into memory 
         Stream.Read(SoundData, 0, CInt(Stream.Length))
-        'Play sound asynchronous 
+        Stream.Close()
+        'Play sound asynchronous; the wave before is stopped before its buffer is let go
+        If Pinned.IsAllocated Then PlaySound(CStr(Nothing), 0, 0) : Pinned.Free()
+        Pinned = GCHandle.Alloc(SoundData, GCHandleType.Pinned)
         PlaySound(SoundData, 0, CType(SND_MEMORY Or SND_ASYNC, Integer))
     End Sub
 
@@ -41,6 +46,7 @@ Public Class Sound
     Public Shared Sub PlaySystem(ByVal SystemSound As SystemSounds)
         Dim WaveName As String = SystemSound.ToString
         If WaveName = "Default" Then WaveName = ".Default"
+        If WaveName = "DeviceDisconnet" Then WaveName = "DeviceDisconnect"
         PlaySound(WaveName, 0, SND_ALIAS Or SND_NODEFAULT Or SND_ASYNC)
     End Sub
     ''' <summary>Playbacks back a system sound.</summary>
