@@ -205,7 +205,8 @@ Public Class FileItem
     ReadOnly Property Path() As String
         Get
             If TypeOf Source Is DirectoryInfo Then
-                Return CType(Source, DirectoryInfo).Parent.FullName
+                ' A drive root has no parent, and gives Nothing as GetDirectoryName does.
+                Return CType(Source, DirectoryInfo).Parent?.FullName
             Else
                 Return CType(Source, FileInfo).DirectoryName
             End If
@@ -276,9 +277,10 @@ Public Class FileItem
             Dim FileType As RegistryKey = Registry.ClassesRoot.OpenSubKey(Extension)
             If Not FileType Is Nothing Then
                 Dim Path As String = CStr(FileType.GetValue(""))
+                FileType.Close()
                 If Not Path Is Nothing Then
                     FileType = Registry.ClassesRoot.OpenSubKey(Path)
-                    If Not FileType Is Nothing Then Ret = CStr(FileType.GetValue(""))
+                    If Not FileType Is Nothing Then Ret = CStr(FileType.GetValue("")) : FileType.Close()
                 End If
             End If
             ' With no registry name, the extension is shown without its dot in capitals, so ".xyz"
