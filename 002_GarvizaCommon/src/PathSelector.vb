@@ -113,16 +113,16 @@ Public Class PathSelector
             ElseIf value.Length > 3 AndAlso value.EndsWith("\") Then
                 value = value.Trim("\")
             End If
-            ' Walk up to the nearest existing folder, so "C:\a\missing" becomes "C:\a". Once the
-            ' only backslash left is the one after the drive letter (index 2), a drive root that
-            ' does not exist clears the path.
+            ' Walk up to the nearest existing folder, so "C:\a\missing" becomes "C:\a" and
+            ' "C:\missing" becomes "C:\" (the backslash after the drive letter, index 2, is kept). A
+            ' drive root that does not exist clears the path.
             While Directory.Exists(value) = False
                 Dim n As Integer = value.LastIndexOf("\")
-                If (n < 3) Then
+                If (n < 2) OrElse value.Length <= 3 Then
                     value = String.Empty
                     Exit While
                 Else
-                    value = value.Substring(0, n)
+                    value = value.Substring(0, If(n = 2, 3, n))
                 End If
             End While
             _Path = value
@@ -180,14 +180,15 @@ Public Class PathSelector
             tsbRoot.Image = _DriveImage
         End If
         ' Index 0 is the root button and is kept. Handlers are detached before each segment is
-        ' removed.
+        ' removed, and the removed segment is disposed with its drop-down.
         While Me.Items.Count > 1
             With DirectCast(Me.Items(1), ToolStripSplitButton)
                 RemoveHandler .ButtonClick, AddressOf ButtonClick
                 RemoveHandler .DropDownOpening, AddressOf DropDownOpening
                 RemoveHandler .DropDownItemClicked, AddressOf DropDownItemClicked
+                Me.Items.RemoveAt(1)
+                .Dispose()
             End With
-            Me.Items.RemoveAt(1)
         End While
         Dim p As String = String.Empty
         If _Path = String.Empty Then Exit Sub
