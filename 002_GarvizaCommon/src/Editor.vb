@@ -183,11 +183,14 @@ Start:
         For Each c As Control In Tlp.Controls
             If Not c Is btnOK AndAlso Not c Is btnCancel Then
                 Tlp.Controls.Remove(c)
+                Tip.SetToolTip(c, Nothing) : c.Dispose()
                 ' Removing a control invalidates the For Each enumerator, so the scan restarts
                 ' after each removal until only the two buttons remain.
                 GoTo Start
             End If
         Next
+        ' The buttons go back to row 0, so the next field starts at the top again.
+        RowIndex = -1 : AddRow()
     End Sub
 
     ''' <summary>
