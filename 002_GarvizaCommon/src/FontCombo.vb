@@ -23,6 +23,7 @@ Public Class FontCombo
                         Exit For
                     End If
                 Next
+                ffFamily.Dispose()
             Catch
             End Try
             If fntOwn Is Nothing Then

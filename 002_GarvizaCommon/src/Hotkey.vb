@@ -5,10 +5,15 @@ Option Compare Text
 ''' This will still work if the main window isnt focused as the hotkey in handled by the system not the application.
 ''' </summary>
 Public Class Hotkey
+    Implements IDisposable
     Private WithEvents w As MyWindow
     Public Event Pressed()
     Sub New(ByVal Key As Keys)
         w = New MyWindow(Me, Key)
+    End Sub
+    ''' <summary>Closes the hidden window, which unregisters the hotkey and deletes its atom.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        w.Close()
     End Sub
     Private Sub w_Pressed() Handles w.Pressed
         RaiseEvent Pressed()

@@ -14,6 +14,7 @@ Partial Class SplitContainer
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing Then Light.Dispose() : Dark.Dispose()
         Finally
             MyBase.Dispose(disposing)
         End Try

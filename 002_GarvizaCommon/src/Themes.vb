@@ -21,6 +21,7 @@ Public Class Themes
                         Case Else : CurrentTheme = ThemeStyles.Other
                     End Select
                 End If
+                If Key IsNot Nothing Then Key.Close()
             End If
             Return CurrentTheme
         End Get
