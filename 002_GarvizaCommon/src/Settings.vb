@@ -49,7 +49,8 @@ Public Class Settings
             AndAlso Data = "{Nothing}" Then Return Nothing
             Dim MemoryStream As New System.IO.MemoryStream(CType(Data, Byte()))
             Value = Bin.Deserialize(MemoryStream)
-            If Not Value.GetType Is [Default].GetType Then Value = [Default]
+            ' A default of Nothing takes any stored type.
+            If [Default] IsNot Nothing AndAlso Not Value.GetType Is [Default].GetType Then Value = [Default]
         Catch
             Value = [Default]
         End Try
