@@ -78,8 +78,8 @@ Public Class Criteria
         Dim i As Integer
         If mc.Text IsNot Nothing AndAlso mc.Text.Length > 0 Then
             ' "$" stands for any single letter, and the surrounding "*" turn the term into a
-            ' substring test.
-            mc.Text = "*" & mc.Text.Replace("$", "[a-z]") & "*"
+            ' substring test. "[", "?" and "#" are matched as they are.
+            mc.Text = "*" & mc.Text.Replace("[", "[[]").Replace("?", "[?]").Replace("#", "[#]").Replace("$", "[a-z]") & "*"
             i = Matchcodes.Length
             ReDim Preserve Matchcodes(i)
             With Matchcodes(i)

@@ -110,6 +110,11 @@ Public Class WindowsTests
         Assert.False(Garviza.Extraction.Rules.Check(Draft, "alt.test", Action))
         Assert.True(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("""photos ""beach")))
         Assert.False(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("holiday", "alt.binaries.*")))
+        ' "[", "?" and "#" in a term are plain characters.
+        Dim Trip = Articles.Add(3, "Trip [family] no#7 ""why?.jpg""", 100, Now, "joe", "joe@example", 1)
+        Assert.True(Garviza.Extraction.Rules.Check(Trip, "alt.test", New Garviza.Extraction.Rules.Action("[family no#7 why?")))
+        Assert.False(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("photos?")))
+        Assert.False(Garviza.Extraction.Rules.Check(Holiday, "alt.test", New Garviza.Extraction.Rules.Action("#1")))
     End Sub
 
     ''' <summary>
