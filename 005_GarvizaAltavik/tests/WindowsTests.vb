@@ -173,7 +173,8 @@ Public Class WindowsTests
     End Sub
 
     ''' <summary>
-    ''' Jobs added while the worker runs, also just as it ends, are all done before Completed.
+    ''' Jobs added while the worker runs, also just as it ends, are all done before Completed;
+    ''' Involved reads the list safely meanwhile.
     ''' </summary>
     <Fact>
     Public Sub FileProcessorDoesEveryJobAddedWhileItRuns()
@@ -199,6 +200,16 @@ Public Class WindowsTests
             Loop
             Assert.Equal(0, Processor.Count)
             Assert.Empty(Directory.GetFiles(Folder))
+
+            ' Involved reads the list while the worker empties it.
+            For i As Integer = 1 To 5000
+                Processor.Delete(Path.Combine(Folder, "gone" & i))
+            Next
+            Do While Processor.Count > 0 AndAlso Now < Ends.AddSeconds(20)
+                Assert.False(Processor.Involved(Path.Combine(Folder, "none")))
+                Application.DoEvents()
+            Loop
+            Assert.Equal(0, Processor.Count)
         Finally
             Threading.SynchronizationContext.SetSynchronizationContext(Previous)
             Directory.Delete(Folder, True)
