@@ -139,9 +139,9 @@ Partial Public Class MainForm
               Form.Servers.Add(CStr(Row.Value("Server")))
             Next
             If Form.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+              RegisterServers()
               SetThreads(Manager.Threads.Maximum)
               tsmViewRefresh.PerformClick()
-              RegisterServers()
             End If
           End Using
         Case Lists.Account
@@ -231,18 +231,19 @@ Partial Public Class MainForm
             Next
             DB.Servergroup.Flush()
             For Each Job As Manager.JobItem In Manager.Jobs
-              ' An Ended of Date.MinValue marks an unfinished job. Every unfinished List, Xover or
-              ' Post job is cancelled, not only those of this server, and this repeats for each
-              ' selected row.
+              ' An Ended of Date.MinValue marks an unfinished job. The unfinished List and Post jobs
+              ' of this server are cancelled, and its Xover jobs, whose servergroups are gone.
               If Job.Ended = Date.MinValue Then
                 Select Case Job.Command
-                  Case Manager.JobItem.Commands.List, Manager.JobItem.Commands.Xover, Manager.JobItem.Commands.Post
+                  Case Manager.JobItem.Commands.List, Manager.JobItem.Commands.Post : If Job.Tag.Server <> Row.Value("Server") Then Continue For
+                  Case Manager.JobItem.Commands.Xover : If DB.Servergroup(Job.Tag.Servergroup) IsNot Nothing Then Continue For
                   Case Else : Continue For
                 End Select
                 QueueCancel(Job)
               End If
             Next
           Next
+          RegisterServers()
           SetThreads(Manager.Threads.Maximum)
           tsmViewRefresh.PerformClick()
           FastGridGoto(Fgr, Index, True)

@@ -346,18 +346,42 @@ Public Class MainFormTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Edit > Delete: a server takes only its own unfinished jobs with it, and no later job goes
+    ''' to it.
+    ''' </summary>
+    <Fact>
+    Public Sub EditDeleteRemovesOnlyWhatWasChosen()
+        Dim Form As MainForm = Start()
+        DB.Server.Add("news.example.invalid")
+        DB.Server.Add("reader.example.invalid")
+        Run(Form, "RegisterServers")
+        Dim Jobs As Manager.JobItem() = {Run(Form, "NewsJob", Manager.JobItem.Commands.List, "news.example.invalid", 0),
+            Run(Form, "NewsJob", Manager.JobItem.Commands.List, "reader.example.invalid", 0),
+            Run(Form, "NewsJob", Manager.JobItem.Commands.Xover, Nothing, DB.Servergroup.Add("news.example.invalid", "alt.test").Id),
+            Run(Form, "NewsJob", Manager.JobItem.Commands.Xover, Nothing, DB.Servergroup.Add("reader.example.invalid", "alt.test").Id)}.Cast(Of Manager.JobItem).ToArray
+        Run(Form, "ShowView", Views.Server)
+        Grid(Form).CurrentRow = Grid(Form).FindFirst("news.example.invalid", "Server")
+        Using Answer As Timer = MessageCloser("Yes")
+            Click(Form, "tsmEditDelete_Click")
+        End Using
+        Assert.Equal({Manager.JobItem.States.Cancelled, Manager.JobItem.States.Queued, Manager.JobItem.States.Cancelled, Manager.JobItem.States.Queued}, Jobs.Select(Function(j) j.State).ToArray)
+        Assert.Equal({"reader.example.invalid"}, DirectCast(Member(Form, "Manager"), Manager).Servers.Select(Function(s) s.Host))
+    End Sub
+
     ''' <summary>The text of the last message the program showed.</summary>
     Private Asked As String
 
     ''' <summary>
-    ''' Closes each message the program shows, which answers its last button, and keeps its text in Asked.
+    ''' Closes each message the program shows, which answers its last button (or clicks the button
+    ''' Choice), and keeps its text in Asked.
     ''' </summary>
-    Private Function MessageCloser() As Timer
+    Private Function MessageCloser(Optional ByVal Choice As String = Nothing) As Timer
         Dim Answer As New Timer With {.Interval = 100, .Enabled = True}
         AddHandler Answer.Tick, Sub()
                                     For Each f In Application.OpenForms.OfType(Of MessageForm).ToList
                                         Asked = f.Controls.Find("labText", True)(0).Text
-                                        f.Close()
+                                        If Choice Is Nothing Then f.Close() Else f.Controls.Find("flpButtons", True)(0).Controls.OfType(Of Button).First(Function(b) b.Text = Choice).PerformClick()
                                     Next
                                 End Sub
         Return Answer
