@@ -368,7 +368,8 @@ Partial Public Class MainForm
         Select Case Answer
           Case "Cancel"
           Case Else
-            If Browser.Filename Is Nothing Then
+            ' "Library" removes the entries even when the browser shows one of their files.
+            If Browser.Filename Is Nothing OrElse Answer = "Library" Then
               For Each Row As Garviza.Common.FastGrid.Row In Fgr.SelectedRows.Items
                 If Row.Index < Index Then Index -= 1
                 If Answer = "File" Then

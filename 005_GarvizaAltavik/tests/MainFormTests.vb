@@ -348,7 +348,7 @@ Public Class MainFormTests
 
     ''' <summary>
     ''' Edit > Delete: a server takes only its own unfinished jobs with it, and no later job goes
-    ''' to it.
+    ''' to it; "Library" removes a Library entry and leaves its file, though the browser shows it.
     ''' </summary>
     <Fact>
     Public Sub EditDeleteRemovesOnlyWhatWasChosen()
@@ -367,6 +367,18 @@ Public Class MainFormTests
         End Using
         Assert.Equal({Manager.JobItem.States.Cancelled, Manager.JobItem.States.Queued, Manager.JobItem.States.Cancelled, Manager.JobItem.States.Queued}, Jobs.Select(Function(j) j.State).ToArray)
         Assert.Equal({"reader.example.invalid"}, DirectCast(Member(Form, "Manager"), Manager).Servers.Select(Function(s) s.Host))
+
+        Dim Notes As String = Path.Combine(Temp, "notes.txt")
+        File.WriteAllText(Notes, "kept")
+        DB.Library.Add(Notes)
+        Run(Form, "ShowView", Views.Library)
+        Key(Form, Keys.Home)
+        Assert.Equal(Notes, DirectCast(Member(Form, "Browser"), Browser).Filename)
+        Using Answer As Timer = MessageCloser("Library")
+            Click(Form, "tsmEditDelete_Click")
+        End Using
+        Assert.True(File.Exists(Notes))
+        Assert.Equal(0, DB.Library.Count)
     End Sub
 
     ''' <summary>The text of the last message the program showed.</summary>
