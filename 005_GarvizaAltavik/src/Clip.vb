@@ -61,11 +61,12 @@ Public Class Clip
     End Sub
 
     ''' <summary>
-    ''' Plain prefix test, so a folder in the clip also covers every path below it.
+    ''' A folder in the clip also covers every path below it, but not a sibling whose name begins
+    ''' with the folder's.
     ''' </summary>
     Public Shared Function Involved(ByVal Filename As String) As Boolean
         For Each s As String In Items
-            If Filename.StartsWith(s) Then
+            If Filename = s OrElse Filename.StartsWith(s.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar) Then
                 Return True
             End If
         Next

@@ -110,12 +110,13 @@ Public Class FileProcessor
     End Function
 
     ''' <summary>
-    ''' Only source paths are compared, by prefix. Destinations are not checked.
+    ''' Only source paths are compared: the path itself or a path below it. Destinations are not
+    ''' checked.
     ''' </summary>
     Public Function Involved(ByVal Filename As String) As Boolean
         SyncLock Items
             For Each i As Item In Items
-                If Filename.StartsWith(i.File1) Then Return True
+                If Filename = i.File1 OrElse Filename.StartsWith(i.File1.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar) Then Return True
             Next
         End SyncLock
         Return False
