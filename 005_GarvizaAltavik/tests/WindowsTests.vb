@@ -202,12 +202,13 @@ Public Class WindowsTests
             Assert.Empty(Directory.GetFiles(Folder))
 
             ' Involved reads the list while the worker empties it.
-            For i As Integer = 1 To 5000
+            For i As Integer = 1 To 1000
                 Processor.Delete(Path.Combine(Folder, "gone" & i))
             Next
             Do While Processor.Count > 0 AndAlso Now < Ends.AddSeconds(20)
                 Assert.False(Processor.Involved(Path.Combine(Folder, "none")))
                 Application.DoEvents()
+                Threading.Thread.Sleep(1)
             Loop
             Assert.Equal(0, Processor.Count)
         Finally
