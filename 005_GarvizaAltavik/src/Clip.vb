@@ -66,7 +66,7 @@ Public Class Clip
     ''' </summary>
     Public Shared Function Involved(ByVal Filename As String) As Boolean
         For Each s As String In Items
-            If Filename = s OrElse Filename.StartsWith(s.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar) Then
+            If Files.Below(Filename, s) Then
                 Return True
             End If
         Next

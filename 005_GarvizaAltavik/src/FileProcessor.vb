@@ -116,7 +116,7 @@ Public Class FileProcessor
     Public Function Involved(ByVal Filename As String) As Boolean
         SyncLock Items
             For Each i As Item In Items
-                If Filename = i.File1 OrElse Filename.StartsWith(i.File1.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar) Then Return True
+                If Files.Below(Filename, i.File1) Then Return True
             Next
         End SyncLock
         Return False

@@ -147,6 +147,14 @@ Public Class Files
     End Function
 
     ''' <summary>
+    ''' True for the folder itself and every path below it, not for a sibling whose name begins
+    ''' with the folder's. Compared as the strings are, whatever the file's Option Compare.
+    ''' </summary>
+    Public Shared Function Below(ByVal Name As String, ByVal Folder As String) As Boolean
+        Return String.Equals(Name, Folder) OrElse Name.StartsWith(Folder.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar)
+    End Function
+
+    ''' <summary>
     ''' The name itself when no file or folder has it, otherwise the first free "name (2).ext",
     ''' "name (3).ext" and so on.
     ''' </summary>
