@@ -6,15 +6,7 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 
-# Parts left out until they compile: PendingParts in Directory.Build.targets (the one list of what is left out).
-PENDING=$(sed -n 's:.*<PendingParts>\(.*\)</PendingParts>.*:\1:p' Directory.Build.targets | tr ';' ' ')
-
-projects=()
-for p in */src/*.vbproj */tests/*.vbproj; do
-  part=${p%%/*}
-  case " $PENDING " in *" $part "*) continue ;; esac
-  projects+=("$p")
-done
+projects=(*/src/*.vbproj */tests/*.vbproj)
 
 for p in "${projects[@]}"; do
   echo "== build $p"

@@ -2,7 +2,7 @@
 """Stand-in for the web sites that Garviza.Nzb's search providers read (www.binsearch.info,
 www.meganzb.com, www.newzleech.com, www.nzbclub.com, www.usenetsearch.nl, www.yabsearch.nl,
 www.nntpsearch.nl, www.binaries.nl with v2api.binaries.nl, www.magnatic.com, www.nzbindex.nl and
-nzb-portal.nl), and for the host behind 005's update URL. None of them can be reached here.
+nzb-portal.nl), and for the host behind Altavik's update URL. None of them can be reached here.
 
 It is an HTTP proxy: the program keeps its own URLs and reaches this server through the
 environment variable http_proxy (Mono's WebClient honours it). For each site it answers the
