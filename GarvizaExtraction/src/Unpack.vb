@@ -22,7 +22,7 @@ Public Class Unpack
         Get
             ' Busy is true while a Repair or Extract object is held. The completion handlers clear
             ' theirs first, so the Start call made from EndItem is not blocked.
-            Return If(Repair Is Nothing AndAlso Extract Is Nothing, False, True)
+            Return Repair IsNot Nothing OrElse Extract IsNot Nothing
         End Get
     End Property
     ''' <summary>New Unpack items requiring further processing</summary>
