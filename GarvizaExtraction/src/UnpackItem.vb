@@ -119,7 +119,7 @@ Public Class UnpackItem
                 ' For "set.part01.rar" the text after ".part" is "01.rar" and Val gives 1, so it
                 ' is a start file. "set.part02.rar" gives 2. A name without ".part" counts as a
                 ' start file.
-                Dim Part As Integer = fi.Name.LastIndexOf(".part", (StringComparison.OrdinalIgnoreCase))
+                Dim Part As Integer = fi.Name.LastIndexOf(".part", StringComparison.OrdinalIgnoreCase)
                 If Part <> -1 AndAlso Val(fi.Name.Substring(Part + 5)) <> 1 Then Return False
             Case Else : Return False
         End Select
