@@ -231,11 +231,11 @@ Public Class Main
     For Each row As DataGridViewRow In Dgv.Rows
       ' Under Option Compare Text an empty cell (Nothing) compares equal to "", so it counts as
       ' pending.
-      Dim blnVisible As Object = (row.Cells(1).Value = "" Or Not (tsbPendingOnly.Checked))
-      Dim blnFilterFound As Integer = If((txtFilter.Text.Length = 0) _
+      Dim blnVisible As Boolean = (row.Cells(1).Value = "" Or Not (tsbPendingOnly.Checked))
+      Dim blnFilterFound As Boolean = (txtFilter.Text.Length = 0) _
                                           OrElse InStr(CStr(row.Cells(0).Value), txtFilter.Text, CompareMethod.Text) > 0 _
-                                          OrElse InStr(CStr(row.Cells(1).Value), txtFilter.Text, CompareMethod.Text) > 0, 1, 0)
-      If (blnVisible And CBool(blnFilterFound)) Then
+                                          OrElse InStr(CStr(row.Cells(1).Value), txtFilter.Text, CompareMethod.Text) > 0
+      If (blnVisible And blnFilterFound) Then
         row.Visible = True
       Else
         row.Visible = False
