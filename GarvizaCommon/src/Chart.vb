@@ -358,8 +358,8 @@ Public Class Chart
   End Sub
 
   Private Sub DrawLegendItem(g As Graphics, r As Rectangle, Row As ChartRow)
-    Dim center As Object = r.Y + r.Height \ 2
-    Dim vr As New Rectangle(r.X + 4, CInt(center - Legend.SymbolSize \ 2), Legend.SymbolSize, Legend.SymbolSize)
+    Dim center As Integer = r.Y + r.Height \ 2
+    Dim vr As New Rectangle(r.X + 4, center - Legend.SymbolSize \ 2, Legend.SymbolSize, Legend.SymbolSize)
     Select Case Row.Type
       Case ChartRow.Types.Bar
         Dim t As New ChartText(Me)
@@ -369,9 +369,9 @@ Public Class Chart
         t.Paint(g, vr)
       Case ChartRow.Types.Line
         Dim p As New Pen(Row.ValueColor, Row.LineWidth)
-        CObj(g).DrawLine(p, r.X + 4, center, r.X + 4 + Legend.SymbolSize, center)
+        g.DrawLine(p, r.X + 4, center, r.X + 4 + Legend.SymbolSize, center)
         p.Dispose()
-        DrawPoint(g, New Point(CInt(r.X + 4 + Legend.SymbolSize / 2), CInt(center)), Row)
+        DrawPoint(g, New Point(CInt(r.X + 4 + Legend.SymbolSize / 2), center), Row)
     End Select
     Dim xr As Rectangle = r
     xr.X = xr.X + (4 + Legend.SymbolSize + 4) : xr.Width = xr.Width - (4 + Legend.SymbolSize + 4)

@@ -35,7 +35,7 @@ Public Class Editor
             .Padding = RowPadding
             .Margin = RowPadding
             .Text = Text
-            .Anchor = CType((AnchorStyles.Left Or AnchorStyles.Right), AnchorStyles)
+            .Anchor = AnchorStyles.Left Or AnchorStyles.Right
             .AutoSize = True
             .Font = New Font(Font, FontStyle.Bold)
         End With
@@ -224,7 +224,7 @@ Start:
         Dim tmp As New Label
         With tmp
             .Text = Text
-            .Anchor = CType((AnchorStyles.Left Or AnchorStyles.Right), AnchorStyles)
+            .Anchor = AnchorStyles.Left Or AnchorStyles.Right
             .Margin = RowPadding
             .AutoSize = True
         End With

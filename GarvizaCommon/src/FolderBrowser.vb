@@ -72,7 +72,7 @@ Public Class FolderBrowser
     Private Sub btnNewFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewFolder.Click
         Dim Name As String = InputBox("Bitte Namen für neuen Ordner eingeben:", btnNewFolder.Text).Trim
         If Name <> String.Empty Then
-            Dim NewPath As Object = SelectedPath.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar & Name
+            Dim NewPath As String = SelectedPath.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar & Name
             ' A name the system refuses (a character not allowed, or a file's name) is told, and nothing changes.
             Try
                 IO.Directory.CreateDirectory(NewPath)
@@ -134,7 +134,7 @@ Public Class FolderBrowser
             Return _SelectedPath
         End Get
         Set(ByVal value As String)
-            Dim Parent As Object
+            Dim Parent As String
             Dim Nodes As TreeNodeCollection
             Dim Node As TreeNode
             Dim Index As Integer = -1

@@ -17,7 +17,7 @@ Public Class FontCombo
                 ffFamily = New FontFamily(strText)
                 ' Tries style values 0 through 31 and takes the first the family supports, because
                 ' some families have no Regular style.
-                For i As System.Drawing.FontStyle = FontStyle.Regular To CType(FontStyle.Regular Or FontStyle.Bold Or FontStyle.Italic Or FontStyle.Strikeout Or FontStyle.Underline, System.Drawing.FontStyle)
+                For i As System.Drawing.FontStyle = FontStyle.Regular To FontStyle.Regular Or FontStyle.Bold Or FontStyle.Italic Or FontStyle.Strikeout Or FontStyle.Underline
                     If ffFamily.IsStyleAvailable(i) Then
                         fntOwn = New Font(ffFamily.Name, e.Font.Size, i)
                         Exit For

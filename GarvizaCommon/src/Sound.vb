@@ -38,7 +38,7 @@ Public Class Sound
         'Play sound asynchronous; the wave before is stopped before its buffer is let go
         If Pinned.IsAllocated Then PlaySound(CStr(Nothing), 0, 0) : Pinned.Free()
         Pinned = GCHandle.Alloc(SoundData, GCHandleType.Pinned)
-        PlaySound(SoundData, 0, CType(SND_MEMORY Or SND_ASYNC, Integer))
+        PlaySound(SoundData, 0, SND_MEMORY Or SND_ASYNC)
     End Sub
 
     ''' <summary>Playes back a system sound.</summary>

@@ -86,7 +86,7 @@ Public Class SpeedBar
             Next
 
             '3. Fill 
-            Dim bSh As New SolidBrush(Color.FromArgb(CInt(Alpha()), _FillColor))
+            Dim bSh As New SolidBrush(Color.FromArgb(Alpha(), _FillColor))
             g.FillPolygon(bSh, Pg)
             bSh.Dispose()
 
@@ -331,7 +331,7 @@ Public Class SpeedBar
         End Select
 
         ' The label background is half transparent when Transparent is set.
-        Dim br As New SolidBrush(Color.FromArgb(CInt(Alpha()), BackColor))
+        Dim br As New SolidBrush(Color.FromArgb(Alpha(), BackColor))
         g.FillRectangle(br, x, y, sz.Width, sz.Height)
         br.Dispose()
         Dim p As New Pen(_GridColor)
