@@ -215,7 +215,7 @@ Public Class Chart
   ''' </summary>
   Public Sub AddDataGridView(ByVal Dgv As DataGridView)
     Dim col As DataGridViewColumn, dgr As DataGridViewRow, cell As DataGridViewCell
-    Dim vals() As Object, c As String = Nothing, r As String = Nothing
+    Dim c As String = Nothing, r As String = Nothing
     For Each col In Dgv.Columns
       If col.Index > 0 AndAlso col.Visible Then Rows.Add(col.HeaderText, ChartRow.Types.Bar)
     Next
@@ -227,7 +227,6 @@ Public Class Chart
     ' with CSng.
     For Each dgr In Dgv.Rows
       If Not (dgr.IsNewRow) Then
-        ReDim vals(Dgv.Columns.Count - 2)
         For Each cell In dgr.Cells
           If cell.ColumnIndex = 0 Then
             c = CStr(cell.FormattedValue)

@@ -58,8 +58,7 @@ Public Class FileReader
 
     Function ReadDate() As Date
         ' The date is stored as its Ticks count only, so the result always has Unspecified kind.
-        Dim d As New Date(Br.ReadInt64())
-        Return d
+        Return New Date(Br.ReadInt64())
     End Function
 
     Function ReadChar() As Char
@@ -83,11 +82,10 @@ Public Class FileReader
     End Function
 
     Function ReadColor() As Color
-        Dim c As Color, n As String = Br.ReadString(), argb As Integer
+        Dim n As String = Br.ReadString(), argb As Integer
         ' A colour without a name is stored as its ARGB value in hexadecimal, e.g. "ff336699".
         If n.Length = 8 AndAlso Integer.TryParse(n, Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return Color.FromArgb(argb)
-        c = Color.FromName(n)
-        Return c
+        Return Color.FromName(n)
     End Function
 
     Function ReadBooleanArray() As Boolean()
@@ -137,8 +135,7 @@ Public Class FileReader
     Function ReadRectangle() As Rectangle
         ' Arguments are evaluated left to right as X, Y, Width, Height, which matches the writer's
         ' Left, Top, Width, Height order.
-        Dim R As New Rectangle(Br.ReadInt32(), Br.ReadInt32(), Br.ReadInt32(), Br.ReadInt32())
-        Return R
+        Return New Rectangle(Br.ReadInt32(), Br.ReadInt32(), Br.ReadInt32(), Br.ReadInt32())
 
     End Function
 

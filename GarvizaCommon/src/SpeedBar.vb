@@ -59,7 +59,7 @@ Public Class SpeedBar
                 Next
             End If
             If _YGrid > 0 Then
-                Dim br As New SolidBrush(p.Color), z As Integer = _YGrid + 1
+                Dim z As Integer = _YGrid + 1
                 For i = 0 To z
                     ' Horizontal lines count up from the bottom in z bands. With MaxSpeed 90 and
                     ' YGrid 2 the scale reads 30, 60 and 90.
@@ -69,7 +69,6 @@ Public Class SpeedBar
                                                 CInt(MaxSpeed / z * i).ToString, _
                                                 g, 0, Yy - CInt(i = z), ContentAlignment.TopLeft)
                 Next
-                br.Dispose()
             End If
             p.Dispose()
 
