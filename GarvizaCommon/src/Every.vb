@@ -2,7 +2,7 @@ Public Class Every
     Private Mode As Modes = Modes.Interval
     Private Interval As Double
     Private Last As Double
-    Private First As Boolean
+    Private Fired As Boolean
     Public Enum Modes
         Interval
         IntervalWithFirst
@@ -18,8 +18,8 @@ Public Class Every
     Public Function [True]() As Boolean
         If DateAndTime.Timer - Last >= Interval OrElse DateAndTime.Timer < Last Then
             Last = DateAndTime.Timer
-            If First AndAlso Mode = Modes.Once Then Return False
-            First = True
+            If Fired AndAlso Mode = Modes.Once Then Return False
+            Fired = True
             Return True
         End If
     End Function

@@ -6,16 +6,16 @@ Option Compare Text
 ''' </summary>
 Public Class Hotkey
     Implements IDisposable
-    Private WithEvents w As MyWindow
+    Private WithEvents Window As MyWindow
     Public Event Pressed()
     Sub New(ByVal Key As Keys)
-        w = New MyWindow(Me, Key)
+        Window = New MyWindow(Me, Key)
     End Sub
     ''' <summary>Closes the hidden window, which unregisters the hotkey and deletes its atom.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        w.Close()
+        Window.Close()
     End Sub
-    Private Sub w_Pressed() Handles w.Pressed
+    Private Sub Window_Pressed() Handles Window.Pressed
         RaiseEvent Pressed()
     End Sub
 

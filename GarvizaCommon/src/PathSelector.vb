@@ -86,13 +86,13 @@ Public Class PathSelector
             Static fnt As New System.Drawing.Font("Arial", 6)
             ' The label shows total capacity, for example 500,107,862,016 bytes / 1024^3 ≈ 465.8
             ' GB.
-            Dim usedSize As Single = CSng(d.TotalSize / 1024 ^ 3)
+            Dim totalSize As Single = CSng(d.TotalSize / 1024 ^ 3)
 
             ' The text sits in the upper half of the item, just above the bar in the lower half.
             rcBar.Y -= rcBar.Height + 2
             Static stf As New StringFormat(StringFormatFlags.NoWrap)
             stf.Alignment = StringAlignment.Far
-            g.DrawString(usedSize.ToString("n1") & " GB", fnt, Brushes.DimGray, rcBar, stf)
+            g.DrawString(totalSize.ToString("n1") & " GB", fnt, Brushes.DimGray, rcBar, stf)
         End With
     End Sub
 #End Region
@@ -224,8 +224,8 @@ Public Class PathSelector
             .DropDownItems.Clear()
             For Each dirName As String In System.IO.Directory.GetDirectories(.Tag)
                 Dim d As New DirectoryInfo(dirName)
-                Dim b As Boolean = ((d.Attributes And FileAttributes.Hidden) <> 0)
-                If (_ShowHidden OrElse b = False) Then
+                Dim isHidden As Boolean = ((d.Attributes And FileAttributes.Hidden) <> 0)
+                If (_ShowHidden OrElse isHidden = False) Then
                     Dim f As New ToolStripMenuItem
                     With f
                         .Text = d.Name
@@ -233,7 +233,7 @@ Public Class PathSelector
                         .ImageScaling = ToolStripItemImageScaling.None
                         .Tag = dirName
                         ' Hidden folders appear only when ShowHidden is set, and they are greyed.
-                        If b Then .ForeColor = SystemColors.GrayText
+                        If isHidden Then .ForeColor = SystemColors.GrayText
                         DirectCast(sender, ToolStripSplitButton).DropDownItems.Add(f)
                     End With
                 End If

@@ -69,17 +69,17 @@ Public Class PositionBar
                 End Select
                 ' For example, a width of 165 and a Duration of 600 give 0.275, so a PosStep of 60
                 ' is 16.5 pixels.
-                Dim PackMult As Single = rc.Width / Duration 'Pixels between seconds
+                Dim PixelsPerSecond As Single = rc.Width / Duration
                 Dim clr As Color = Color.FromArgb(128, Color.Black)
                 Dim p As New Pen(clr)
-                Dim TickPix As Single = PosStep * PackMult
+                Dim TickPix As Single = PosStep * PixelsPerSecond
                 Dim LabelY As Integer = rc.Height * 0.66
                 For x As Single = 0 To rc.Width - 1 Step TickPix
                     .DrawLine(p, x, LabelY, x, rc.Bottom)
                 Next
 
                 LableStep = TickSec
-                TickPix = LableStep * PackMult
+                TickPix = LableStep * PixelsPerSecond
                 Dim LableSec As Integer = 0
                 For x As Single = 0 To rc.Width - 1 Step TickPix
                     .DrawLine(p, x, 0, x, LabelY - 1)
@@ -99,9 +99,9 @@ Public Class PositionBar
         If Not e.Button = Windows.Forms.MouseButtons.Left Then Exit Sub
         ' This is seconds per pixel: a Duration of 600, a width of 166 and a click at X = 83
         ' report 300. Position is not changed here, so a handler has to set it.
-        Dim br As Single = _Duration / labBar.Width
+        Dim SecondsPerPixel As Single = _Duration / labBar.Width
         ' Raise event with the clicked position
-        RaiseEvent PositionClicked(Me, e.X * br)
+        RaiseEvent PositionClicked(Me, e.X * SecondsPerPixel)
     End Sub
 
 #Region "Properties"

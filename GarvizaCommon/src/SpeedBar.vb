@@ -102,9 +102,9 @@ Public Class SpeedBar
                     ' Slots never filled by Add still hold Date.MinValue and get no label. The
                     ' label uses the same x as its grid line.
                     If x < MaxValues AndAlso _Items(x).Time > Date.MinValue Then
-                        Dim e1 As Int32 = Rc.Width - x
+                        Dim LabelX As Int32 = Rc.Width - x
                         Dim s As String = _Items(x).Time.ToShortTimeString
-                        PaintLabel(s, g, e1, Rc.Height - 1, ContentAlignment.BottomCenter)
+                        PaintLabel(s, g, LabelX, Rc.Height - 1, ContentAlignment.BottomCenter)
                     End If
                 Next
             End If
