@@ -215,7 +215,7 @@ Public Class Chart
   ''' </summary>
   Public Sub AddDataGridView(ByVal Dgv As DataGridView)
     Dim col As DataGridViewColumn, dgr As DataGridViewRow, cell As DataGridViewCell
-    Dim vals() As Object, c As String = Nothing, r As String = Nothing
+    Dim c As String = Nothing, r As String = Nothing
     For Each col In Dgv.Columns
       If col.Index > 0 AndAlso col.Visible Then Rows.Add(col.HeaderText, ChartRow.Types.Bar)
     Next
@@ -227,7 +227,6 @@ Public Class Chart
     ' with CSng.
     For Each dgr In Dgv.Rows
       If Not (dgr.IsNewRow) Then
-        ReDim vals(Dgv.Columns.Count - 2)
         For Each cell In dgr.Cells
           If cell.ColumnIndex = 0 Then
             c = CStr(cell.FormattedValue)
@@ -358,8 +357,8 @@ Public Class Chart
   End Sub
 
   Private Sub DrawLegendItem(g As Graphics, r As Rectangle, Row As ChartRow)
-    Dim center As Object = r.Y + r.Height \ 2
-    Dim vr As New Rectangle(r.X + 4, CInt(center - Legend.SymbolSize \ 2), Legend.SymbolSize, Legend.SymbolSize)
+    Dim center As Integer = r.Y + r.Height \ 2
+    Dim vr As New Rectangle(r.X + 4, center - Legend.SymbolSize \ 2, Legend.SymbolSize, Legend.SymbolSize)
     Select Case Row.Type
       Case ChartRow.Types.Bar
         Dim t As New ChartText(Me)
@@ -369,9 +368,9 @@ Public Class Chart
         t.Paint(g, vr)
       Case ChartRow.Types.Line
         Dim p As New Pen(Row.ValueColor, Row.LineWidth)
-        CObj(g).DrawLine(p, r.X + 4, center, r.X + 4 + Legend.SymbolSize, center)
+        g.DrawLine(p, r.X + 4, center, r.X + 4 + Legend.SymbolSize, center)
         p.Dispose()
-        DrawPoint(g, New Point(CInt(r.X + 4 + Legend.SymbolSize / 2), CInt(center)), Row)
+        DrawPoint(g, New Point(CInt(r.X + 4 + Legend.SymbolSize / 2), center), Row)
     End Select
     Dim xr As Rectangle = r
     xr.X = xr.X + (4 + Legend.SymbolSize + 4) : xr.Width = xr.Width - (4 + Legend.SymbolSize + 4)

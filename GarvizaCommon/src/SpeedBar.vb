@@ -59,7 +59,7 @@ Public Class SpeedBar
                 Next
             End If
             If _YGrid > 0 Then
-                Dim br As New SolidBrush(p.Color), z As Integer = _YGrid + 1
+                Dim z As Integer = _YGrid + 1
                 For i = 0 To z
                     ' Horizontal lines count up from the bottom in z bands. With MaxSpeed 90 and
                     ' YGrid 2 the scale reads 30, 60 and 90.
@@ -69,7 +69,6 @@ Public Class SpeedBar
                                                 CInt(MaxSpeed / z * i).ToString, _
                                                 g, 0, Yy - CInt(i = z), ContentAlignment.TopLeft)
                 Next
-                br.Dispose()
             End If
             p.Dispose()
 
@@ -86,7 +85,7 @@ Public Class SpeedBar
             Next
 
             '3. Fill 
-            Dim bSh As New SolidBrush(Color.FromArgb(CInt(Alpha()), _FillColor))
+            Dim bSh As New SolidBrush(Color.FromArgb(Alpha(), _FillColor))
             g.FillPolygon(bSh, Pg)
             bSh.Dispose()
 
@@ -103,9 +102,9 @@ Public Class SpeedBar
                     ' Slots never filled by Add still hold Date.MinValue and get no label. The
                     ' label uses the same x as its grid line.
                     If x < MaxValues AndAlso _Items(x).Time > Date.MinValue Then
-                        Dim e1 As Int32 = Rc.Width - x
+                        Dim LabelX As Int32 = Rc.Width - x
                         Dim s As String = _Items(x).Time.ToShortTimeString
-                        PaintLabel(s, g, e1, Rc.Height - 1, ContentAlignment.BottomCenter)
+                        PaintLabel(s, g, LabelX, Rc.Height - 1, ContentAlignment.BottomCenter)
                     End If
                 Next
             End If
@@ -331,7 +330,7 @@ Public Class SpeedBar
         End Select
 
         ' The label background is half transparent when Transparent is set.
-        Dim br As New SolidBrush(Color.FromArgb(CInt(Alpha()), BackColor))
+        Dim br As New SolidBrush(Color.FromArgb(Alpha(), BackColor))
         g.FillRectangle(br, x, y, sz.Width, sz.Height)
         br.Dispose()
         Dim p As New Pen(_GridColor)
