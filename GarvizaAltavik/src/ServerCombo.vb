@@ -8,7 +8,6 @@ Partial Public Class ServerCombo : Inherits Garviza.Common.ImageCombo
     Public Sub New()
         InitializeComponent()
 
-        ' 이미지 리스트 설정
         Me.ImageList = Icons.ImageList
 
         Dim item As ImageComboItem
@@ -17,9 +16,9 @@ Partial Public Class ServerCombo : Inherits Garviza.Common.ImageCombo
         For Each server As ServerItem In DB.Server.Sorted
             item = New ImageComboItem(server.Host)
             If server.IsFailed Then
-                item.ImageIndex = 2
+                item.ImageIndex = Icons.Type.ServerFailed
             Else
-                item.ImageIndex = 1
+                item.ImageIndex = Icons.Type.Server
             End If
             If server.Priority = Priorities.Disabled Then
                 item.ForeColor = Setting.Options.Appearance.Colors.DisabledItems
