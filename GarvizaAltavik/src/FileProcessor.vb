@@ -16,8 +16,8 @@ Public Class FileProcessor
 
     Public Structure Item
         Dim Command As Commands
-        Dim File1 As String
-        Dim File2 As String
+        Dim Source As String
+        Dim Destination As String
     End Structure
 
     Private WithEvents Bw As New BackgroundWorker
@@ -39,8 +39,8 @@ Public Class FileProcessor
     Public Sub Copy(ByVal Source As String, ByVal Destination As String)
         Dim item As Item
         item.Command = Commands.Copy
-        item.File1 = Source
-        item.File2 = Destination
+        item.Source = Source
+        item.Destination = Destination
         SyncLock Items : Items.Add(item) : End SyncLock
         If Not Bw.IsBusy Then Bw.RunWorkerAsync()
     End Sub
@@ -48,8 +48,8 @@ Public Class FileProcessor
     Public Sub Move(ByVal Source As String, ByVal Destination As String)
         Dim item As Item
         item.Command = Commands.Move
-        item.File1 = Source
-        item.File2 = Destination
+        item.Source = Source
+        item.Destination = Destination
         SyncLock Items : Items.Add(item) : End SyncLock
         If Not Bw.IsBusy Then Bw.RunWorkerAsync()
     End Sub
@@ -57,7 +57,7 @@ Public Class FileProcessor
     Public Sub Delete(ByVal Filename As String)
         Dim item As Item
         item.Command = Commands.Delete
-        item.File1 = Filename
+        item.Source = Filename
         SyncLock Items : Items.Add(item) : End SyncLock
         If Not Bw.IsBusy Then Bw.RunWorkerAsync()
     End Sub
@@ -74,11 +74,11 @@ Public Class FileProcessor
             SyncLock Items : item = Items.Item(0) : End SyncLock
             Select Case item.Command
                 Case Commands.Move
-                    Files.CopyMove(item.File1, item.File2, True, , , , True)
+                    Files.CopyMove(item.Source, item.Destination, True, , , , True)
                 Case Commands.Copy
-                    Files.CopyMove(item.File1, item.File2, False, , , , True)
+                    Files.CopyMove(item.Source, item.Destination, False, , , , True)
                 Case Commands.Delete
-                    Files.Delete(item.File1, , True)
+                    Files.Delete(item.Source, , True)
             End Select
             ' The item is removed before it is reported. BackgroundWorker raises
             ' ProgressChanged on the starting thread's synchronization context, such as the
@@ -116,7 +116,7 @@ Public Class FileProcessor
     Public Function Involved(ByVal Filename As String) As Boolean
         SyncLock Items
             For Each i As Item In Items
-                If Files.Below(Filename, i.File1) Then Return True
+                If Files.Below(Filename, i.Source) Then Return True
             Next
         End SyncLock
         Return False

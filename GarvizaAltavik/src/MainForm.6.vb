@@ -1005,7 +1005,7 @@ Partial Public Class MainForm
         tslFileProcessor.Text = Strings.Count(FileProcessor.Count)
         If List <> Lists.File Then Exit Sub
         For Each Row As FastGrid.Row In Fgr.Rows
-            If CStr(Row.Tag) = Item.File1 Then
+            If CStr(Row.Tag) = Item.Source Then
                 If Item.Command = FileProcessor.Commands.Copy Then
                     Row.ForeColor = Setting.Options.Appearance.Colors.NormalItems
                 Else
