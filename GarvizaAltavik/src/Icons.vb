@@ -8,16 +8,16 @@ Public Class Icons
         Get
             ' A Static local keeps its value across calls, so the list is built on first access
             ' and the same ImageList instance is returned after that.
-            Static imgFrom As System.Windows.Forms.ImageList
-            If imgFrom Is Nothing Then
-                imgFrom = New System.Windows.Forms.ImageList
+            Static imgList As System.Windows.Forms.ImageList
+            If imgList Is Nothing Then
+                imgList = New System.Windows.Forms.ImageList
                 ' Set before any image is added, so every icon is stored at 17 by 17 pixels.
-                imgFrom.ImageSize = New Size(17, 17)
+                imgList.ImageSize = New Size(17, 17)
                 ' The order of these Add calls fixes each icon's index and must match the Type
                 ' values below. Inserting or reordering here without changing Type shifts every
                 ' later icon; for example, adding one before Server17 would make Type.Server show
                 ' the failed-server icon.
-                With imgFrom.Images
+                With imgList.Images
                     .Add(My.Resources.Set17) '0
                     .Add(My.Resources.Server17) '1
                     .Add(My.Resources.ServerFailed17) '2
@@ -45,7 +45,7 @@ Public Class Icons
                     .Add(My.Resources.World17) '24
                 End With
             End If
-            Return imgFrom
+            Return imgList
         End Get
     End Property
     ''' <summary>
