@@ -89,14 +89,14 @@ Public Class Clip
             End If
         Next
         Items.Clear()
-        Dim tf As New First
+        Dim FirstMissing As New First
         For Each r As FastGrid.Row In MainForm.Fgr.SelectedRows.Items
             ' Paths that no longer exist are left out of the clip and keep their colour.
             If IO.File.Exists(r.Tag) OrElse IO.Directory.Exists(r.Tag) Then
                 Items.Add(r.Tag)
                 r.ForeColor = Setting.Options.Appearance.Colors.ProcessItems
             Else
-                If tf.True Then
+                If FirstMissing.True Then
                     MessageForm.Open("One or more files are not available.", _
                         "OK", MessageForm.Images.Warning, MainForm)
                 End If
