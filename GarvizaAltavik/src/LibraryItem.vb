@@ -125,7 +125,7 @@ Public Class LibraryItem
           ' [7..8], it is absorbed, giving Start 3, Count 6.
           Case p.Start + p.Count
             p.Count += 1S
-            i = CShort(p.Start + p.Count)
+            i = p.Start + p.Count
             For Each q As IndexItem In _Indexes
               If q.Start = i Then
                 p.Count += q.Count
@@ -141,7 +141,7 @@ Public Class LibraryItem
             p.Start -= 1S
             p.Count += 1S
             For Each q As IndexItem In _Indexes
-              If CShort(q.Start + q.Count) = p.Start Then
+              If q.Start + q.Count = p.Start Then
                 p.Start = q.Start
                 p.Count += q.Count
                 _Indexes.Remove(q)
@@ -186,7 +186,7 @@ Public Class LibraryItem
             j = New IndexItem(CShort(Index + 1))
             j.Count = CShort(Item.Count - (Index - Item.Start) - 1)
             _Indexes.Add(j)
-            Item.Count = CShort(Index - Item.Start)
+            Item.Count = Index - Item.Start
             Return True
         End Select
       Next
