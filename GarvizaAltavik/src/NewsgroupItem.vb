@@ -1,7 +1,5 @@
 Option Compare Text
 
-Imports Nzb
-
 Public Class NewsgroupItem
     Private _Name As String
     Private _Count As Integer
