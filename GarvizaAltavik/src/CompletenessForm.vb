@@ -54,7 +54,7 @@ Public Class CompletenessForm : Inherits MyForm
     Private AvailableCount As Counter, MissingCount As Counter, RepairCount As Counter
 
 #Region "Controls"
-    Private Sub CompleteForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CompletenessForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Evaluate()
     End Sub
 

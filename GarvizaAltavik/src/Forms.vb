@@ -51,7 +51,7 @@ Public Class RulesShowForm
       proProgress.Value = (i * 100) \ Newsgroups.Length
       ' Lets a Close click be handled between newsgroups, since the scan runs on the UI thread.
       Application.DoEvents()
-      ' Disabling btnClose is the stop signal from btnOk_Click; it is only checked after a whole
+      ' Disabling btnClose is the stop signal from btnClose_Click; it is only checked after a whole
       ' newsgroup is scanned, so closing waits for the current group to finish.
       If Not btnClose.Enabled Then Exit For
     Next
@@ -59,7 +59,7 @@ Public Class RulesShowForm
     Me.Cursor = System.Windows.Forms.Cursors.Default
   End Sub
 
-  Private Sub btnOk_Click(sender As System.Object, e As System.EventArgs) Handles btnClose.Click
+  Private Sub btnClose_Click(sender As System.Object, e As System.EventArgs) Handles btnClose.Click
     ' Disabling the button tells the running scan in RulesShowForm_Shown to stop after its
     ' current newsgroup.
     btnClose.Enabled = False

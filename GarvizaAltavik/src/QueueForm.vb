@@ -23,7 +23,7 @@ Public Class QueueForm
   Public Queues As New List(Of Manager.JobItem)
   Private PriorityChanged As Boolean = False
 
-  Private Sub frmQueue_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub QueueForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     tcoQueue.ImageList = Icons.ImageList
     tabMain.ImageIndex = 8

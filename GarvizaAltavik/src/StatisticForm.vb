@@ -13,7 +13,7 @@ Partial Public Class StatisticForm
     Private strTimeRemain As String = Translate("Time remain: {0}")
     Private strExpectedEnd As String = Translate("Expected end: {0}")
 
-    Private Sub frmSpeed_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub StatisticForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         '
         ' Setup

@@ -26,7 +26,7 @@ Partial Public Class TestForm : Inherits MyForm
     Private WithEvents Nntp As New Nntp
 
 #Region "Form"
-    Private Sub frmTest_Load( _
+    Private Sub TestForm_Load( _
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
         Handles Me.Load
@@ -45,7 +45,7 @@ Partial Public Class TestForm : Inherits MyForm
         icoAccount.Text = Setting.Test.Account
 
     End Sub
-    Private Sub frmTest_Closing( _
+    Private Sub TestForm_Closing( _
         ByVal sender As System.Object, _
         ByVal e As System.ComponentModel.CancelEventArgs) _
         Handles Me.Closing
