@@ -26,8 +26,8 @@ Public Class QueueForm
   Private Sub QueueForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     tcoQueue.ImageList = Icons.ImageList
-    tabMain.ImageIndex = 8
-    tabSources.ImageIndex = 20
+    tabMain.ImageIndex = Icons.Type.Queue
+    tabSources.ImageIndex = Icons.Type.Part
 
     Common.PrioritiesToCombobox(comPriority, False)
 

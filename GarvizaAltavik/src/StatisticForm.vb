@@ -135,7 +135,7 @@ Partial Public Class StatisticForm
         ' Each of the ten timeline slots gets a tenth of the span from earliest start to latest
         ' end, in ticks (10,000,000 per second); a 20-minute span gives 2-minute slots.
         lngTicksPerSlot = (dtmMax.Ticks - dtmMin.Ticks) \ 10
-        lngSeconds = (dtmMax.Ticks - dtmMin.Ticks) \ 10000000
+        lngSeconds = (dtmMax.Ticks - dtmMin.Ticks) \ TimeSpan.TicksPerSecond
         ' Without received bytes or with a span under one second, there is no rate to chart, and
         ' the time labels keep the "-" set above.
         If lngDone > 0 AndAlso lngSeconds > 0 Then
@@ -190,7 +190,7 @@ Partial Public Class StatisticForm
 
                 dblTotalSpeed = dblTmp
                 ' Turns the bytes in a slot into a per-second rate before KB is applied.
-                dblTotalSpeed = KB(dblTotalSpeed / (lngTicksPerSlot / 10000000.0))
+                dblTotalSpeed = KB(dblTotalSpeed / (lngTicksPerSlot / TimeSpan.TicksPerSecond))
                 If dblTotalSpeed > dblMaxTotalSpeed Then dblMaxTotalSpeed = dblTotalSpeed
                 strTimeSlot = objWindowsStarted.ToString("HH:mm")
                 ' When the span is under ten minutes, several slots can share one HH:mm label; the

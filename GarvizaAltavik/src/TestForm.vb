@@ -75,9 +75,9 @@ Partial Public Class TestForm : Inherits MyForm
                     Dim ICI As New ImageComboItem(Acc.Name)
 
                     If Acc.IsFailed Then
-                        ICI.ImageIndex = 4
+                        ICI.ImageIndex = Icons.Type.AccountFailed
                     Else
-                        ICI.ImageIndex = 3
+                        ICI.ImageIndex = Icons.Type.Account
                     End If
 
                     icoAccount.Items.Add(ICI)
