@@ -198,11 +198,11 @@ Public Class CompletenessForm : Inherits MyForm
     ''' By filling the Available and Repair lists, counts Missing and Available parts
     ''' </summary>
     Private Sub Evaluate()
-        Dim R As String = IO.Path.GetExtension(Series.Filename(0)) ' first is of same type as all others (exception *.part1.rev in RepairList.Open())
-        Select Case R
+        Dim Extension As String = IO.Path.GetExtension(Series.Filename(0)) ' first is of same type as all others (exception *.part1.rev in RepairList.Open())
+        Select Case Extension
             Case ".rar", ".001"
                 ' Presetting Minimum to 0 keeps part 0 in the range even when no part 0 was found,
-                ' so it is counted and drawn as missing. SetMinimum only ever lowers Minimum.
+                ' so it is counted and drawn as missing. SetRange only ever lowers Minimum.
                 Minimum = 0
         End Select
 
@@ -230,7 +230,7 @@ Public Class CompletenessForm : Inherits MyForm
 
         ' Shows the name of the lowest part in the range.
         enbSeries.Text = Series.Filename(Minimum)
-        enbSeries.Image = TypeList.Item(R).Image
+        enbSeries.Image = TypeList.Item(Extension).Image
         labAvailableCount.Text = AvailableCount.ToString
         labMissingCount.Text = MissingCount.ToString
         labRepairCount.Text = RepairCount.ToString
@@ -265,7 +265,7 @@ Public Class CompletenessForm : Inherits MyForm
                 End If
             End If
         Next A
-        SetMinimum()
+        SetRange()
 
         ' determine typical size
         Dim TypicalSize As Long
@@ -302,10 +302,10 @@ Public Class CompletenessForm : Inherits MyForm
                 MissingCount.Add(TypicalSize)
             End If
         Next i
-        Dim T2 As ArticleItem
-        For Each T2 In Repair.Values
-            RepairCount.Add(T2.Size)
-        Next T2
+        Dim RepairArticle As ArticleItem
+        For Each RepairArticle In Repair.Values
+            RepairCount.Add(RepairArticle.Size)
+        Next RepairArticle
     End Sub
 
     ''' <summary>
@@ -323,7 +323,7 @@ Public Class CompletenessForm : Inherits MyForm
                 End If
             End If
         Next File
-        SetMinimum()
+        SetRange()
 
         ' determine typical size
         Dim TypicalSize As Long
@@ -355,10 +355,10 @@ Public Class CompletenessForm : Inherits MyForm
                 MissingCount.Add(TypicalSize)
             End If
         Next i
-        Dim FB As Common.FileItem
-        For Each FB In Repair.Values
-            RepairCount.Add(FB.Length)
-        Next FB
+        Dim RepairFile As Common.FileItem
+        For Each RepairFile In Repair.Values
+            RepairCount.Add(RepairFile.Length)
+        Next RepairFile
     End Sub
 
 #Region "Graph"
@@ -394,11 +394,11 @@ Public Class CompletenessForm : Inherits MyForm
                 g.FillRectangle(RepairDone, r)
         End Select
         ' glass effect on first half of block height
-        Dim Helf As Rectangle = r
+        Dim Highlight As Rectangle = r
         ' The top 40% gets a translucent white highlight; a height of 28 gives 11 pixels.
-        Helf.Height *= 0.4 ' in case of an odd height, it won't be covered with white
+        Highlight.Height *= 0.4 ' in case of an odd height, it won't be covered with white
         Static Glass As New SolidBrush(Color.FromArgb(96, Color.White))
-        g.FillRectangle(Glass, Helf)
+        g.FillRectangle(Glass, Highlight)
 
         Static Border As New Pen(Color.FromArgb(96, Color.Black))
         If b Then
@@ -416,10 +416,10 @@ Public Class CompletenessForm : Inherits MyForm
     ''' Returns True if the article's id is in the queue and finished downloading.
     ''' </summary>
     Private Function WasDownloaded(ByVal Art As ArticleItem) As Boolean
-        Dim dbo As QueueItem = DB.Queue.Item(Art.Id)
+        Dim Queued As QueueItem = DB.Queue.Item(Art.Id)
         ' Only a queue entry whose result is a complete article counts as downloaded. An id
         ' missing from the queue counts as not downloaded.
-        If dbo Is Nothing OrElse CType(dbo, QueueItem).Result <> Nntp.Results.Article Then
+        If Queued Is Nothing OrElse Queued.Result <> Nntp.Results.Article Then
             Return False
         End If
         Return True
@@ -428,7 +428,7 @@ Public Class CompletenessForm : Inherits MyForm
     ''' <summary>
     ''' Finds the smallest part and the largest and stores both in Minimum and Maximum.
     ''' </summary>
-    Private Sub SetMinimum()
+    Private Sub SetRange()
         ' Only widens the range. With no parts found, the range is empty from 0.
         Dim i As Integer
         For Each i In Available.Keys
