@@ -106,13 +106,13 @@ Partial Public Class StatisticForm
         chaProgress.Values.Add(strPending, strPending, CSng(lngPending / fs.Divisor))
 
         ' *** Job infos ***
-        Dim lngJobsPending As Integer = MainForm.Manager.Jobs.Pending
-        Dim lngJobsDone As Integer = MainForm.Manager.Jobs.Count - lngJobsPending
+        Dim intJobsPending As Integer = MainForm.Manager.Jobs.Pending
+        Dim intJobsDone As Integer = MainForm.Manager.Jobs.Count - intJobsPending
         Dim strTmp As String
         strTmp = Translate("Jobs done: {0}")
-        labJobsDone.Text = String.Format(strTmp, Count(lngJobsDone))
+        labJobsDone.Text = String.Format(strTmp, Count(intJobsDone))
         strTmp = Translate("Jobs remain: {0}")
-        labJobsRemain.Text = String.Format(strTmp, Count(lngJobsPending))
+        labJobsRemain.Text = String.Format(strTmp, Count(intJobsPending))
         strTmp = Translate("KB done: {0}")
         labBytesDone.Text = String.Format(strTmp, Strings.Size(lngDone))
         strTmp = Translate("KB remain: {0}")

@@ -72,15 +72,15 @@ Partial Public Class TestForm : Inherits MyForm
             For Each Acc In DB.Account
                 If Array.IndexOf(Server.Accounts, Acc.Name) > -1 Then
 
-                    Dim ICI As New ImageComboItem(Acc.Name)
+                    Dim Item As New ImageComboItem(Acc.Name)
 
                     If Acc.IsFailed Then
-                        ICI.ImageIndex = Icons.Type.AccountFailed
+                        Item.ImageIndex = Icons.Type.AccountFailed
                     Else
-                        ICI.ImageIndex = Icons.Type.Account
+                        Item.ImageIndex = Icons.Type.Account
                     End If
 
-                    icoAccount.Items.Add(ICI)
+                    icoAccount.Items.Add(Item)
 
                 End If
             Next
@@ -191,11 +191,11 @@ Partial Public Class TestForm : Inherits MyForm
 
                 ' Number of ticks in one day (864,000,000,000). It is Static, so it is computed
                 ' only once, and dividing a tick difference by it gives days.
-                Static ed As Long = Date.MinValue.AddDays(1).Ticks
+                Static TicksPerDay As Long = Date.MinValue.AddDays(1).Ticks
 
                 ' Age in days of the group's first article. An article dated 2.5 days ago adds 2.5
                 ' to the total.
-                RetentionTotal += (DateAndTime.Now.Ticks - Msg.Headers.Date.Ticks) / ed
+                RetentionTotal += (DateAndTime.Now.Ticks - Msg.Headers.Date.Ticks) / TicksPerDay
                 RetentionCount += 1
                 NextGroup()
 
@@ -230,11 +230,11 @@ Partial Public Class TestForm : Inherits MyForm
         If Nntp.State = Nntp.States.Disconnected Then btnStart.Enabled = True
 
     End Sub
-    Private Sub Add(ByVal Image As Image, ByVal Result As String, ByVal Value As String)
+    Private Sub Add(ByVal Image As Image, ByVal Request As String, ByVal Value As String)
 
         With Fgr.Rows.Add
             .Value("I") = Image
-            .Value("Request") = Result
+            .Value("Request") = Request
             .Value("Answer") = Value
         End With
 
