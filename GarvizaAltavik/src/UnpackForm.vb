@@ -118,15 +118,15 @@ Partial Public Class UnpackForm
                 ' "x.vol00+01.par2" because "p" sorts before "v".
                 _Files.Sort()
 
-                For Each File2 As String In _Files
-                    Select Case IO.Path.GetExtension(File2)
+                For Each Filename As String In _Files
+                    Select Case IO.Path.GetExtension(Filename)
                         Case ".par2", ".par"
                             ' Only the first repair file after sorting is looked at. A "!" in its
                             ' name makes the set report no repair file at all.
-                            If IO.Path.GetFileName(File2).IndexOf("!") >= 0 Then
+                            If IO.Path.GetFileName(Filename).IndexOf("!") >= 0 Then
                                 Return Nothing
                             Else
-                                Return File2
+                                Return Filename
                             End If
                     End Select
                 Next
@@ -137,10 +137,10 @@ Partial Public Class UnpackForm
 
         Public ReadOnly Property ArchiveFile() As String
             Get
-                For Each File2 As String In _Files
-                    Select Case IO.Path.GetExtension(File2)
+                For Each Filename As String In _Files
+                    Select Case IO.Path.GetExtension(Filename)
                         Case ".rar", ".zip", ".7z", ".001"
-                            Return File2
+                            Return Filename
                     End Select
                 Next
 
@@ -150,10 +150,10 @@ Partial Public Class UnpackForm
 
         Public ReadOnly Property SFVFile() As String
             Get
-                For Each File2 As String In _Files
-                    Select Case IO.Path.GetExtension(File2)
+                For Each Filename As String In _Files
+                    Select Case IO.Path.GetExtension(Filename)
                         Case ".sfv"
-                            Return File2
+                            Return Filename
                     End Select
                 Next
 
@@ -472,7 +472,7 @@ Found:
         DoList()
     End Sub
 
-    Private Sub Unpack_OnList(ByVal sender As Garviza.Extraction.Extract, ByVal e As Garviza.Extraction.Extract.ListEventArgs) Handles Extract.OnList
+    Private Sub Extract_OnList(ByVal sender As Garviza.Extraction.Extract, ByVal e As Garviza.Extraction.Extract.ListEventArgs) Handles Extract.OnList
         Select Case e.Error
             Case Extract.Errors.OK
                 Dim Basename As String
@@ -489,10 +489,10 @@ Found:
                                 ' subfolder.
                                 Subfolder = (e.Items.Count > 1)
                             Else
-                                Dim Temp As String = Item.Filename.Substring(0, Position)
+                                Dim Folder As String = Item.Filename.Substring(0, Position)
                                 If Basename Is Nothing Then
-                                    Basename = Temp
-                                ElseIf Basename <> Temp Then
+                                    Basename = Folder
+                                ElseIf Basename <> Folder Then
                                     Subfolder = True
                                 End If
                             End If
@@ -514,7 +514,7 @@ Found:
         End Select
     End Sub
 
-    Private Sub Unpack_OnExtract(ByVal sender As Garviza.Extraction.Extract, ByVal e As Garviza.Extraction.Extract.ExtractEventArgs) Handles Extract.OnExtract
+    Private Sub Extract_OnExtract(ByVal sender As Garviza.Extraction.Extract, ByVal e As Garviza.Extraction.Extract.ExtractEventArgs) Handles Extract.OnExtract
         Select Case e.Error
             Case Extract.Errors.OK
                 Row.Value("S") = My.Resources.Ok17
@@ -603,15 +603,15 @@ Found:
     ''' Compare Text.
     ''' </summary>
     Private Function Basename(ByVal value As FileItem) As String
-        Dim Value2 As String = value.NameWithoutExt
-        Dim Index As Integer = Value2.LastIndexOf(".part")
+        Dim Name As String = value.NameWithoutExt
+        Dim Index As Integer = Name.LastIndexOf(".part")
 
         If Index > 0 Then
-            Return Value2.Substring(0, Index)
+            Return Name.Substring(0, Index)
         Else
-            Index = Value2.LastIndexOf(".vol")
-            If Index > 0 Then Return Value2.Substring(0, Index)
-            Return Value2
+            Index = Name.LastIndexOf(".vol")
+            If Index > 0 Then Return Name.Substring(0, Index)
+            Return Name
         End If
     End Function
 
