@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports Garviza.Common
 Imports Garviza.Altavik.Manager
-Imports Nzb
+Imports Garviza.Nzb
 
 Public Class QueueForm
   Inherits MyForm
