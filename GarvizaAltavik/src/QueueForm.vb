@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports Garviza.Common
 Imports Garviza.Altavik.Manager
-Imports Nzb
+Imports Garviza.Nzb
 
 Public Class QueueForm
   Inherits MyForm
@@ -23,11 +23,11 @@ Public Class QueueForm
   Public Queues As New List(Of Manager.JobItem)
   Private PriorityChanged As Boolean = False
 
-  Private Sub frmQueue_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub QueueForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     tcoQueue.ImageList = Icons.ImageList
-    tabMain.ImageIndex = 8
-    tabSources.ImageIndex = 20
+    tabMain.ImageIndex = Icons.Type.Queue
+    tabSources.ImageIndex = Icons.Type.Part
 
     Common.PrioritiesToCombobox(comPriority, False)
 

@@ -13,7 +13,7 @@ Partial Public Class StatisticForm
     Private strTimeRemain As String = Translate("Time remain: {0}")
     Private strExpectedEnd As String = Translate("Expected end: {0}")
 
-    Private Sub frmSpeed_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub StatisticForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         '
         ' Setup
@@ -106,13 +106,13 @@ Partial Public Class StatisticForm
         chaProgress.Values.Add(strPending, strPending, CSng(lngPending / fs.Divisor))
 
         ' *** Job infos ***
-        Dim lngJobsPending As Integer = MainForm.Manager.Jobs.Pending
-        Dim lngJobsDone As Integer = MainForm.Manager.Jobs.Count - lngJobsPending
+        Dim intJobsPending As Integer = MainForm.Manager.Jobs.Pending
+        Dim intJobsDone As Integer = MainForm.Manager.Jobs.Count - intJobsPending
         Dim strTmp As String
         strTmp = Translate("Jobs done: {0}")
-        labJobsDone.Text = String.Format(strTmp, Count(lngJobsDone))
+        labJobsDone.Text = String.Format(strTmp, Count(intJobsDone))
         strTmp = Translate("Jobs remain: {0}")
-        labJobsRemain.Text = String.Format(strTmp, Count(lngJobsPending))
+        labJobsRemain.Text = String.Format(strTmp, Count(intJobsPending))
         strTmp = Translate("KB done: {0}")
         labBytesDone.Text = String.Format(strTmp, Strings.Size(lngDone))
         strTmp = Translate("KB remain: {0}")
@@ -135,7 +135,7 @@ Partial Public Class StatisticForm
         ' Each of the ten timeline slots gets a tenth of the span from earliest start to latest
         ' end, in ticks (10,000,000 per second); a 20-minute span gives 2-minute slots.
         lngTicksPerSlot = (dtmMax.Ticks - dtmMin.Ticks) \ 10
-        lngSeconds = (dtmMax.Ticks - dtmMin.Ticks) \ 10000000
+        lngSeconds = (dtmMax.Ticks - dtmMin.Ticks) \ TimeSpan.TicksPerSecond
         ' Without received bytes or with a span under one second, there is no rate to chart, and
         ' the time labels keep the "-" set above.
         If lngDone > 0 AndAlso lngSeconds > 0 Then
@@ -190,7 +190,7 @@ Partial Public Class StatisticForm
 
                 dblTotalSpeed = dblTmp
                 ' Turns the bytes in a slot into a per-second rate before KB is applied.
-                dblTotalSpeed = KB(dblTotalSpeed / (lngTicksPerSlot / 10000000.0))
+                dblTotalSpeed = KB(dblTotalSpeed / (lngTicksPerSlot / TimeSpan.TicksPerSecond))
                 If dblTotalSpeed > dblMaxTotalSpeed Then dblMaxTotalSpeed = dblTotalSpeed
                 strTimeSlot = objWindowsStarted.ToString("HH:mm")
                 ' When the span is under ten minutes, several slots can share one HH:mm label; the
