@@ -505,10 +505,10 @@ NoFile:
     End Sub
 
     Private Sub Quit(ByVal Show As Boolean, ByVal Restart As Boolean, ByVal AllowExit As Boolean)
-        ' eq blocks a nested call while a quit is running. Every path ends at QuitEnd, which
+        ' Quitting blocks a nested call while a quit is running. Every path ends at QuitEnd, which
         ' clears it.
-        If Not eq Then
-            eq = True
+        If Not Quitting Then
+            Quitting = True
             If Show Then
                 Help.Browse("filequit")
                 Dim qf As New QuitForm()
@@ -595,7 +595,7 @@ NoFile:
                 Close()
             End If
 QuitEnd:
-            eq = False
+            Quitting = False
         End If
     End Sub
 

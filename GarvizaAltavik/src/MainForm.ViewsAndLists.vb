@@ -34,7 +34,7 @@ Partial Public Class MainForm
     Private SearchTotalCount As Integer
     Private AskForContinue As Boolean
 
-    Private eq As Boolean
+    Private Quitting As Boolean
     Private QuitWhen As QuitForm.Whens
     Private QuitMode As QuitForm.ShutdownModes
     Private QuitTime As Date
@@ -196,8 +196,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MainForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        If Not eq Then
-            ' Quit saves the state and closes the window again, then with eq set.
+        If Not Quitting Then
+            ' Quit saves the state and closes the window again, then with Quitting set.
             e.Cancel = True
             BeginInvoke(New MethodInvoker(Sub() Quit(False, False, False)))
         Else
