@@ -204,7 +204,7 @@ Partial Public Class MainForm
             Manager.Threads.Stop()
             FileProcessor.Cancel()
             Browser.Clear()
-            If CurGroup <> String.Empty Then DB.Articles.Close(CurGroup)
+            If CurrentNewsgroup <> String.Empty Then DB.Articles.Close(CurrentNewsgroup)
             Nfi.Visible = False
         End If
     End Sub
@@ -1026,16 +1026,16 @@ Partial Public Class MainForm
 #Region "Go to"
 
     Private Sub OpenNewsgroup(ByVal Name As String)
-        If CurGroup <> String.Empty Then DB.Articles.Close(CurGroup)
-        CurGroup = Name
+        If CurrentNewsgroup <> String.Empty Then DB.Articles.Close(CurrentNewsgroup)
+        CurrentNewsgroup = Name
         Article = DB.Articles.Open(Name)
         CurrentGroup = Nothing
         List = If(Setting.Main.List.GroupBy = GroupBys.None, Lists.Article, Lists.Group)
     End Sub
 
     Private Sub CloseNewsgroup()
-        If CurGroup <> String.Empty Then DB.Articles.Close(CurGroup)
-        CurGroup = String.Empty
+        If CurrentNewsgroup <> String.Empty Then DB.Articles.Close(CurrentNewsgroup)
+        CurrentNewsgroup = String.Empty
         Article = Nothing
         CurrentGroup = Nothing
         List = Lists.Newsgroup
@@ -1114,11 +1114,11 @@ Partial Public Class MainForm
                     CurrentGroup = Nothing
                     List = Lists.Group
                 Else
-                    CurrentRowText(Lists.Newsgroup) = CurGroup
+                    CurrentRowText(Lists.Newsgroup) = CurrentNewsgroup
                     CloseNewsgroup()
                 End If
             Case Lists.Group
-                CurrentRowText(Lists.Newsgroup) = CurGroup
+                CurrentRowText(Lists.Newsgroup) = CurrentNewsgroup
                 CloseNewsgroup()
             Case Lists.File
                 Dim Folder As New IO.DirectoryInfo(Psl.Path)

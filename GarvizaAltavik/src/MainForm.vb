@@ -38,7 +38,7 @@ Partial Public Class MainForm
 
 #Region "Currently Displayed Info"
 
-    Private CurGroup As String = String.Empty
+    Private CurrentNewsgroup As String = String.Empty
     Private Search As New ArticleList
     ''' <summary>
     ''' Upper bound 11 gives twelve slots, indices 0 through 11.

@@ -123,7 +123,7 @@ Public Class MainFormTests
         Articles.Add(3, """song.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1)
         Articles.Add(4, """old.mp3"" yEnc (1/1)", 1000, Now, "Poster", "p@example.invalid", 1).Read = True
         Form.Article = Articles
-        GetType(MainForm).GetField("CurGroup", Flags).SetValue(Form, "alt.binaries.test")
+        GetType(MainForm).GetField("CurrentNewsgroup", Flags).SetValue(Form, "alt.binaries.test")
         Setting.Main.Layout.View = Views.Server
         Setting.Main.List.All(Lists.Group) = False
         Setting.Main.List.Criteria(Lists.Article) = "movie"
