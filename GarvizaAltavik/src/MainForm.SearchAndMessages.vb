@@ -275,7 +275,7 @@ NormalReturn:
 
     Private Sub MessageSave(Job As Manager.JobItem)
 
-        Dim EditErrors As Boolean = False
+        Dim HasErrors As Boolean = False
         Dim message As New Message(Job.Connection.Nntp.ArticleData.Items)
         If message.Part = 1 Then
             ' A job started again starts without the error of an earlier run.
@@ -288,12 +288,12 @@ NormalReturn:
                     If message.Format = Message.Formats.Bommanews Then Job.Tag.Size = message.Size
                 End If
                 If body.Error <> Message.BodyItem.Errors.None Then
-                    EditErrors = True
+                    HasErrors = True
                 End If
             Next
             ' A multi-part message whose first part gave no file name is marked as an error.
             If message.Parts > 1 And Job.Tag.Name = String.Empty Then
-                EditErrors = True
+                HasErrors = True
             End If
             If Job Is Browsing.Job Then
                 Browsing.Message = message
@@ -322,7 +322,7 @@ Decoding:
                 body.ToFile(Job.Tag.PrevFile, Message.BodyItem.FileModes.Append)
                 System.IO.File.Move(Job.Tag.PrevFile, Job.Tag.TempFile)
             Catch
-                EditErrors = True
+                HasErrors = True
             End Try
             ' DecodeNone never counts as an error. Last counts only on the final part.
             Dim errors As Message.BodyItem.Errors = body.Error And Not Message.BodyItem.Errors.DecodeNone
@@ -330,7 +330,7 @@ Decoding:
                 errors = errors And Not Message.BodyItem.Errors.Last
             End If
             If errors <> Message.BodyItem.Errors.None Then
-                EditErrors = True
+                HasErrors = True
             End If
         End If
 NoFile:
@@ -367,7 +367,7 @@ NoFile:
             End If
             Dim articleResultText As String
             ' Other: an earlier part or the move of the file failed.
-            If EditErrors OrElse Job.Result = Nntp.Results.Other Then
+            If HasErrors OrElse Job.Result = Nntp.Results.Other Then
                 articleResultText = Strings.Result(Nntp.Results.Other)
                 Job.Result = Nntp.Results.Other
                 Job.Message = articleResultText
@@ -386,7 +386,7 @@ NoFile:
                 End If
             End If
             If Job Is Browsing.Job Then
-                If EditErrors Then
+                If HasErrors Then
                     tslBrowser.Text = String.Empty
                 End If
                 If Browsing.Message Is Nothing Then
@@ -448,7 +448,7 @@ NoFile:
                     Browsing.Job = ArticleQueue(item.Id, item.Subject.Text, item.Source, Common.Priorities.Highest, item.Size, item.Issue, folder)
                 End If
             End If
-        ElseIf EditErrors Then
+        ElseIf HasErrors Then
             ' Kept for the last part, which gives the job its result.
             Job.Result = Nntp.Results.Other
         End If
