@@ -22,7 +22,7 @@ Partial Public Class MainForm
     ''' Nothing is their servergroup's or the download folder.
     ''' </summary>
     Private Sub SaveSelected(ByVal Folder As String)
-        If List = Lists.Search AndAlso Setting.Main.Search.Source <> 0 Then
+        If List = Lists.Search AndAlso Setting.Main.Search.Source <> Search.Sources.Keyword Then
             NzbGet()
         Else
             Dim Bytes As Long

@@ -25,7 +25,7 @@ Partial Public Class MainForm
             End If
             If Criteria.Text = "*" Then
                 CriteriaFavoritesSearch()
-            ElseIf Setting.Main.Search.Source = 0 Then
+            ElseIf Setting.Main.Search.Source = Search.Sources.Keyword Then
                 CriteriaSearchLocal(crt)
             Else
                 CriteriaSearchWeb()
