@@ -208,7 +208,7 @@ Partial Public Class MainForm
 
   Private Sub tsmEditDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditDelete.Click, tsbDelete.Click
     Dim Index As Integer
-    Dim Str As String
+    Dim Name As String
     Dim Cnt As Integer
 
     Help.Browse("editdelete")
@@ -259,10 +259,10 @@ Partial Public Class MainForm
                 ' The list is reused for every server, so it must be emptied first. Otherwise
                 ' accounts of the previous server would be copied in.
                 .Clear()
-                For Each Av As String In Server.Accounts
+                For Each AccountName As String In Server.Accounts
                   ' Option Compare Text makes this and the other string comparisons in this file
                   ' ignore case.
-                  If Av <> Row.Value("Account") Then .Add(Av)
+                  If AccountName <> Row.Value("Account") Then .Add(AccountName)
                 Next
                 Server.Accounts = .ToArray
               Next
@@ -275,13 +275,13 @@ Partial Public Class MainForm
       Case Lists.Newsgroup
         If MessageForm.Open("Do you really want to delete the selected newsgroups?", "Yes|No", MessageForm.Images.Question, Me) = "Yes" Then
           For Each Row As Fastgrid.Row In Fgr.SelectedRows.Items
-            Str = CStr(Row.Value("Newsgroup"))
-            DB.Newsgroup.Remove(Str)
+            Name = CStr(Row.Value("Newsgroup"))
+            DB.Newsgroup.Remove(Name)
             For Each Servergroup As ServergroupItem In DB.Servergroup
-              If Servergroup.Newsgroup = Str Then Servergroup.Trash()
+              If Servergroup.Newsgroup = Name Then Servergroup.Trash()
             Next
             DB.Servergroup.Flush()
-            Files.Delete(DB.Datafile(Str), Fgr)
+            Files.Delete(DB.Datafile(Name), Fgr)
           Next
           tsmViewRefresh.PerformClick()
           FastGridGoto(Fgr, Index, True)
@@ -294,11 +294,11 @@ Partial Public Class MainForm
 
           With New ProgressForm("Delete", Fgr.SelectedRows.Count)
             For Each Row As Garviza.Common.FastGrid.Row In Fgr.SelectedRows.Items
-              Str = CStr(Row.Value("Group"))
-              If Not .Next(Str) Then Exit For
+              Name = CStr(Row.Value("Group"))
+              If Not .Next(Name) Then Exit For
               For Each Item As ArticleItem In Article
                 ' Only messages with a size above zero are trashed.
-                If Item.Size > 0 AndAlso Str = ArticleGroup(Item) Then Item.Trash()
+                If Item.Size > 0 AndAlso Name = ArticleGroup(Item) Then Item.Trash()
               Next
               Article.Flush()
               ' Each removed row above the current one shifts it up by one. With current index 5
