@@ -20,15 +20,13 @@ Partial Public Class MainForm
         ' Any failure while reading, parsing or adding the file ends the call with the warning
         ' that Add gives, with no view change or balloon, and returns False.
         Try
-            Dim text = System.IO.File.ReadAllText(Filename)
-            Dim file = New Nzb.File(text)
+            Dim file = New Nzb.File(System.IO.File.ReadAllText(Filename))
 
             Dim description As String
             ' The description comes from the first item's subject. An NZB file with no items
             ' leaves it Nothing.
             If file.Items.Count > 0 Then
-                Dim subject = New Subject(file.Items.Item(0).Subject)
-                description = subject.Text
+                description = New Subject(file.Items.Item(0).Subject).Text
             End If
 
             Dim Nzb = DB.Nzb.Add(description, file)

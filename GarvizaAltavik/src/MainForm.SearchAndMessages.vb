@@ -355,8 +355,7 @@ NoFile:
                     If body.Name <> String.Empty AndAlso body.Size > 0 AndAlso Common.NotExe(body.Name) Then
                         Job.Tag.Name = body.Name
                         body.ToFile(Job.Tag.TempFile, Message.BodyItem.FileModes.Overwrite)
-                        Dim attachment As String = MoveAttachment(Job)
-                        body.Name = System.IO.Path.GetFileName(attachment)
+                        body.Name = System.IO.Path.GetFileName(MoveAttachment(Job))
                     End If
                 Next
             ElseIf Job.Tag.Name <> String.Empty AndAlso Common.NotExe(Job.Tag.Name) Then
@@ -537,8 +536,7 @@ NoFile:
                                 QuitTime = QuitTime.AddDays(1)
                             End If
                             tslQuit.Image = My.Resources.Scheduled17
-                            Dim format As String = Translate("Scheduled quit on {0}")
-                            tslQuit.ToolTipText = String.Format(format, Strings.DateTime(QuitTime))
+                            tslQuit.ToolTipText = String.Format(Translate("Scheduled quit on {0}"), Strings.DateTime(QuitTime))
                             GoTo QuitEnd
                     End Select
                 End If
