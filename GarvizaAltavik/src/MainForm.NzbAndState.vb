@@ -163,7 +163,7 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Every menu state is recomputed from the current list, row presence and browser pane. The
+    ''' Every menu state is recomputed from the current list, row presence and list pane. The
     ''' toolbar section copies menu states, so it must run after the menus.
     ''' </summary>
     Private Sub SetState()
@@ -171,39 +171,39 @@ Partial Public Class MainForm
         Dim currentList = List
         Dim hasRows = (Fgr.Rows.Count > 0)
         Dim hasCurrentRow = (Fgr.CurrentRow IsNot Nothing)
-        Dim browserVisible = Not ListHidden
+        Dim listVisible = Not ListHidden
 
         ' Menu's
-        tsmFileOpen.Enabled = browserVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Library OrElse currentList = Lists.File)
+        tsmFileOpen.Enabled = listVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Library OrElse currentList = Lists.File)
         tsmFileOpenWith.Enabled = tsmFileOpen.Enabled
-        ' Or, not AndAlso: with the browser pane collapsed, Save stays enabled even for an empty
+        ' Or, not AndAlso: with the list hidden, Save stays enabled even for an empty
         ' list.
-        tsmFileSave.Enabled = (currentList = Lists.Article OrElse currentList = Lists.Search) AndAlso (hasRows Or Not browserVisible)
-        tsmFileSaveAs.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = Search.Sources.Keyword) OrElse currentList = Lists.Queue)
-        tsmFileCopy.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
+        tsmFileSave.Enabled = (currentList = Lists.Article OrElse currentList = Lists.Search) AndAlso (hasRows Or Not listVisible)
+        tsmFileSaveAs.Enabled = listVisible AndAlso hasRows AndAlso (currentList = Lists.Article OrElse (currentList = Lists.Search AndAlso Setting.Main.Search.Source = Search.Sources.Keyword) OrElse currentList = Lists.Queue)
+        tsmFileCopy.Enabled = listVisible AndAlso hasRows AndAlso currentList = Lists.File
         tsmFileMove.Enabled = tsmFileCopy.Enabled
         tsmFileBackup.Enabled = hasCurrentRow AndAlso (currentList = Lists.File OrElse currentList = Lists.Drive)
-        tsmFileGroup.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
+        tsmFileGroup.Enabled = listVisible AndAlso hasRows AndAlso currentList = Lists.File
         tsmFileUngroup.Enabled = tsmFileGroup.Enabled
         tsmFileJoin.Enabled = tsmFileGroup.Enabled
         tsmFileSplit.Enabled = tsmFileGroup.Enabled
         tsmFileFolderSize.Enabled = tsmFileGroup.Enabled
         tsmFileUnpack.Enabled = tsmFileGroup.Enabled
 
-        tsmEditAdd.Enabled = browserVisible AndAlso (currentList = Lists.Account OrElse currentList = Lists.NzbDownload OrElse currentList = Lists.File OrElse currentList = Lists.Library OrElse currentList = Lists.Server)
+        tsmEditAdd.Enabled = listVisible AndAlso (currentList = Lists.Account OrElse currentList = Lists.NzbDownload OrElse currentList = Lists.File OrElse currentList = Lists.Library OrElse currentList = Lists.Server)
         tsmEditSet.Enabled = hasRows AndAlso (currentList = Lists.Account OrElse currentList = Lists.Article OrElse currentList = Lists.Search OrElse currentList = Lists.File OrElse currentList = Lists.Newsgroup OrElse currentList = Lists.Queue OrElse currentList = Lists.Server)
         ' Articles cannot be deleted while the browser shows a file.
         tsmEditDelete.Enabled = hasRows AndAlso currentList <> Lists.Drive AndAlso currentList <> Lists.Search AndAlso Not (currentList = Lists.Article AndAlso Browser.Filename IsNot Nothing)
-        tsmEditCut.Enabled = browserVisible AndAlso hasRows AndAlso currentList = Lists.File
-        tsmEditCopy.Enabled = browserVisible AndAlso hasRows AndAlso (currentList = Lists.File OrElse currentList = Lists.Library)
-        tsmEditPaste.Enabled = browserVisible AndAlso currentList = Lists.File AndAlso Clip.Count > 0
-        tsmEditToggle.Enabled = browserVisible AndAlso hasRows AndAlso (currentList <> Lists.Search OrElse Setting.Main.Search.Source <> Search.Sources.Keyword) AndAlso currentList <> Lists.NzbDownload AndAlso currentList <> Lists.Library AndAlso currentList <> Lists.Drive
-        tsmEditSelectAll.Enabled = browserVisible AndAlso hasRows
-        tsmEditInvertSelection.Enabled = browserVisible AndAlso hasRows
-        tsmEditSelectSeries.Enabled = browserVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.File OrElse currentList = Lists.Library OrElse currentList = Lists.Search OrElse currentList = Lists.Queue)
-        tsmEditSelectPost.Enabled = browserVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.Search)
-        tsmEditSelectByIcon.Enabled = browserVisible AndAlso hasRows AndAlso currentList <> Lists.Queue
-        tsmEditFind.Enabled = browserVisible AndAlso hasRows
+        tsmEditCut.Enabled = listVisible AndAlso hasRows AndAlso currentList = Lists.File
+        tsmEditCopy.Enabled = listVisible AndAlso hasRows AndAlso (currentList = Lists.File OrElse currentList = Lists.Library)
+        tsmEditPaste.Enabled = listVisible AndAlso currentList = Lists.File AndAlso Clip.Count > 0
+        tsmEditToggle.Enabled = listVisible AndAlso hasRows AndAlso (currentList <> Lists.Search OrElse Setting.Main.Search.Source <> Search.Sources.Keyword) AndAlso currentList <> Lists.NzbDownload AndAlso currentList <> Lists.Library AndAlso currentList <> Lists.Drive
+        tsmEditSelectAll.Enabled = listVisible AndAlso hasRows
+        tsmEditInvertSelection.Enabled = listVisible AndAlso hasRows
+        tsmEditSelectSeries.Enabled = listVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.File OrElse currentList = Lists.Library OrElse currentList = Lists.Search OrElse currentList = Lists.Queue)
+        tsmEditSelectPost.Enabled = listVisible AndAlso hasCurrentRow AndAlso (currentList = Lists.Article OrElse currentList = Lists.Search)
+        tsmEditSelectByIcon.Enabled = listVisible AndAlso hasRows AndAlso currentList <> Lists.Queue
+        tsmEditFind.Enabled = listVisible AndAlso hasRows
 
         tsmViewPathBar.Enabled = (View = Views.Manager)
         tsmViewHidden.Enabled = CanHide
@@ -220,14 +220,14 @@ Partial Public Class MainForm
         tsmViewGroupByType.Enabled = tsmViewGroupBy.Enabled
         tsmViewGroupByPosting.Checked = (Setting.Main.List.GroupBy = GroupBys.Post)
         tsmViewGroupByPosting.Enabled = tsmViewGroupBy.Enabled
-        tsmViewOrderBy.Enabled = browserVisible
+        tsmViewOrderBy.Enabled = listVisible
         ' Without a sort column, the order-by checks keep their previous state.
         If Fgr.SortColumn IsNot Nothing Then
             For Each sorter As ToolStripMenuItem In tsmViewOrderBy.DropDownItems
                 sorter.Checked = (sorter.Text = Fgr.SortColumn.Text)
             Next
         End If
-        tsmViewAll.Enabled = browserVisible AndAlso (currentList <> Lists.Library AndAlso currentList <> Lists.Drive)
+        tsmViewAll.Enabled = listVisible AndAlso (currentList <> Lists.Library AndAlso currentList <> Lists.Drive)
         tsmViewAll.Checked = Setting.Main.List.All(currentList)
         tsmViewThumbnails.Enabled = (currentList = Lists.File OrElse currentList = Lists.Library)
 
