@@ -104,7 +104,7 @@ Partial Public Class MainForm
 
     Private Sub NzbStartStop(ByVal sender As ToolStripMenuItem, ByVal e As EventArgs)
         Dim Answer = String.Empty
-        Dim Answer2 = String.Empty
+        Dim RetryAnswer = String.Empty
 
         ' Start downloading
         Dim title = sender.Text
@@ -140,8 +140,8 @@ Partial Public Class MainForm
                     If item.Failed Then
                         ' Both questions are asked at most once per call. The first answer is
                         ' reused for every later file and NZB in the selection.
-                        If Answer2 = String.Empty Then Answer2 = MessageForm.Open("Would you like to retry failed items?", "Yes|No", MessageForm.Images.Question, Me)
-                        If Answer2 = "Yes" Then item.Reset()
+                        If RetryAnswer = String.Empty Then RetryAnswer = MessageForm.Open("Would you like to retry failed items?", "Yes|No", MessageForm.Images.Question, Me)
+                        If RetryAnswer = "Yes" Then item.Reset()
                     End If
                 Next
 
