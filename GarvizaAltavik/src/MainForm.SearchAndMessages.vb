@@ -25,7 +25,7 @@ Partial Public Class MainForm
             End If
             If Criteria.Text = "*" Then
                 CriteriaFavoritesSearch()
-            ElseIf Setting.Main.Search.Source = 0 Then
+            ElseIf Setting.Main.Search.Source = Search.Sources.Keyword Then
                 CriteriaSearchLocal(crt)
             Else
                 CriteriaSearchWeb()
@@ -275,7 +275,7 @@ NormalReturn:
 
     Private Sub MessageSave(Job As Manager.JobItem)
 
-        Dim EditErrors As Boolean = False
+        Dim HasErrors As Boolean = False
         Dim message As New Message(Job.Connection.Nntp.ArticleData.Items)
         If message.Part = 1 Then
             ' A job started again starts without the error of an earlier run.
@@ -288,12 +288,12 @@ NormalReturn:
                     If message.Format = Message.Formats.Bommanews Then Job.Tag.Size = message.Size
                 End If
                 If body.Error <> Message.BodyItem.Errors.None Then
-                    EditErrors = True
+                    HasErrors = True
                 End If
             Next
             ' A multi-part message whose first part gave no file name is marked as an error.
             If message.Parts > 1 And Job.Tag.Name = String.Empty Then
-                EditErrors = True
+                HasErrors = True
             End If
             If Job Is Browsing.Job Then
                 Browsing.Message = message
@@ -322,7 +322,7 @@ Decoding:
                 body.ToFile(Job.Tag.PrevFile, Message.BodyItem.FileModes.Append)
                 System.IO.File.Move(Job.Tag.PrevFile, Job.Tag.TempFile)
             Catch
-                EditErrors = True
+                HasErrors = True
             End Try
             ' DecodeNone never counts as an error. Last counts only on the final part.
             Dim errors As Message.BodyItem.Errors = body.Error And Not Message.BodyItem.Errors.DecodeNone
@@ -330,7 +330,7 @@ Decoding:
                 errors = errors And Not Message.BodyItem.Errors.Last
             End If
             If errors <> Message.BodyItem.Errors.None Then
-                EditErrors = True
+                HasErrors = True
             End If
         End If
 NoFile:
@@ -355,8 +355,7 @@ NoFile:
                     If body.Name <> String.Empty AndAlso body.Size > 0 AndAlso Common.NotExe(body.Name) Then
                         Job.Tag.Name = body.Name
                         body.ToFile(Job.Tag.TempFile, Message.BodyItem.FileModes.Overwrite)
-                        Dim attachment As String = MoveAttachment(Job)
-                        body.Name = System.IO.Path.GetFileName(attachment)
+                        body.Name = System.IO.Path.GetFileName(MoveAttachment(Job))
                     End If
                 Next
             ElseIf Job.Tag.Name <> String.Empty AndAlso Common.NotExe(Job.Tag.Name) Then
@@ -367,7 +366,7 @@ NoFile:
             End If
             Dim articleResultText As String
             ' Other: an earlier part or the move of the file failed.
-            If EditErrors OrElse Job.Result = Nntp.Results.Other Then
+            If HasErrors OrElse Job.Result = Nntp.Results.Other Then
                 articleResultText = Strings.Result(Nntp.Results.Other)
                 Job.Result = Nntp.Results.Other
                 Job.Message = articleResultText
@@ -386,7 +385,7 @@ NoFile:
                 End If
             End If
             If Job Is Browsing.Job Then
-                If EditErrors Then
+                If HasErrors Then
                     tslBrowser.Text = String.Empty
                 End If
                 If Browsing.Message Is Nothing Then
@@ -448,7 +447,7 @@ NoFile:
                     Browsing.Job = ArticleQueue(item.Id, item.Subject.Text, item.Source, Common.Priorities.Highest, item.Size, item.Issue, folder)
                 End If
             End If
-        ElseIf EditErrors Then
+        ElseIf HasErrors Then
             ' Kept for the last part, which gives the job its result.
             Job.Result = Nntp.Results.Other
         End If
@@ -505,10 +504,10 @@ NoFile:
     End Sub
 
     Private Sub Quit(ByVal Show As Boolean, ByVal Restart As Boolean, ByVal AllowExit As Boolean)
-        ' eq blocks a nested call while a quit is running. Every path ends at QuitEnd, which
+        ' Quitting blocks a nested call while a quit is running. Every path ends at QuitEnd, which
         ' clears it.
-        If Not eq Then
-            eq = True
+        If Not Quitting Then
+            Quitting = True
             If Show Then
                 Help.Browse("filequit")
                 Dim qf As New QuitForm()
@@ -537,8 +536,7 @@ NoFile:
                                 QuitTime = QuitTime.AddDays(1)
                             End If
                             tslQuit.Image = My.Resources.Scheduled17
-                            Dim format As String = Translate("Scheduled quit on {0}")
-                            tslQuit.ToolTipText = String.Format(format, Strings.DateTime(QuitTime))
+                            tslQuit.ToolTipText = String.Format(Translate("Scheduled quit on {0}"), Strings.DateTime(QuitTime))
                             GoTo QuitEnd
                     End Select
                 End If
@@ -595,7 +593,7 @@ NoFile:
                 Close()
             End If
 QuitEnd:
-            eq = False
+            Quitting = False
         End If
     End Sub
 
