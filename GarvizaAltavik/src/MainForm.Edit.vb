@@ -4,7 +4,6 @@ Imports Garviza.Common
 Imports Garviza.Common.FastGrid
 Imports Garviza.Nzb
 Imports Garviza.Nzb.Common
-Imports Garviza.Extraction.Interop
 Imports System.Security.Permissions
 Imports System.IO
 

@@ -4,9 +4,6 @@ Imports System.Drawing
 Imports System.IO
 Imports Microsoft.Win32
 
-Imports Garviza.Common.Utilities.Compression
-Imports Garviza.Common.Utilities.Streams
-
 Partial Public Class MainForm
     Inherits MyForm
 

@@ -2,7 +2,6 @@ Option Compare Text
 
 Imports Garviza.Common
 Imports Garviza.Altavik.Manager
-Imports Garviza.Nzb
 
 Public Class QueueForm
   Inherits MyForm
