@@ -13,7 +13,7 @@ Public Class Binsearch
 
 	Public Overrides ReadOnly Property Capability() As Provider.Capabilities
 		Get
-			Return CType(29, Provider.Capabilities)
+			Return Capabilities.SearchNewsgroup Or Capabilities.SearchSize Or Capabilities.ListNewsgroup Or Capabilities.ListPoster
 		End Get
 	End Property
 

@@ -13,7 +13,7 @@ Public Class MegaNzb
 
 	Public Overrides ReadOnly Property Capability() As Provider.Capabilities
 		Get
-			Return CType(5, Provider.Capabilities)
+			Return Capabilities.SearchNewsgroup Or Capabilities.SearchSize
 		End Get
 	End Property
 
