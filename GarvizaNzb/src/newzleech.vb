@@ -25,9 +25,9 @@ Partial Public Class Newzleech
     Static l As New List(Of Newsgroup)
 
     If l.Count = 0 Then
-      ' First is True only between the open and close tags of the "group" select, so options of
+      ' InGroupSelect is True only between the open and close tags of the "group" select, so options of
       ' any other select are ignored.
-      Dim First As Boolean
+      Dim InGroupSelect As Boolean
 
       Dim Html As String = Common.GetHtml("http://www.newzleech.com/?b=1", System.Text.Encoding.UTF8)
 
@@ -38,10 +38,10 @@ Partial Public Class Newzleech
         Select Case r.Name
           Case "select"
             If r.Attributes("name") = "group" Then
-              First = True
+              InGroupSelect = True
             End If
           Case "option"
-            If First Then
+            If InGroupSelect Then
               ' CInt throws on a non-numeric value; options numbered zero or below are dropped.
               Dim Number As Integer = CInt(r.Attributes("value"))
               If Number > 0 Then
@@ -49,7 +49,7 @@ Partial Public Class Newzleech
               End If
             End If
           Case "/select"
-            First = False
+            InGroupSelect = False
         End Select
       Loop
     End If

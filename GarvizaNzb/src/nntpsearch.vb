@@ -25,7 +25,7 @@ Public Class NntpSearch
     Static l As New List(Of Newsgroup)
 
     If l.Count = 0 Then
-      Dim First As Boolean
+      Dim InGroupSelect As Boolean
 
       Dim Link As String = "http://www.nntpsearch.nl/"
       Dim Html As String = Common.GetHtml(Link, System.Text.Encoding.Default)
@@ -39,14 +39,14 @@ Public Class NntpSearch
           Select Case r.Name
             Case "select"
               If r.Attributes("name") = "group" Then
-                First = True
+                InGroupSelect = True
               Else
                 Continue Do
               End If
             Case "/select"
-              First = False
+              InGroupSelect = False
             Case "option"
-              If First Then
+              If InGroupSelect Then
                 ' Val yields 0 for a non-numeric value, so such options are dropped by the check
                 ' below instead of throwing.
                 Dim Number As Integer = CInt(Val(r.Attributes("value")))

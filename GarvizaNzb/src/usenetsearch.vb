@@ -24,7 +24,7 @@ Partial Public Class UsenetSearch
     Static l As New List(Of Newsgroup)
 
     If l.Count = 0 Then
-      Dim First As Boolean
+      Dim InGroupSelect As Boolean
 
       Dim Link As String = "http://www.usenetsearch.nl/"
       Dim Html As String = Common.GetHtml(Link, System.Text.Encoding.Default)
@@ -38,12 +38,12 @@ Partial Public Class UsenetSearch
           Case "select"
             ' Option Compare Text makes the value comparison case-insensitive.
             If r.Attributes("Name") = "g" Then
-              First = True
+              InGroupSelect = True
             End If
           Case "/select"
-            First = False
+            InGroupSelect = False
           Case "option"
-            If First Then
+            If InGroupSelect Then
               ' The group name comes from the value attribute, not the option text, and no
               ' number is stored.
               Dim g As New Newsgroup(r.Attributes("value"))
