@@ -23,22 +23,22 @@ Public Class EventArgs
 	''' </summary>
 	Public ReadOnly Property Count() As Integer
 		Get
-			Dim i As Integer
+			Dim Total As Integer
 
 			' Get total count
 			If Results.RemoteCount = 0 OrElse Maximum < Results.RemoteCount Then
-				i = Maximum
+				Total = Maximum
 			Else
-				i = Results.RemoteCount
+				Total = Results.RemoteCount
 			End If
 
 			' Check actual count
-			If i < Results.Count Then
-				i = Results.Count
+			If Total < Results.Count Then
+				Total = Results.Count
 			End If
 
 			' Return total count
-			Return i
+			Return Total
 		End Get
 	End Property
 

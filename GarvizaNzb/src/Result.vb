@@ -91,12 +91,12 @@ Public Class Result
 	''' Any other suffix counts as days.
 	''' </summary>
 	Friend Sub SetDateByAge(ByVal Text As String)
-		Dim i As Single = CSng(Val(Text))
+		Dim Amount As Single = CSng(Val(Text))
 
 		If Text.EndsWith("h", StringComparison.OrdinalIgnoreCase) OrElse Text.EndsWith("uren", StringComparison.OrdinalIgnoreCase) Then
-			_Date = Now.AddHours(-i)
+			_Date = Now.AddHours(-Amount)
 		Else
-			_Date = Now.AddDays(-i)
+			_Date = Now.AddDays(-Amount)
 		End If
 	End Sub
 

@@ -12,15 +12,15 @@ Public Class Url
 		Set(ByVal value As String)
 			' Static locals here are kept per instance, so the first set value gets "?" and later
 			' ones get "&".
-			Static c As Integer
+			Static Count As Integer
 
 			' An empty value adds no parameter.
 			If value <> "" Then
-				_Text += IIf(c, "&", "?")
+				_Text += IIf(Count, "&", "?")
 				_Text += Name
 				_Text += "="
 				_Text += value.ToString
-				c += 1
+				Count += 1
 			End If
 		End Set
 	End Property
