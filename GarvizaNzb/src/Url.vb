@@ -19,7 +19,7 @@ Public Class Url
 				_Text += IIf(Count, "&", "?")
 				_Text += Name
 				_Text += "="
-				_Text += value.ToString
+				_Text += value
 				Count += 1
 			End If
 		End Set
