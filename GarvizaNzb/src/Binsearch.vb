@@ -35,8 +35,7 @@ Public Class Binsearch
 				' Only group browse links are taken, and the link text is used as the newsgroup
 				' name.
 				If xmlP.Name = "a" AndAlso xmlP.Attributes("href").StartsWith("/browse.php?bg") Then
-					Dim n As New Newsgroup(xmlP.Text)
-					rc.Add(n)
+					rc.Add(New Newsgroup(xmlP.Text))
 				End If
 			Loop
 		End If

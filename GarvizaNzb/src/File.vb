@@ -53,8 +53,7 @@ Public Class File
 						Dim Bytes As Single = CSng(Nzb.Attributes("bytes"))
 						' Message ids are stored in angle brackets.
 						Dim Id As String = "<" + Nzb.Text + ">"
-						Dim Segment As New Item.Segment(Number, Bytes, Id)
-						i.Segments.Add(Segment)
+						i.Segments.Add(New Item.Segment(Number, Bytes, Id))
 
 					' An item reaches the list only at its closing tag, so a file left unclosed is
 					' dropped.

@@ -35,8 +35,7 @@ Public Class MegaNzb
 				' Only styled links to browse.php?g= are taken, and their text is used as the
 				' newsgroup name.
 				If xmlP.Name = "a" AndAlso xmlP.Attributes("style") <> "" AndAlso xmlP.Attributes("href").StartsWith("browse.php?g=") Then
-					Dim n As New Newsgroup(xmlP.Text)
-					rc.Add(n)
+					rc.Add(New Newsgroup(xmlP.Text))
 				End If
 			Loop
 		End If

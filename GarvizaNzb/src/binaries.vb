@@ -39,9 +39,7 @@ Partial Public Class Binaries
           Select Case r.Name
             Case "a"
               If r.Attributes("href").StartsWith("/group/") Then
-                Dim g As New Newsgroup(r.Text)
-
-                l.Add(g)
+                l.Add(New Newsgroup(r.Text))
 
                 ' Any group link on a page means another page is requested. The first page
                 ' without one ends the loop.

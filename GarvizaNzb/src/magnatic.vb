@@ -28,8 +28,7 @@ Partial Public Class Magnatic
         Select Case r.Name
           Case "a"
             ' Every anchor on the page becomes a group, because href is not checked.
-            Dim g As New Newsgroup(r.Text)
-            l.Add(g)
+            l.Add(New Newsgroup(r.Text))
         End Select
       Loop
     End If

@@ -51,8 +51,7 @@ Public Class NntpSearch
                 ' below instead of throwing.
                 Dim Number As Integer = CInt(Val(r.Attributes("value")))
                 If Number > 0 Then
-                  Dim g As New Newsgroup(r.Text, Number)
-                  l.Add(g)
+                  l.Add(New Newsgroup(r.Text, Number))
                 End If
               End If
           End Select
