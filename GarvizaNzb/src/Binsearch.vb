@@ -13,7 +13,7 @@ Public Class Binsearch
 
 	Public Overrides ReadOnly Property Capability() As Provider.Capabilities
 		Get
-			Return CType(29, Provider.Capabilities)
+			Return Capabilities.SearchNewsgroup Or Capabilities.SearchSize Or Capabilities.ListNewsgroup Or Capabilities.ListPoster
 		End Get
 	End Property
 
@@ -35,8 +35,7 @@ Public Class Binsearch
 				' Only group browse links are taken, and the link text is used as the newsgroup
 				' name.
 				If xmlP.Name = "a" AndAlso xmlP.Attributes("href").StartsWith("/browse.php?bg") Then
-					Dim n As New Newsgroup(xmlP.Text)
-					rc.Add(n)
+					rc.Add(New Newsgroup(xmlP.Text))
 				End If
 			Loop
 		End If
