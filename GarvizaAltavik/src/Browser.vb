@@ -6,7 +6,7 @@ Imports System.IO
 ''' <summary>
 ''' The viewer pane: a head with the file's type image and title, and below it the file itself,
 ''' text files as text and image files as pictures.
-''' Audio and video are shown without a media player, so nothing is played;
+''' Audio and video: a stand-in for a media player, which can't be had here. It plays nothing;
 ''' it keeps State, Position and Speed as they are set and shows them.
 ''' </summary>
 Partial Public Class Browser
