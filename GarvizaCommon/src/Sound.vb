@@ -46,7 +46,6 @@ Public Class Sound
     Public Shared Sub PlaySystem(ByVal SystemSound As SystemSounds)
         Dim WaveName As String = SystemSound.ToString
         If WaveName = "Default" Then WaveName = ".Default"
-        If WaveName = "DeviceDisconnet" Then WaveName = "DeviceDisconnect"
         PlaySound(WaveName, 0, SND_ALIAS Or SND_NODEFAULT Or SND_ASYNC)
     End Sub
     ''' <summary>Playbacks back a system sound.</summary>
@@ -75,6 +74,6 @@ Public Class Sound
         SystemExit
         SystemStart
         DeviceConnect
-        DeviceDisconnet
+        DeviceDisconnect
     End Enum
 End Class
