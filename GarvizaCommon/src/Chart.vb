@@ -429,24 +429,24 @@ Public Class Chart
 
   Private Sub DrawValues(g As Graphics, ByRef r As Rectangle)
     Dim ColumnWidth As Single = CSng(r.Width / Columns.Count)
-      ' Previous maps row names to the last point drawn. Emptying it for each paint keeps the first
-      ' column from joining the last point of the paint before.
-      Previous.Clear()
-      ' Each column draws the bars and lines of every row, so the columns are walked once.
-      For Each c As ChartColumn In Columns
-        Dim x As Integer = CInt(r.X + (ColumnWidth * c.Index))
-        Dim vr As New Rectangle(x, r.Y, CInt(ColumnWidth), r.Height)
-        ' BarWidth is the fraction of the column the bars fill, centred. Example: an 80 pixel
-        ' column with 0.75 loses 20 pixels, leaving 60 that start 10 pixels in.
-        Dim delta As Integer = CInt(vr.Width * (1 - BarWidth))
-        vr.Width = vr.Width - delta : vr.X = CInt(vr.X + delta / 2)
-        If Stapled Then
-          DrawBarsStapled(g, vr, c.Name)
-        Else
-          DrawBarsBeside(g, vr, c.Name)
-        End If
-        DrawLines(g, vr, c.Name)
-      Next
+    ' Previous maps row names to the last point drawn. Emptying it for each paint keeps the first
+    ' column from joining the last point of the paint before.
+    Previous.Clear()
+    ' Each column draws the bars and lines of every row, so the columns are walked once.
+    For Each c As ChartColumn In Columns
+      Dim x As Integer = CInt(r.X + (ColumnWidth * c.Index))
+      Dim vr As New Rectangle(x, r.Y, CInt(ColumnWidth), r.Height)
+      ' BarWidth is the fraction of the column the bars fill, centred. Example: an 80 pixel
+      ' column with 0.75 loses 20 pixels, leaving 60 that start 10 pixels in.
+      Dim delta As Integer = CInt(vr.Width * (1 - BarWidth))
+      vr.Width = vr.Width - delta : vr.X = CInt(vr.X + delta / 2)
+      If Stapled Then
+        DrawBarsStapled(g, vr, c.Name)
+      Else
+        DrawBarsBeside(g, vr, c.Name)
+      End If
+      DrawLines(g, vr, c.Name)
+    Next
   End Sub
 
   ''' <summary>
