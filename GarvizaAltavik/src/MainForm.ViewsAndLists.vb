@@ -716,7 +716,7 @@ Partial Public Class MainForm
 
     Private Sub ListArticleItem(ByVal Row As FastGrid.Row, ByVal Item As ArticleItem)
         Row.Tag = Item
-        If DB.Queue(Item.Id) IsNot Nothing Then
+        If DB.Queue(Item.Id) IsNot Nothing AndAlso DB.Queue(Item.Id).Result <> Nntp.Results.Article Then
             Row.Value("S") = Icons.Queue
         ElseIf Item.Highlite Then
             Row.Value("S") = Icons.Highlight
@@ -907,7 +907,7 @@ Partial Public Class MainForm
         Tag.Size = Size
         Tag.Path = Path
         Tag.Name = String.Empty
-        If Path <> Folders.Temporary AndAlso DB.Queue(Id) Is Nothing Then
+        If Path <> Folders.Temporary AndAlso (DB.Queue(Id) Is Nothing OrElse DB.Queue(Id).Result = Nntp.Results.Article) Then
             DB.Queue.Add(Id, Subject, Size, Issue, Source, Priority, Path)
         End If
         Return Manager.Jobs.Add(Manager.JobItem.Commands.Article, Priority, Tag)
@@ -917,22 +917,18 @@ Partial Public Class MainForm
         Job.Cancel()
         If Job.Command = Manager.JobItem.Commands.Article Then
             Dim Item As QueueItem = DB.Queue(Job.Tag.Id)
-            If Item IsNot Nothing Then Item.Trash()
+            If Item IsNot Nothing AndAlso Item.Result <> Nntp.Results.Article Then Item.Trash()
         End If
         If Job Is Browsing.Job Then Browsing.Job = Nothing
     End Sub
 
     ''' <summary>
-    ''' Keeps a job's result in the saved queue; a downloaded article leaves it.
+    ''' Keeps a job's result in the saved queue; a downloaded article stays with Result Article.
     ''' </summary>
     Private Sub QueueResult(ByVal Id As Integer, ByVal Result As Nntp.Results)
         Dim Item As QueueItem = DB.Queue(Id)
         If Item Is Nothing Then Exit Sub
-        If Result = Nntp.Results.Article Then
-            Item.Trash()
-        Else
-            Item.Result = Result
-        End If
+        Item.Result = Result
     End Sub
 
     ''' <summary>
@@ -1083,7 +1079,7 @@ Partial Public Class MainForm
                 For Each Selected As FastGrid.Row In Fgr.SelectedRows.Items
                     If Selected IsNot Row AndAlso DirectCast(Selected.Tag, ArticleItem).Source IsNot Nothing Then Browsing.Queue.Add(DirectCast(Selected.Tag, ArticleItem))
                 Next
-                Dim Folder As String = If(DB.Queue(Item.Id) Is Nothing, Folders.Temporary, Nothing)
+                Dim Folder As String = If(DB.Queue(Item.Id) Is Nothing OrElse DB.Queue(Item.Id).Result = Nntp.Results.Article, Folders.Temporary, Nothing)
                 Browsing.Job = ArticleQueue(Item.Id, Item.Subject.Text, Item.Source, Common.Priorities.Highest, Item.Size, Item.Issue, Folder)
                 Item.Read = True
                 ListArticleItem(Row, Item)

@@ -15,10 +15,10 @@ Public Class WindowsTests
         Return DirectCast(Form.Controls.Find(Name, True)(0), T)
     End Function
 
-    Private Shared Function Evaluate(ByVal Folder As String, ByVal Name As String) As CompletenessForm
+    Private Shared Function Evaluate(ByVal Source As Object, ByVal Name As String) As CompletenessForm
         Dim Form As New CompletenessForm
         Form.Series = New Series(Name)
-        Form.Source = Folder
+        Form.Source = Source
         Form.Show()
         ' Painting the graph walks the parts, the repair files and the block count.
         Dim Graph As Control = Find(Of Control)(Form, "labGraph")
@@ -32,7 +32,8 @@ Public Class WindowsTests
     ''' A folder with parts 1, 2 and 4 of a new-style rar series and two repair files: part 3 is
     ''' missing at the typical size, the short last part ends the series. An old-style series
     ''' (x.rar is part 0, x.r00 part 1) whose last part is full-sized has one more to come. With no
-    ''' part found the graph is empty, and painting it must not overflow.
+    ''' part found the graph is empty, and painting it must not overflow. Of a series of articles,
+    ''' a part whose download ended with a whole article is drawn as downloaded.
     ''' </summary>
     <Fact>
     Public Sub CompletenessCountsAvailableMissingAndRepairParts()
@@ -60,6 +61,25 @@ Public Class WindowsTests
             Using Form As CompletenessForm = Evaluate(Folder, "clip001.avi")
                 Assert.Equal("clip000.avi", Find(Of Control)(Form, "enbSeries").Text)
                 Assert.Equal("0 files with 0 KB", Find(Of Label)(Form, "labMissingCount").Text)
+            End Using
+            Dim Articles As New ArticleList
+            For Each Part As Integer In {1, 2, 4}
+                Articles.Add(Part, "disk - ""disk.7z.00" & Part & """ yEnc (1/1)", 2048, Now, "joe", "joe@example", 1)
+            Next
+            Using Main As New MainForm
+                ' As the program keeps it when the article has come in whole.
+                Main.ArticleQueue(2, "disk.7z.002", New Source({1, 0, -1, 2}), Garviza.Common.Priorities.Normal, 2048, Now, Folder)
+                GetType(MainForm).GetMethod("QueueResult", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Main, {2, Nntp.Results.Article})
+                Using Form As CompletenessForm = Evaluate(Articles, "disk.7z.001")
+                    Dim Graph As Control = Find(Of Control)(Form, "labGraph")
+                    Dim Bmp As New Bitmap(Graph.Width, Graph.Height)
+                    Graph.DrawToBitmap(Bmp, New Rectangle(0, 0, Bmp.Width, Bmp.Height))
+                    ' One block of the four (.003 is missing) is drawn in the downloaded colour.
+                    Dim Done As Integer = Enumerable.Range(0, Graph.Width).Count(Function(x) Bmp.GetPixel(x, Graph.Height \ 2).ToArgb = Color.OliveDrab.ToArgb)
+                    Assert.InRange(Done, Graph.Width \ 5, Graph.Width \ 3)
+                End Using
+                DB.Queue.Trash(2)
+                DB.Queue.Flush()
             End Using
         Finally
             Directory.Delete(Folder, True)
