@@ -28,7 +28,7 @@ Partial Public Class MainForm
             Dim Bytes As Long
             For Each Row As FastGrid.Row In Fgr.SelectedRows.Items
                 Dim Item As ArticleItem = DirectCast(Row.Tag, ArticleItem)
-                If Item.Source Is Nothing OrElse (DB.Queue(Item.Id) IsNot Nothing AndAlso DB.Queue(Item.Id).Result <> Nntp.Results.Article) Then Continue For
+                If Item.Source Is Nothing OrElse Queued(Item.Id) Then Continue For
                 ArticleQueue(Item.Id, Item.Subject.Text, Item.Source, Common.Priorities.Normal, Item.Size, Item.Issue, Folder)
                 Item.Read = True
                 ListArticleItem(Row, Item)

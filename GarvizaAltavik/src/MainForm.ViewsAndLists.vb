@@ -716,7 +716,7 @@ Partial Public Class MainForm
 
     Private Sub ListArticleItem(ByVal Row As FastGrid.Row, ByVal Item As ArticleItem)
         Row.Tag = Item
-        If DB.Queue(Item.Id) IsNot Nothing AndAlso DB.Queue(Item.Id).Result <> Nntp.Results.Article Then
+        If Queued(Item.Id) Then
             Row.Value("S") = Icons.Queue
         ElseIf Item.Highlite Then
             Row.Value("S") = Icons.Highlight
@@ -907,7 +907,7 @@ Partial Public Class MainForm
         Tag.Size = Size
         Tag.Path = Path
         Tag.Name = String.Empty
-        If Path <> Folders.Temporary AndAlso (DB.Queue(Id) Is Nothing OrElse DB.Queue(Id).Result = Nntp.Results.Article) Then
+        If Path <> Folders.Temporary AndAlso Not Queued(Id) Then
             DB.Queue.Add(Id, Subject, Size, Issue, Source, Priority, Path)
         End If
         Return Manager.Jobs.Add(Manager.JobItem.Commands.Article, Priority, Tag)
@@ -916,8 +916,7 @@ Partial Public Class MainForm
     Private Sub QueueCancel(ByVal Job As Manager.JobItem)
         Job.Cancel()
         If Job.Command = Manager.JobItem.Commands.Article Then
-            Dim Item As QueueItem = DB.Queue(Job.Tag.Id)
-            If Item IsNot Nothing AndAlso Item.Result <> Nntp.Results.Article Then Item.Trash()
+            If Queued(Job.Tag.Id) Then DB.Queue(Job.Tag.Id).Trash()
         End If
         If Job Is Browsing.Job Then Browsing.Job = Nothing
     End Sub
@@ -930,6 +929,14 @@ Partial Public Class MainForm
         If Item Is Nothing Then Exit Sub
         Item.Result = Result
     End Sub
+
+    ''' <summary>
+    ''' True while the article waits or failed in the saved queue; one downloaded (Result Article) is done.
+    ''' </summary>
+    Private Function Queued(ByVal Id As Integer) As Boolean
+        Dim Item As QueueItem = DB.Queue(Id)
+        Return Item IsNot Nothing AndAlso Item.Result <> Nntp.Results.Article
+    End Function
 
     ''' <summary>
     ''' Gives a newsgroup a servergroup on every server that has none for it yet.
@@ -1079,7 +1086,7 @@ Partial Public Class MainForm
                 For Each Selected As FastGrid.Row In Fgr.SelectedRows.Items
                     If Selected IsNot Row AndAlso DirectCast(Selected.Tag, ArticleItem).Source IsNot Nothing Then Browsing.Queue.Add(DirectCast(Selected.Tag, ArticleItem))
                 Next
-                Dim Folder As String = If(DB.Queue(Item.Id) Is Nothing OrElse DB.Queue(Item.Id).Result = Nntp.Results.Article, Folders.Temporary, Nothing)
+                Dim Folder As String = If(Queued(Item.Id), Nothing, Folders.Temporary)
                 Browsing.Job = ArticleQueue(Item.Id, Item.Subject.Text, Item.Source, Common.Priorities.Highest, Item.Size, Item.Issue, Folder)
                 Item.Read = True
                 ListArticleItem(Row, Item)
